@@ -1,0 +1,51 @@
+Partial Class frmKit
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents cntPart As System.Windows.Forms.ContextMenuStrip
+    Friend WithEvents cntPart_Del As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents cntPart_Add As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents cntPart_Copy As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents SplitContainer1 As System.Windows.Forms.SplitContainer
+    Friend WithEvents btnWork As System.Windows.Forms.ToolStripButton
+    Friend WithEvents btnMat As System.Windows.Forms.ToolStripButton
+    Friend WithEvents dgvWorkMat As System.Windows.Forms.DataGridView
+    Friend WithEvents dgvKitItem As System.Windows.Forms.DataGridView
+    Friend WithEvents cntSmeta As System.Windows.Forms.ContextMenuStrip
+    Friend WithEvents cntSmeta_DelStr As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents btnExp As System.Windows.Forms.ToolStripButton
+    Friend WithEvents btnSubKit As System.Windows.Forms.ToolStripButton
+    Friend WithEvents GroupBox1 As System.Windows.Forms.GroupBox
+    Friend WithEvents btnRenUnGrpKit As System.Windows.Forms.Button
+    Friend WithEvents btnRenGrpKit As System.Windows.Forms.Button
+    Friend WithEvents btnDelUnGrpKit As System.Windows.Forms.Button
+    Friend WithEvents btnDelGrpKit As System.Windows.Forms.Button
+    Friend WithEvents btnAddUnGrpKit As System.Windows.Forms.Button
+    Friend WithEvents btnAddGrpKit As System.Windows.Forms.Button
+    Friend WithEvents cbUnGrpKitFltr As System.Windows.Forms.ComboBox
+    Friend WithEvents Label8 As System.Windows.Forms.Label
+    Friend WithEvents cbGrpKitFltr As System.Windows.Forms.ComboBox
+    Friend WithEvents Label9 As System.Windows.Forms.Label
+    Friend WithEvents TabControl As System.Windows.Forms.TabControl
+    Friend WithEvents TabPage2 As System.Windows.Forms.TabPage
+    Friend WithEvents tbStepB As System.Windows.Forms.TextBox
+    Friend WithEvents tbStepH As System.Windows.Forms.TextBox
+    Friend WithEvents lblStepB As System.Windows.Forms.Label
+    Friend WithEvents rbGlu2 As System.Windows.Forms.RadioButton
+    Friend WithEvents rbGlu3 As System.Windows.Forms.RadioButton
+    Friend WithEvents lblStepH As System.Windows.Forms.Label
+    Friend WithEvents rbGlu1 As System.Windows.Forms.RadioButton
+    Friend WithEvents rbGlu0 As System.Windows.Forms.RadioButton
+    Friend WithEvents TabPage3 As System.Windows.Forms.TabPage
+    Friend WithEvents rbLkm3 As System.Windows.Forms.RadioButton
+    Friend WithEvents rbLkm2 As System.Windows.Forms.RadioButton
+    Friend WithEvents rbLkm6 As System.Windows.Forms.RadioButton
+    Friend WithEvents rbLkm1 As System.Windows.Forms.RadioButton
+    Friend WithEvents rbLkm5 As System.Windows.Forms.RadioButton
+    Friend WithEvents rbLkm4 As System.Windows.Forms.RadioButton
+    Friend WithEvents tbCurve As System.Windows.Forms.TextBox
+    Friend WithEvents tbS As System.Windows.Forms.TextBox
+    Friend WithEvents Label13 As System.Windows.Forms.Label
+    Friend WithEvents rbLkmS As System.Windows.Forms.RadioButton
+    Friend WithEvents rbLkmС As System.Windows.Forms.RadioButton
+    Friend WithEvents SplitContainer5 As System.Windows.Forms.SplitContainer
+End Class

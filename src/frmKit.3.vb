@@ -1,0 +1,476 @@
+Option Compare Text
+
+Partial Public Class frmKit
+    Inherits System.Windows.Forms.Form
+
+    'Таблицы DataTable
+
+#Region "Форма"
+
+    Private Sub frmKit_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+        GrpArtFillTree("m")
+        FillcbGrpKit()
+        FillcbGrpKitFltr()
+        FillcbUnGrpKitFltr()
+        FillcbPrm()
+        FillDTKit()
+        SetDGVKit()
+        ' Flag stays False during setup, so CellEnter and SplitterMoved do nothing while the grid
+        ' is being bound.
+        Flag = True
+        ' A value of 0 selects the unfiltered state in both filter combos.
+        cbGrpKitFltr.SelectedValue = 0
+        cbUnGrpKitFltr.SelectedValue = 0
+        dgvKit.ReadOnly = True
+        If dgvKit.RowCount > 1 Then dgvKit.Focus()
+        cbGrpKit.Visible = False
+        cbUnGrpKit.Visible = False
+        TabControl.Visible = False
+    End Sub
+
+    Private Sub frmKit_Shown(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Shown
+        SplitContainer1.SplitterDistance = My.Settings.SetKitSplit1
+        SplitContainer2.SplitterDistance = My.Settings.SetKitSplit2
+        SplitContainer3.SplitterDistance = My.Settings.SetKitSplit3
+        SplitContainer4.SplitterDistance = My.Settings.SetKitSplit4
+        SplitContainer5.SplitterDistance = My.Settings.SetKitSplit5
+
+
+        dgvKit.Columns(0).Width = My.Settings.SetKitCol0
+        dgvKit.Columns(1).Width = My.Settings.SetKitCol1
+        dgvKit.Columns(2).Width = My.Settings.SetKitCol2
+        dgvKit.Columns(3).Width = My.Settings.SetKitCol3
+        dgvKit.Columns(4).Width = My.Settings.SetKitCol4
+
+        ' Column 1 of the work grid takes the width of SplitContainer3 less 104 pixels, e.g. 500
+        ' gives 396. It is set after the splitter has been restored.
+        dgvWorkMat.Columns(1).Width = SplitContainer3.Width - 104
+
+        If dgvKitItem.Rows.Count > 0 Then
+            For r As Integer = 0 To dgvKitItem.Rows.Count - 1
+                ' Rows whose _Tip is "k" are drawn on a yellow background.
+                If dgvKitItem.Rows(r).Cells("_Tip").Value = "k" Then
+                    dgvKitItem.Rows(r).DefaultCellStyle.BackColor = Color.Yellow
+                End If
+            Next
+        End If
+
+        If dgvKitItem.Rows.Count > 0 Then
+            dgvKitItem.Columns(1).Width = My.Settings.SetKitItemCol1
+            dgvKitItem.Columns(4).Width = My.Settings.SetKitItemCol4
+            dgvKitItem.Columns(5).Width = My.Settings.SetKitItemCol5
+            dgvKitItem.Columns(6).Width = My.Settings.SetKitItemCol6
+            dgvKitItem.Columns(7).Width = My.Settings.SetKitItemCol7
+        End If
+
+        dgvPrm.Columns(5).Width = My.Settings.SetKitPrmCol5
+        dgvPrm.Columns(6).Width = My.Settings.SetKitPrmCol6
+    End Sub
+
+    Private Sub frmKit_FormClosing(ByVal sender As System.Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
+        My.Settings.SetKitSplit1 = SplitContainer1.SplitterDistance
+        My.Settings.SetKitSplit2 = SplitContainer2.SplitterDistance
+        My.Settings.SetKitSplit3 = SplitContainer3.SplitterDistance
+        My.Settings.SetKitSplit4 = SplitContainer4.SplitterDistance
+        My.Settings.SetKitSplit5 = SplitContainer5.SplitterDistance
+
+        My.Settings.SetKitCol0 = dgvKit.Columns(0).Width
+        My.Settings.SetKitCol1 = dgvKit.Columns(1).Width
+        My.Settings.SetKitCol2 = dgvKit.Columns(2).Width
+        My.Settings.SetKitCol3 = dgvKit.Columns(3).Width
+        My.Settings.SetKitCol4 = dgvKit.Columns(4).Width
+
+        If dgvKitItem.Rows.Count = 0 Then Exit Sub
+
+        My.Settings.SetKitItemCol1 = dgvKitItem.Columns(1).Width
+        My.Settings.SetKitItemCol4 = dgvKitItem.Columns(4).Width
+        My.Settings.SetKitItemCol5 = dgvKitItem.Columns(5).Width
+        My.Settings.SetKitItemCol6 = dgvKitItem.Columns(6).Width
+        My.Settings.SetKitItemCol7 = dgvKitItem.Columns(7).Width
+
+        My.Settings.SetKitPrmCol5 = dgvPrm.Columns(5).Width
+        My.Settings.SetKitPrmCol6 = dgvPrm.Columns(6).Width
+    End Sub
+
+    Private Sub frmKit_FormClosed(ByVal sender As System.Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
+        Flag = False
+        flgNewRowKit = False
+        flgNewRowPrm = False
+
+        DT_Art = Nothing
+        DT_Unit = Nothing
+        DT_Grp = Nothing
+        DT_UnGrp = Nothing
+
+        DT_Kit = Nothing
+        DT_KitGrp = Nothing
+        DT_KitUnGrp = Nothing
+        DT_KitItem = Nothing
+
+        DT_Prm = Nothing
+        DT_PrmItem = Nothing
+        DT_ValPrm = Nothing
+
+        DTf_KitGrp = Nothing
+        DTf_KitUnGrp = Nothing
+
+        DT_SubKit = Nothing
+        DT_SubKitGrp = Nothing
+        DT_SubKitUnGrp = Nothing
+
+    End Sub
+
+    Private Sub SplitContainer5_SplitterMoved(ByVal sender As Object, ByVal e As System.Windows.Forms.SplitterEventArgs) Handles SplitContainer5.SplitterMoved
+        If Flag Then
+            ' The kit grid keeps 100 pixels of the panel free below it.
+            dgvKit.Height = SplitContainer5.Panel1.Height - 100
+            cbParam.Visible = False
+            cbPrmVal.Visible = False
+        End If
+    End Sub
+
+#End Region
+
+#Region "dgvKit"
+
+    ''' <summary>
+    ''' The bad edit is cancelled, so the grid shows no error dialog of its own.
+    ''' </summary>
+    Private Sub dgvKit_DataError(ByVal sender As System.Object, ByVal e As System.Windows.Forms.DataGridViewDataErrorEventArgs) Handles dgvKit.DataError
+        dgvKit.CancelEdit()
+    End Sub
+
+    ''' <summary>
+    ''' Enter is swallowed so it does not move the current cell to the next row.
+    ''' </summary>
+    Private Sub dgvKit_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles dgvKit.KeyDown
+        If (e.KeyCode = Keys.Enter) Then
+            e.Handled = True
+        End If
+    End Sub
+
+    Private Sub dgvKit_CellEnter(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles dgvKit.CellEnter
+        cbParam.Visible = False
+        cbPrmVal.Visible = False
+        dgvKit.AllowUserToAddRows = True
+
+        ' On the new row only the article column can be edited, so a kit is always created from
+        ' its article.
+        flgNewRowKit = dgvKit.CurrentRow.IsNewRow
+        If flgNewRowKit Then
+            If dgvKit.CurrentCell.ColumnIndex <> 0 Then
+                dgvKit.ReadOnly = True
+            Else
+                dgvKit.ReadOnly = False
+            End If
+            oldVarKit = ""
+            cbGrpKit.Visible = False
+            cbUnGrpKit.Visible = False
+
+            ' A new row has no items or parameters, so the lists are emptied.
+            DT_KitItem.Clear()
+            DT_PrmItem.Clear()
+        Else
+            dgvKit.ReadOnly = True
+            oldVarKit = dgvKit.CurrentCell.Value
+
+            ' The overlays and item reload run only while the form has focus and setup is
+            ' finished.
+            If ContainsFocus AndAlso Flag Then
+
+
+                cbGrpKit.Text = dgvKit.CurrentRow.Cells("_Grp").Value
+                If dgvKit.CurrentCell.ColumnIndex = 2 Then
+                    cbGrpKit.Width = dgvKit.Columns("_Grp").Width - 1
+
+                    ' The combo is laid over the cell. x is the width of the columns to its left
+                    ' plus the row header, e.g. 80 + 200 + 40 = 320.
+                    Dim x As UInteger = CUInt(dgvKit.Columns(0).Width + dgvKit.Columns(1).Width + dgvKit.RowHeadersWidth)
+
+                    ' y counts visible rows above the current one and assumes they all have the
+                    ' current row's height. E.g. row 12 with first shown row 10, height 22, header
+                    ' 25 and Top 30 gives 2*22 + 25 + 30 = 99.
+                    Dim y As UInteger = CUInt((dgvKit.CurrentCellAddress.Y - dgvKit.FirstDisplayedScrollingRowIndex) * dgvKit.CurrentRow.Height + dgvKit.ColumnHeadersHeight + dgvKit.Top)
+                    cbGrpKit.Top = y
+                    cbGrpKit.Left = x
+
+                    cbUnGrpKit.Visible = False
+
+                    ' Flag is dropped while the combo text is set from code, so anything gated on
+                    ' Flag ignores this change.
+                    Flag = False
+                    cbGrpKit.Text = dgvKit.CurrentRow.Cells("_Grp").Value
+                    Flag = True
+
+                    cbGrpKit.Visible = True
+                ElseIf dgvKit.CurrentCell.ColumnIndex = 3 Then
+                    cbUnGrpKit.Width = dgvKit.Columns("_UnGrp").Width - 1
+
+                    Dim x As UInteger = CUInt(dgvKit.Columns(0).Width + dgvKit.Columns(1).Width + dgvKit.Columns(2).Width + dgvKit.RowHeadersWidth)
+
+                    Dim y As UInteger = CUInt((dgvKit.CurrentCellAddress.Y - dgvKit.FirstDisplayedScrollingRowIndex) * dgvKit.CurrentRow.Height + dgvKit.ColumnHeadersHeight + dgvKit.Top)
+                    cbUnGrpKit.Top = y
+                    cbUnGrpKit.Left = x
+
+                    cbGrpKit.Visible = False
+
+                    FillcbUnGrpKit()
+
+                    Flag = False
+                    cbUnGrpKit.Text = dgvKit.CurrentRow.Cells("_UnGrp").Value
+                    Flag = True
+
+                    cbUnGrpKit.Visible = True
+                ElseIf dgvKit.CurrentCell.ColumnIndex = 0 Or dgvKit.CurrentCell.ColumnIndex = 1 Or dgvKit.CurrentCell.ColumnIndex = 4 Then
+                    dgvKit.ReadOnly = False
+                    cbGrpKit.Visible = False
+                    cbUnGrpKit.Visible = False
+                Else
+                    dgvKit.ReadOnly = True
+                    cbGrpKit.Visible = False
+                    cbUnGrpKit.Visible = False
+                End If
+
+                ' nRowKit records the row whose items are loaded, and the items are reloaded on
+                ' every entry.
+                If nRowKit = -1 Then
+                    nRowKit = dgvKit.CurrentRow.Index
+
+                    FillDTKitItem()
+                    SetDGVKitItem()
+                ElseIf nRowKit <> dgvKit.CurrentRow.Index Then
+                    nRowKit = dgvKit.CurrentRow.Index
+
+                    FillDTKitItem()
+                    SetDGVKitItem()
+                Else
+                    FillDTKitItem()
+                    SetDGVKitItem()
+                End If
+
+                ' The parameter tabs are shown only for kits with calculation by parameters
+                ' switched on.
+                If dgvKit.CurrentRow.Cells("_CalcBy").Value Then
+                    TabControl.Visible = True
+                Else
+                    TabControl.Visible = False
+                End If
+
+                ' The first item is selected so its parameters load. With no items the parameter
+                ' list is emptied.
+                If dgvKitItem.Rows.Count > 0 Then
+                    dgvKitItem.CurrentCell = dgvKitItem.Rows(0).Cells("_Name")
+                Else
+                    DT_PrmItem.Clear()
+                End If
+
+            End If
+        End If
+
+    End Sub
+
+    Private Sub dgvKit_CellEndEdit(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles dgvKit.CellEndEdit
+        ' Group and subgroup are edited through the overlay combos, not in the cell, so their end
+        ' of edit is ignored here.
+        If dgvKit.CurrentCell.ColumnIndex = 2 Or dgvKit.CurrentCell.ColumnIndex = 3 Then Exit Sub
+        If flgNewRowKit Then
+            If Not IsNothing(dgvKit.CurrentCell.Value) Then
+                If IsDBNull(dgvKit.CurrentCell.Value) Then
+                    If Not dgvKit.CurrentRow.IsNewRow Then
+                        dgvKit.Rows.RemoveAt(dgvKit.CurrentRow.Index)
+                    End If
+                Else
+                    If ExistArt(dgvKit.CurrentCell.Value) Then
+                        MsgBox("Такой артикул уже есть!", vbInformation)
+                        dgvKit.Rows.RemoveAt(dgvKit.CurrentRow.Index)
+                        dgvKit.ReadOnly = True
+                        dgvKit.AllowUserToAddRows = False
+                        ' After the duplicate row is removed and adding is switched off, moving up
+                        ' then down re-enters an existing row so CellEnter runs again.
+                        SendKeys.Send("{UP}")
+                        SendKeys.Send("{DOWN}")
+                    Else
+                        ' Only the article is known at this point. The cells below are set to
+                        ' match the inserted values, so the row displays without reloading the
+                        ' table.
+                        If QueryEdit("INSERT INTO Kit VALUES ('" & Replace(dgvKit.CurrentCell.Value, "'", "''") & "', '', 'False', 0, 0)", True) Then
+                            flgNewRowKit = False
+                            dgvKit.CurrentRow.Cells("_Name").Value = ""
+                            dgvKit.CurrentRow.Cells("_Grp").Value = "-"
+                            dgvKit.CurrentRow.Cells("_UnGrp").Value = "-"
+                            dgvKit.CurrentRow.Cells("_CalcBy").Value = False
+                        End If
+                    End If
+                End If
+            End If
+        Else
+            ' A cleared cell is not saved. The previous value is put back instead.
+            If IsDBNull(dgvKit.CurrentCell.Value) Then
+                dgvKit.CurrentCell.Value = oldVarKit
+            Else
+                If dgvKit.CurrentCell.Value.ToString <> oldVarKit Then
+                    If Not IsNothing(dgvKit.CurrentCell.Value) Then
+                        Dim newStr As String
+                        ' For a rename the cell already holds the new article, so the key must be
+                        ' the old one. Other columns take the key from the row.
+                        If dgvKit.CurrentCell.ColumnIndex <> 0 Then
+                            newStr = dgvKit.CurrentRow.Cells("ID_Kit").Value
+                        Else
+                            newStr = oldVarKit
+                        End If
+                        Select Case dgvKit.CurrentCell.ColumnIndex
+                            Case 0
+                                If ExistArt(dgvKit.CurrentCell.Value) Then
+                                    MsgBox("Такой артикул уже есть!", vbInformation)
+                                    dgvKit.CurrentCell.Value = oldVarKit
+
+                                Else
+                                    If QueryEdit("UPDATE Kit SET [ID_Kit]='" & Replace(dgvKit.CurrentCell.Value, "'", "''") & _
+                                                 "' WHERE [ID_Kit]='" & Replace(oldVarKit, "'", "''") & "'", True) Then
+
+                                    Else
+                                        ' If the rename fails the cell goes back to newStr, which
+                                        ' here is the old article.
+                                        dgvKit.CurrentCell.Value = newStr
+                                    End If
+                                End If
+                            Case 1
+                                QueryEdit("UPDATE Kit SET [_Name]='" & Replace(dgvKit.CurrentCell.Value, "'", "''") & "' WHERE [ID_Kit]='" & Replace(newStr, "'", "''") & "'", True)
+                            Case 4
+                                ' The Boolean cell value is written as its text, True or False.
+                                If QueryEdit("UPDATE Kit SET [_CalcBy]='" & dgvKit.CurrentCell.Value & "' WHERE [ID_Kit]='" & Replace(newStr, "'", "''") & "'", True) Then
+                                    If dgvKit.CurrentRow.Cells("_CalcBy").Value Then
+                                        TabControl.Visible = True
+                                    Else
+                                        TabControl.Visible = False
+                                    End If
+                                End If
+                        End Select
+                    End If
+                End If
+            End If
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' The overlay position is computed once on cell entry, so a resize or scroll hides the combos
+    ''' rather than leaving them misplaced.
+    ''' </summary>
+    Private Sub dgvKit_ColumnWidthChanged(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewColumnEventArgs) Handles dgvKit.ColumnWidthChanged
+        cbGrpKit.Visible = False
+        cbUnGrpKit.Visible = False
+    End Sub
+
+    Private Sub dgvKit_Scroll(ByVal sender As Object, ByVal e As System.Windows.Forms.ScrollEventArgs) Handles dgvKit.Scroll
+        cbGrpKit.Visible = False
+        cbUnGrpKit.Visible = False
+    End Sub
+
+    Private Sub dgvKit_KeyUp(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles dgvKit.KeyUp
+        ' A new row has nothing stored yet, so Delete is ignored on it.
+        If flgNewRowKit Then Exit Sub
+        If e.KeyCode = Keys.Delete Then
+            If MsgBox("Удалить набор '" & dgvKit.CurrentRow.Cells(1).Value.ToString & "'", vbYesNo) = vbYes Then
+                Dim artKit As String
+                artKit = dgvKit.CurrentRow.Cells("ID_Kit").Value
+                artKit = Replace(artKit, "'", "''")
+
+                ' Dependent rows are deleted before the kit itself. Any failed step leaves the Kit
+                ' row in place.
+                If Not QueryEdit("DELETE FROM DefKit WHERE [ID_Art]='" & artKit & "'", True) Then Exit Sub
+
+                If Not QueryEdit("DELETE FROM KitParam WHERE [ID_Kit]='" & artKit & "'", False) Then Exit Sub
+                If Not QueryEdit("DELETE FROM KitList WHERE [ID_Kit]='" & artKit & "'", False) Then Exit Sub
+
+
+                If Not QueryEdit("DELETE FROM Kit WHERE [ID_Kit]='" & artKit & "'", True) Then Exit Sub
+            End If
+            ' The list is reloaded after any Delete key press on a stored row, including when the
+            ' answer is No.
+            FillDTKit()
+        End If
+    End Sub
+
+    Private Sub FillDTKit()
+        Dim strSQL As String
+
+        ' A selected value of 0 means no filter. The subgroup filter is used only when a group is
+        ' chosen.
+        If cbGrpKitFltr.SelectedValue = 0 Then
+            ' The inner joins list only kits whose group and subgroup ids exist in Grp and UnGrp.
+            strSQL = "SELECT DISTINCT k.ID_Kit, k._Name, g._Grp, ug._UnGrp, k._CalcBy" & _
+                     " FROM Kit AS k INNER JOIN Grp AS g ON g.ID_Grp=k.ID_Grp INNER JOIN UnGrp AS ug ON ug.ID_UnGrp=k.ID_UnGrp "
+        Else
+
+            ' Str puts a leading space before non-negative numbers, and Trim removes it.
+            Dim strGrp As String = Trim(Str(cbGrpKitFltr.SelectedValue))
+
+            If cbUnGrpKitFltr.SelectedValue = 0 Then
+                strSQL = "SELECT DISTINCT k.ID_Kit, k._Name, g._Grp, ug._UnGrp, k._CalcBy" & _
+                         " FROM Kit AS k INNER JOIN Grp AS g ON g.ID_Grp=k.ID_Grp INNER JOIN UnGrp AS ug ON ug.ID_UnGrp=k.ID_UnGrp WHERE k.ID_Grp=" & strGrp
+            Else
+                Dim strUnGrp As String = Trim(Str(cbUnGrpKitFltr.SelectedValue))
+
+                strSQL = "SELECT DISTINCT k.ID_Kit, k._Name, g._Grp, ug._UnGrp, k._CalcBy" & _
+                         " FROM Kit AS k INNER JOIN Grp AS g ON g.ID_Grp=k.ID_Grp INNER JOIN UnGrp AS ug ON ug.ID_UnGrp=k.ID_UnGrp WHERE k.ID_Grp=" & strGrp & " AND k.ID_UnGrp=" & strUnGrp
+            End If
+        End If
+        If QueryDT(strSQL, DT_Kit, True) Then
+            dgvKit.DataSource = DT_Kit
+            cbGrpKit.Visible = False
+            cbUnGrpKit.Visible = False
+        End If
+    End Sub
+
+    Private Sub SetDGVKit()
+        dgvKit.ColumnHeadersDefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleCenter
+        With dgvKit
+
+            .Columns(0).HeaderText = "Артикул"
+            .Columns(0).Width = My.Settings.SetKitCol0
+
+            .Columns(1).HeaderText = "Наименование"
+            .Columns(1).Width = My.Settings.SetKitCol1
+
+            .Columns(2).HeaderText = "Группа"
+            .Columns(2).Width = My.Settings.SetKitCol2
+            .Columns(2).SortMode = DataGridViewColumnSortMode.NotSortable
+
+            .Columns(3).HeaderText = "Подгруппа"
+            .Columns(3).Width = My.Settings.SetKitCol3
+            .Columns(3).SortMode = DataGridViewColumnSortMode.NotSortable
+
+            .Columns(4).HeaderText = "Расчет"
+            .Columns(4).Width = My.Settings.SetKitCol4
+            .Columns(4).SortMode = DataGridViewColumnSortMode.NotSortable
+
+        End With
+        cbGrpKit.Visible = False
+        cbUnGrpKit.Visible = False
+    End Sub
+
+    Private Sub cntMenuDelKit_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cntMenuDelKit.Click
+        ' The menu can be used with no current row, so that case is checked here.
+        If flgNewRowKit OrElse IsNothing(dgvKit.CurrentRow) Then Exit Sub
+        ' Unlike the Delete key, the prompt here takes the name by column name rather than by
+        ' index.
+        If MsgBox("Удалить набор '" & dgvKit.CurrentRow.Cells("_Name").Value.ToString & "'", vbYesNo) = vbYes Then
+            Dim artKit As String
+            artKit = dgvKit.CurrentRow.Cells("ID_Kit").Value
+            artKit = Replace(artKit, "'", "''")
+
+            If Not QueryEdit("DELETE FROM DefKit WHERE [ID_Art]='" & artKit & "'", True) Then Exit Sub
+
+            If Not QueryEdit("DELETE FROM KitParam WHERE [ID_Kit]='" & artKit & "'", False) Then Exit Sub
+            If Not QueryEdit("DELETE FROM KitList WHERE [ID_Kit]='" & artKit & "'", False) Then Exit Sub
+
+
+            If QueryEdit("DELETE FROM Kit WHERE [ID_Kit]='" & artKit & "'", True) Then
+                FillDTKit()
+            End If
+        End If
+    End Sub
+
+#End Region
+
+End Class

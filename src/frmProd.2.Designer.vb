@@ -1,0 +1,54 @@
+Partial Class frmProd
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents Label6 As System.Windows.Forms.Label
+    Friend WithEvents gbSize As System.Windows.Forms.GroupBox
+    Friend WithEvents tbQntPart As System.Windows.Forms.TextBox
+    Friend WithEvents tbL As System.Windows.Forms.TextBox
+    Friend WithEvents tbB As System.Windows.Forms.TextBox
+    Friend WithEvents Label3 As System.Windows.Forms.Label
+    Friend WithEvents Label2 As System.Windows.Forms.Label
+    Friend WithEvents tbH As System.Windows.Forms.TextBox
+    Friend WithEvents Label1 As System.Windows.Forms.Label
+    Friend WithEvents m2Prod_AsTpl As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ДетальToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents m2Part_Add As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents m2Part_Del As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents m2Part_Copy As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents m2Prod_Copy As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents m2Prod_Del As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents m2Prod_Add As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ИзделиеToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mainMenuProd As System.Windows.Forms.MenuStrip
+    Friend WithEvents GroupBox4 As System.Windows.Forms.GroupBox
+    Friend WithEvents Label17 As System.Windows.Forms.Label
+    Friend WithEvents lblPartSum As System.Windows.Forms.Label
+    Friend WithEvents Label23 As System.Windows.Forms.Label
+    Friend WithEvents Label22 As System.Windows.Forms.Label
+    Friend WithEvents lblProdAll As System.Windows.Forms.Label
+    Friend WithEvents lblProdExp As System.Windows.Forms.Label
+    Friend WithEvents lblProdWork As System.Windows.Forms.Label
+    Friend WithEvents lblProdMat As System.Windows.Forms.Label
+    Friend WithEvents Label19 As System.Windows.Forms.Label
+    Friend WithEvents lblPartAll As System.Windows.Forms.Label
+    Friend WithEvents lblPartExp As System.Windows.Forms.Label
+    Friend WithEvents SplitContainer1 As System.Windows.Forms.SplitContainer
+    Friend WithEvents tvProduct As System.Windows.Forms.TreeView
+    Friend WithEvents SplitContainer2 As System.Windows.Forms.SplitContainer
+    Friend WithEvents Label14 As System.Windows.Forms.Label
+    Friend WithEvents lblPartMat As System.Windows.Forms.Label
+    Friend WithEvents lblPartWork As System.Windows.Forms.Label
+    Friend WithEvents Label15 As System.Windows.Forms.Label
+    Friend WithEvents Label16 As System.Windows.Forms.Label
+    Friend WithEvents gbK As System.Windows.Forms.GroupBox
+    Friend WithEvents tbKExp As System.Windows.Forms.TextBox
+    Friend WithEvents Label13 As System.Windows.Forms.Label
+    Friend WithEvents tbKWork As System.Windows.Forms.TextBox
+    Friend WithEvents Label11 As System.Windows.Forms.Label
+    Friend WithEvents Label12 As System.Windows.Forms.Label
+    Friend WithEvents tbKMat As System.Windows.Forms.TextBox
+    Friend WithEvents Label9 As System.Windows.Forms.Label
+    Friend WithEvents tbQntProd As System.Windows.Forms.TextBox
+    Friend WithEvents gbSum As System.Windows.Forms.GroupBox
+    Friend WithEvents SplitContainer3 As System.Windows.Forms.SplitContainer
+End Class

@@ -1,0 +1,116 @@
+Option Compare Text
+Option Explicit On
+Public Class frmSetUnitArt
+    Private _Tip As String = ""
+    Private DT_Unit As New DataTable
+    Private oldVar As String
+    Private FlagNewRow As Boolean = False
+
+    Public Property Tip() As String
+        Get
+            Return Me._Tip
+        End Get
+        Set(ByVal value As String)
+            Me._Tip = value
+        End Set
+    End Property
+
+    Private Sub frmSetUnitMat_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+        FillDGVUnit()
+    End Sub
+
+    Private Sub frmSetUnitMat_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
+        DT_Unit = Nothing
+        oldVar = Nothing
+        FlagNewRow = False
+    End Sub
+
+    Private Sub frmSetUnitMat_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
+        ' FillDGVUnit applies this width on the next opening.
+        My.Settings.SetUnitCol2 = CUInt(dgvUnit.Columns(2).Width)
+    End Sub
+
+    Private Sub FillDGVUnit()
+        ' Quotes are doubled so Tip stays inside the SQL literal.
+        If QueryDT("SELECT * FROM ArtUnit WHERE [_Tip]='" & Replace(Me.Tip, "'", "''") & "'", DT_Unit, True) Then
+            dgvUnit.DataSource = DT_Unit
+            dgvUnit.Columns(0).Visible = False
+            dgvUnit.Columns(1).Visible = False
+            dgvUnit.Columns(2).HeaderText = "Ед.изм."
+            dgvUnit.Columns(2).Width = My.Settings.SetUnitCol2
+        End If
+    End Sub
+
+    Private Sub dgvUnit_CellEnter(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles dgvUnit.CellEnter
+        ' The new-row flag and the old value are kept here so CellEndEdit can choose between
+        ' INSERT and UPDATE.
+        FlagNewRow = dgvUnit.CurrentRow.IsNewRow
+        If FlagNewRow Then
+            oldVar = ""
+        Else
+            oldVar = CStr(sender.CurrentCell.Value)
+        End If
+
+    End Sub
+
+    Private Sub dgvUnit_CellEndEdit(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles dgvUnit.CellEndEdit
+        If FlagNewRow Then
+            If IsNothing(dgvUnit.CurrentCell.Value) Then Exit Sub
+            ' The new key is the largest ID_Unit in the whole table plus one, not per Tip; a
+            ' maximum of 7 gives 8, and 0 gives 1.
+            Dim ID_Unit As UInt16 = CUShort(QuerySclrVal("SELECT MAX([ID_Unit]) FROM ArtUnit", False))
+            If ID_Unit = 0 Then
+                ID_Unit = 1
+            Else
+                ID_Unit = CUShort(ID_Unit + 1)
+            End If
+            ' Str puts a leading space before a positive number, and Trim removes it.
+            Dim ID_Unit_Str As String = Trim(Str(ID_Unit))
+
+            If QueryEdit("INSERT INTO ArtUnit VALUES (" & ID_Unit_Str & ", '" & Replace(Me.Tip, "'", "''") & "', '" & Replace(Convert.ToString(dgvUnit.CurrentCell.Value), "'", "''") & "')", True) Then
+                FlagNewRow = False
+            Else
+                Exit Sub
+            End If
+        Else
+            ' A cleared cell in an existing row gets its old name back instead of being written.
+            If IsDBNull(dgvUnit.CurrentCell.Value) Then
+                dgvUnit.CurrentCell.Value = oldVar
+                Exit Sub
+            End If
+
+            ' Option Compare Text makes this test ignore case, so changing only letter case is not
+            ' saved.
+            If dgvUnit.CurrentCell.Value = oldVar Then Exit Sub
+            Dim ID_Unit_Str As String = dgvUnit.CurrentRow.Cells("ID_Unit").Value.ToString
+            If Not QueryEdit("UPDATE ArtUnit SET [_Unit]='" & Replace(Convert.ToString(dgvUnit.CurrentCell.Value), "'", "''") & "' WHERE [ID_Unit]=" & ID_Unit_Str, True) Then
+                Exit Sub
+            End If
+        End If
+
+        ' Reloading shows the stored rows, including the key just assigned.
+        FillDGVUnit()
+    End Sub
+
+    Private Sub dgvUnit_KeyUp(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles dgvUnit.KeyUp
+        ' A new row has no record yet, so Delete does nothing there.
+        If FlagNewRow Then Exit Sub
+        Select Case e.KeyCode
+            Case Keys.Delete
+                If MsgBox("Удалить строку '" & dgvUnit.CurrentRow.Cells("_Unit").Value.ToString & "'", MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
+                    Dim Rez As String = CStr(dgvUnit.CurrentRow.Cells("ID_Unit").Value)
+                    If QueryEdit("DELETE FROM ArtUnit WHERE [ID_Unit]=" & Rez, True) Then
+                        FillDGVUnit()
+                    End If
+                End If
+        End Select
+    End Sub
+
+    Private Sub cntmDel_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles cntmDel.Click
+        Dim Rez As String = CStr(dgvUnit.CurrentRow.Cells("ID_Unit").Value)
+        If QueryEdit("DELETE FROM ArtUnit WHERE [ID_Unit]=" & Rez, True) Then
+            FillDGVUnit()
+        End If
+    End Sub
+
+End Class
