@@ -256,8 +256,8 @@ CH:         For I = 0 To DT.Rows.Count - 1
             If Not QueryEdit("INSERT INTO Setting ([_User], [_Name], [_Val]) VALUES ('" & SafeUser & "', '" & Replace(SPV.Name, "'", "''") & "', '" & Replace(CStr(SPV.PropertyValue), "'", "''") & "')", True) Then Exit Sub
         Next
         CN.Close()
-        ' The relative path writes Base.ini to the current directory.
-        Dim imi As New IO.StreamWriter("Base.ini")
+        ' Base.ini is written where frmMain reads it at the start.
+        Dim imi As New IO.StreamWriter(Environment.GetFolderPath(System.Environment.SpecialFolder.CommonApplicationData) & "\SOLVIBEX\AlmeLia\Base.ini")
         imi.WriteLine(BaseName)
         imi.Close()
     End Sub

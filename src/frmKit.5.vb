@@ -21,12 +21,44 @@ Partial Public Class frmKit
     ''' Only backspace, digits 0-9 and code 127 pass unchanged, so typing yields only whole numbers
     ''' for SaveInBaseNumberKitList.
     ''' </summary>
-    Private Sub tbBm_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles tbBm.KeyPress
+    Private Sub tbBm_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles tbBm.KeyPress, tbStep.KeyPress, tbCut.KeyPress
         Select Case Asc(e.KeyChar)
             Case 8, 48 To 57, 127
             Case Else
                 e.KeyChar = ""
         End Select
+    End Sub
+    ''' <summary>
+    ''' Like tbBm, but an emptied box is stored and shown as 0 rather than left out of the SQL.
+    ''' </summary>
+    Private Sub tbStep_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles tbStep.Leave
+        If Flag AndAlso Not IsNothing(dgvKitItem.CurrentRow) Then
+            sender.Text = Val(sender.Text)
+            SaveInBaseNumberKitList("_Step", sender.Text)
+            dgvKitItem.CurrentRow.Cells("_Step").Value = sender.Text
+        End If
+    End Sub
+    Private Sub tbCut_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles tbCut.Leave
+        If Flag AndAlso Not IsNothing(dgvKitItem.CurrentRow) Then
+            sender.Text = Val(sender.Text)
+            SaveInBaseNumberKitList("_Cut", sender.Text)
+            dgvKitItem.CurrentRow.Cells("_Cut").Value = sender.Text
+        End If
+    End Sub
+    ''' <summary>
+    ''' The chosen texts are the ones CalcItem (frmProd.5.vb) tests.
+    ''' </summary>
+    Private Sub cbCalcAs_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles cbCalcAs.SelectedIndexChanged
+        If Flag AndAlso Not IsNothing(dgvKitItem.CurrentRow) Then
+            SaveInBaseStringKitList("_CalcAs", cbCalcAs.Text)
+            dgvKitItem.CurrentRow.Cells("_CalcAs").Value = cbCalcAs.Text
+        End If
+    End Sub
+    Private Sub cbCalcBy_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles cbCalcBy.SelectedIndexChanged
+        If Flag AndAlso Not IsNothing(dgvKitItem.CurrentRow) Then
+            SaveInBaseStringKitList("_CalcBy", cbCalcBy.Text)
+            dgvKitItem.CurrentRow.Cells("_CalcBy").Value = cbCalcBy.Text
+        End If
     End Sub
     Private Sub tbHmin_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles tbHmin.Leave
         If Flag Then

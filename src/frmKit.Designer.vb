@@ -724,6 +724,7 @@ Partial Class frmKit
         '
         Me.cbCalcBy.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
         Me.cbCalcBy.FormattingEnabled = True
+        Me.cbCalcBy.Items.AddRange(New Object() {"", "количеству", "высоте H", "ширине B", "длине L", "L с шагом по B", "L с шагом по H", "периметру 2(B+L)", "площади B*L", "площади H*L", "площади H*B", "всей площади"})
         Me.cbCalcBy.Location = New System.Drawing.Point(89, 38)
         Me.cbCalcBy.Name = "cbCalcBy"
         Me.cbCalcBy.Size = New System.Drawing.Size(130, 21)

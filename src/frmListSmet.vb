@@ -22,9 +22,9 @@ Public Class frmListSmet
 
     'Заполнение датагрида с расчетами
     Private Sub frmListSmet_Activated(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Activated
-        ' Runs on every activation, so changes made in forms opened from here are reloaded when
-        ' the user returns.
-        QueryDT("SELECT * FROM Customer ORDER BY [ID_Year] ASC, [ID_Def] ASC", DT_Cust, True)
+        ' Runs on every activation, so changes made in forms opened from here are reloaded, with
+        ' the filters, when the user returns.
+        FillDGVDef()
     End Sub
 
     Private Sub frmListSmet_Shown(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Shown

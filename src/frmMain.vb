@@ -196,6 +196,9 @@ Public Class frmMain
             StatusLabelBase.Text = BaseName
             sUser = "Admin"
 
+            m2File_ExportArtExcel.Enabled = True
+            m2File_ImportArt.Enabled = True
+
             m2Smeta_List.Enabled = True
 
             m2Catalog_Mat.Enabled = True

@@ -95,7 +95,7 @@ Private Sub GrpFillTree(ByVal Tip As String)
                     " WHERE [_Tip]='" & Tip & "'" & _
                     " ORDER BY [_Grp] ASC", DT_Grp, True) Then Exit Sub
 
-    If DT_Grp.Rows.Count = 0 Then Exit Sub
+    If DT_Grp.Rows.Count = 0 Then tvGrpWM.SelectedNode = tvGrpWM.Nodes("0-0") : Exit Sub
     For i = 0 To DT_Grp.Rows.Count - 1
 
         sGrp = DT_Grp.Rows(i).Item("ID_Grp")

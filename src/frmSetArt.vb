@@ -810,7 +810,6 @@ end1:
 
         newGrp = InputBox("Введите название:", "Группа материалов")
         If Not newGrp = "" Then
-            Flag = False
             If QueryDT("SELECT * FROM Grp", DT_Grp, False) = False Then Exit Sub
 
             ' The new ID is taken over all Grp rows, not only those of this Tip. DT_Grp is
@@ -823,6 +822,7 @@ end1:
                 ' the INNER JOIN in FillDTArt needs a matching UnGrp row or those articles drop
                 ' out of the list.
                 If QueryEdit("INSERT INTO UnGrp VALUES (" & IdNew & ", 0, '-')", True) Then
+                    Flag = False
                     FillGrp()
                     FillGrpFlt()
                     Flag = True
@@ -871,7 +871,6 @@ end1:
     End Sub
 
     Private Sub btnDelGrp_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnDelGrp.Click
-        Flag = False
         Dim GrpId As String
 
         ' Value 0 is the entry shown as "Все" and is never deleted.
@@ -889,6 +888,7 @@ end1:
         If Not QueryEdit("DELETE FROM UnGrp WHERE [ID_Grp]=" & GrpId, False) Then Exit Sub
 
         If QueryEdit("DELETE FROM Grp WHERE [ID_Grp]=" & GrpId, True) Then
+            Flag = False
             FillGrp()
             FillGrpFlt()
             cbGrpFlt.SelectedValue = 0
@@ -905,8 +905,6 @@ end1:
         If Not cbGrpFlt.SelectedValue = 0 Then
             If Not cbUnGrpFlt.SelectedValue = 0 Then
 
-                Flag = False
-
                 Dim GrpId As String = CStr(cbGrpFlt.SelectedValue)
                 Dim UnGrpId As String = CStr(cbUnGrpFlt.SelectedValue)
 
@@ -915,6 +913,7 @@ end1:
                 If Not QueryEdit("UPDATE Art SET [ID_UnGrp]=0 WHERE ([ID_Grp]=" & GrpId & " AND [ID_UnGrp]=" & UnGrpId & ")", False) Then Exit Sub
 
                 If QueryEdit("DELETE FROM UnGrp WHERE ([ID_Grp]=" & GrpId & " AND [ID_UnGrp]=" & UnGrpId & ")", True) Then
+                    Flag = False
                     FillUnGrp()
                     FillUnGrpFlt()
                     cbUnGrpFlt.Text = "Все"
@@ -930,8 +929,6 @@ end1:
 
         If Not cbGrpFlt.SelectedValue = 0 Then
 
-            Flag = False
-
             Dim newName As String
             Dim ID As String
 
@@ -940,6 +937,7 @@ end1:
 
                 ID = CStr(cbGrpFlt.SelectedValue)
                 If QueryEdit("UPDATE Grp SET [_Grp]='" & SqlText(newName) & "' WHERE [ID_Grp]=" & ID, False) Then
+                    Flag = False
                     FillGrp()
                     FillGrpFlt()
                     ' The selection is restored by ID, because rebinding moves it to the first
@@ -957,8 +955,6 @@ end1:
     Private Sub btnRenUnGrpM_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnRenUnGrp.Click
         If Not cbUnGrpFlt.SelectedValue = 0 Then
 
-            Flag = False
-
             Dim newName As String
             Dim ID As String
 
@@ -966,11 +962,12 @@ end1:
             If Not newName = "" Then
                 ID = CStr(cbUnGrpFlt.SelectedValue)
                 If QueryEdit("UPDATE UnGrp SET [_UnGrp]='" & SqlText(newName) & "' WHERE [ID_UnGrp]=" & ID, False) Then
+                    Flag = False
                     FillUnGrp()
                     FillUnGrpFlt()
                     FillDTArt()
                     Flag = True
-                    cbUnGrp.SelectedValue = ID
+                    cbUnGrpFlt.SelectedValue = ID
                 End If
             End If
         End If

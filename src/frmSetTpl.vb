@@ -436,14 +436,14 @@ Public Class frmSetTpl
         Dim NewGrp As String = InputBox("Введите название:", "Группа шаблонов", "")
         If Not NewGrp = "" Then
 
-            Flag = False
             If QueryDT("SELECT * FROM Grp", DT_Grp, False) Then
                 ' The new ID is computed over all Grp rows, not only template groups.
                 Dim ID_Grp As String = NewID(DT_Grp, "ID_Grp")
                 If QueryEdit("INSERT INTO Grp VALUES (" + ID_Grp + ", 't', '" + Replace(NewGrp, "'", "''") + "')", True) Then
                 ' Each new group gets subgroup 0 '-'. Templates moved into the group point at this
-                ' row. If this insert fails, the group stays in the table and Flag stays False.
+                ' row. If this insert fails, the group stays in the table.
                 If QueryEdit("INSERT INTO UnGrp VALUES (" + ID_Grp + ", 0, '-')", True) Then
+                    Flag = False
                     FillGrp() : FillGrpFlt()
                     Flag = True  'перед последним!!!
                     ' Setting "Все" with Flag raised runs the filter handler, which reloads the
@@ -488,8 +488,6 @@ Public Class frmSetTpl
 
     Private Sub btnDelGrp_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnDelGrpT.Click
 
-        Flag = False
-
         If Not cbGrpFlt.SelectedValue = 0 Then
 
             Dim ID_Grp As String = cbGrpFlt.SelectedValue
@@ -502,6 +500,7 @@ Public Class frmSetTpl
 
                     If QueryEdit("DELETE FROM Grp WHERE [ID_Grp]=" + ID_Grp, True) Then
 
+                        Flag = False
                         FillGrp() : FillGrpFlt()
                         cbGrpFlt.SelectedValue = 0
                         FillUnGrpFlt() : cbUnGrpFlt.SelectedValue = 0
@@ -519,7 +518,6 @@ Public Class frmSetTpl
 
         If Not cbGrpFlt.SelectedValue = 0 AndAlso Not cbUnGrpFlt.SelectedValue = 0 Then
 
-            Flag = False
             Dim ID_Grp As String = cbGrpFlt.SelectedValue
             Dim ID_UnGrp As String = cbUnGrpFlt.SelectedValue
 
@@ -529,6 +527,7 @@ Public Class frmSetTpl
 
                 If QueryEdit("DELETE FROM UnGrp WHERE ([ID_Grp]=" + ID_Grp + " AND [ID_UnGrp]=" + ID_UnGrp + ")", True) Then
 
+                    Flag = False
                     FillUnGrp()
                     FillUnGrpFlt()
                     cbUnGrpFlt.Text = "Все"
@@ -547,8 +546,6 @@ Public Class frmSetTpl
         ' Value 0 is "Все" and can't be renamed.
         If Not cbGrpFlt.SelectedValue = 0 Then
 
-            Flag = False
-
             Dim NewNameGrp As String = InputBox("Введите новое название группы:", "Переименование группы")
             If Not NewNameGrp = "" Then
 
@@ -557,6 +554,7 @@ Public Class frmSetTpl
                 If QueryEdit("UPDATE Grp SET [_Grp]='" + Replace(NewNameGrp, "'", "''") + "' WHERE [ID_Grp]=" + ID_Grp, False) Then
 
                     ' The same group is reselected after the filter list is rebound.
+                    Flag = False
                     FillGrp() : FillGrpFlt() : Me.cbGrpFlt.SelectedValue = ID_Grp
                     Flag = True : TplFillDT()
 
@@ -573,8 +571,6 @@ Public Class frmSetTpl
         ' Subgroup 0 is the shared '-' row and can't be renamed.
         If Not cbUnGrpFlt.SelectedValue = 0 Then
 
-            Flag = False
-
             Dim NewNameUnGrp As String = InputBox("Введите новое название подгруппы:", "Переименование подгруппы")
 
             If Not NewNameUnGrp = "" Then
@@ -583,10 +579,11 @@ Public Class frmSetTpl
 
                 If QueryEdit("UPDATE UnGrp SET [_UnGrp]='" + Replace(NewNameUnGrp, "'", "''") + "' WHERE [ID_UnGrp]=" + ID_UnGrp, False) Then
 
+                    Flag = False
                     FillUnGrp() : FillUnGrpFlt()
                     TplFillDT() : Flag = True
 
-                    Me.cbUnGrp.SelectedValue = ID_UnGrp
+                    Me.cbUnGrpFlt.SelectedValue = ID_UnGrp
 
                 Else : Exit Sub : End If
 

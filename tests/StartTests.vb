@@ -1,0 +1,62 @@
+' The start: frmMain reads Base.ini, probes the base, enables the menus and loads the user's
+' settings; Файл → Выход saves them and the base's path.
+<Collection("forms")>
+Public Class StartTests
+
+    Private Shared ReadOnly Ini As String = Environment.GetFolderPath(Environment.SpecialFolder.CommonApplicationData) & "\SOLVIBEX\AlmeLia\Base.ini"
+
+    Private Shared Function Start(base As String, dlg As Dialogs) As frmMain
+        IO.Directory.CreateDirectory(IO.Path.GetDirectoryName(Ini.Replace("\", "/")))
+        IO.File.WriteAllText(Ini, base & vbLf)
+        Dim f As New frmMain
+        f.Show()
+        Application.DoEvents()
+        Return f
+    End Function
+
+    <Fact>
+    Public Sub GoodBaseEnablesMenusAndSettingsComeBack()
+        Dim base = NewBase()
+        Dim keep = If(IO.File.Exists(Ini), IO.File.ReadAllText(Ini), Nothing)
+        Try
+            Using sq As New Diagnostics.Process
+                sq.StartInfo = New Diagnostics.ProcessStartInfo("sqlite3", base & " ""INSERT INTO Setting VALUES ('Admin','SetUnitCol2','123')""") With {.UseShellExecute = False}
+                sq.Start() : sq.WaitForExit()
+            End Using
+            Using dlg As New Dialogs()
+                Dim f = Start(base, dlg)
+                Assert.Empty(dlg.Messages)
+                Assert.True(f.m2Smeta_List.Enabled)
+                Assert.True(f.m2Catalog_Kit.Enabled)
+                Assert.Equal(base, f.StatusLabelBase.Text)
+                Assert.Equal(123, Global.AlmeLia.My.MySettings.Default.SetUnitCol2)
+                IO.File.Delete(Ini)
+                f.m2File_Exit.PerformClick()
+                Application.DoEvents()
+            End Using
+            Assert.Equal("123", CStr(Scalar("SELECT [_Val] FROM Setting WHERE [_User]='Admin' AND [_Name]='SetUnitCol2'")))
+            Assert.Equal(base, IO.File.ReadAllLines(Ini)(0))
+        Finally
+            If keep IsNot Nothing Then IO.File.WriteAllText(Ini, keep)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub FileThatIsNotABaseLeavesMenusOff()
+        Dim bad = IO.Path.GetTempFileName()
+        IO.File.WriteAllText(bad, "not a base")
+        Dim keep = If(IO.File.Exists(Ini), IO.File.ReadAllText(Ini), Nothing)
+        Try
+            Using dlg As New Dialogs()
+                Dim f = Start(bad, dlg)
+                Assert.Single(dlg.Messages)
+                Assert.False(f.m2Smeta_List.Enabled)
+                Assert.False(f.m2Catalog_Mat.Enabled)
+                f.Close()
+            End Using
+        Finally
+            If keep IsNot Nothing Then IO.File.WriteAllText(Ini, keep)
+        End Try
+    End Sub
+
+End Class

@@ -1,0 +1,113 @@
+' What the tests share: a new base made from src/Schema.sql as the README says, the program's
+' connection pointed at it as frmMain does, and the program's modal dialogs answered.
+Public Module TestBase
+
+    Public ReadOnly Root As String = FindRoot()
+
+    Private Function FindRoot() As String
+        Dim d = New IO.DirectoryInfo(AppDomain.CurrentDomain.BaseDirectory)
+        Do Until IO.File.Exists(IO.Path.Combine(d.FullName, "src", "Schema.sql"))
+            d = d.Parent
+        Loop
+        Return d.FullName
+    End Function
+
+    ''' <summary>A new base file: sqlite3 file &lt; src/Schema.sql.</summary>
+    Public Function NewBase() As String
+        Dim file = IO.Path.Combine(IO.Path.GetTempPath(), "almelia-" & Guid.NewGuid().ToString("N") & ".sdf")
+        Dim psi As New Diagnostics.ProcessStartInfo("sqlite3", file) With {.UseShellExecute = False, .RedirectStandardInput = True}
+        Using p = Diagnostics.Process.Start(psi)
+            p.StandardInput.Write(IO.File.ReadAllText(IO.Path.Combine(Root, "src", "Schema.sql")))
+            p.StandardInput.Close()
+            p.WaitForExit()
+        End Using
+        Return file
+    End Function
+
+    ''' <summary>A new base, connected the way frmMain connects after its probe.</summary>
+    Public Function UseNewBase() As String
+        Dim file = NewBase()
+        CN.Close()
+        BaseName = file
+        strConnect = "Data Source=" & file & "; password='<DB_PASSWORD>';Persist Security Info=True"
+        CN.ConnectionString = strConnect
+        sUser = "Admin"
+        Return file
+    End Function
+
+    Public Function Scalar(sql As String) As Object
+        Dim r = QuerySclrStr(sql, True)
+        Return r
+    End Function
+
+    Public Function Rows(sql As String) As DataTable
+        Dim dt As New DataTable
+        QueryDT(sql, dt, True)
+        Return dt
+    End Function
+
+End Module
+
+''' <summary>
+''' Answers the program's MsgBox, InputBox and file dialogs while a test runs: each dialog takes the
+''' next answer (the text for an input box or file dialog, Nothing to cancel it; "Yes", "No", "OK"
+''' for a message box). A message box with no answer left is closed with its first button. The
+''' texts of the message boxes are kept in Messages.
+''' </summary>
+Public Class Dialogs
+    Implements IDisposable
+
+    Public ReadOnly Messages As New List(Of String)
+    Private ReadOnly Answers As New Queue(Of String)
+    Private WithEvents Tick As New Windows.Forms.Timer With {.Interval = 100}
+
+    Public Sub New(ParamArray answers() As String)
+        For Each a In answers : Me.Answers.Enqueue(a) : Next
+        Tick.Start()
+    End Sub
+
+    Private Sub Answer(sender As Object, e As EventArgs) Handles Tick.Tick
+        For Each f As Form In Application.OpenForms.Cast(Of Form).ToList()
+            If Not f.Modal OrElse Not f.Visible Then Continue For
+            Dim all = Flatten(f)
+            Dim boxes = all.OfType(Of TextBox)().ToList()
+            Dim buttons = all.OfType(Of Button)().ToList()
+            If f.GetType().FullName.Contains("MessageBox") Then
+                ' Mono's message box draws its text itself and keeps it in a private field.
+                Messages.Add(CStr(Field(f, "msgbox_text")))
+                buttons = CType(Field(f, "buttons"), Button()).Where(Function(x) x IsNot Nothing).ToList()
+                Dim a = If(Answers.Count > 0, Answers.Dequeue(), Nothing)
+                Dim b = buttons.FirstOrDefault(Function(x) a IsNot Nothing AndAlso x.DialogResult.ToString() = a)
+                If b Is Nothing Then b = buttons.First()
+                b.PerformClick()
+            ElseIf boxes.Count > 0 Then
+                Dim a = If(Answers.Count > 0, Answers.Dequeue(), Nothing)
+                If a Is Nothing Then
+                    f.DialogResult = DialogResult.Cancel
+                Else
+                    boxes.First().Text = a
+                    f.DialogResult = DialogResult.OK
+                    Dim ok = buttons.FirstOrDefault(Function(x) x.Text = "OK" OrElse x.Text = "&Open" OrElse x.Text = "Open")
+                    If ok IsNot Nothing Then ok.PerformClick()
+                End If
+            End If
+        Next
+    End Sub
+
+    Private Shared Function Field(f As Form, name As String) As Object
+        Return f.GetType().GetField(name, Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).GetValue(f)
+    End Function
+
+    Private Shared Function Flatten(c As Control) As List(Of Control)
+        Dim l As New List(Of Control)
+        For Each x As Control In c.Controls
+            l.Add(x) : l.AddRange(Flatten(x))
+        Next
+        Return l
+    End Function
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        Tick.Stop()
+        Tick.Dispose()
+    End Sub
+End Class
