@@ -15,6 +15,9 @@ Partial Public Class frmKit
 
         ' LEFT JOIN keeps parameters whose ID_PrmVal is 0 (no value chosen), with a NULL _Value.
         ' GROUP BY merges duplicate KitParam rows into one grid row.
+        ' Mono's grid drops the first row added while only its new row is shown, so the new row is
+        ' taken away during the reload.
+        dgvPrm.AllowUserToAddRows = False
         If QueryDT("SELECT k.ID_Kit,k.ID_Art,k.ID_Item,k.ID_Param,k.ID_PrmVal,p._Param,v._Value " & _
                    "FROM KitParam AS k INNER JOIN Param AS p ON k.ID_Param=p.ID_Param " & _
                    "LEFT JOIN ParamVal AS v ON k.ID_PrmVal=v.ID_Val " & _
@@ -26,6 +29,7 @@ Partial Public Class frmKit
             cbParam.Visible = False
             cbPrmVal.Visible = False
         End If
+        dgvPrm.AllowUserToAddRows = True
     End Sub
 
     Private Sub SetDGVParam()

@@ -12,13 +12,10 @@ Public Module TestBase
         Return d.FullName
     End Function
 
-    ''' <summary>A new base file: sqlite3 file &lt; src/Schema.sql.</summary>
+    ''' <summary>A new base file, made as the README says: sqlite3 file &lt; src/Schema.sql.</summary>
     Public Function NewBase() As String
         Dim file = IO.Path.Combine(IO.Path.GetTempPath(), "almelia-" & Guid.NewGuid().ToString("N") & ".sdf")
-        Dim psi As New Diagnostics.ProcessStartInfo("sqlite3", file) With {.UseShellExecute = False, .RedirectStandardInput = True}
-        Using p = Diagnostics.Process.Start(psi)
-            p.StandardInput.Write(IO.File.ReadAllText(IO.Path.Combine(Root, "src", "Schema.sql")))
-            p.StandardInput.Close()
+        Using p = Diagnostics.Process.Start(New Diagnostics.ProcessStartInfo("sh", "-c ""sqlite3 '" & file & "' < '" & IO.Path.Combine(Root, "src", "Schema.sql") & "'""") With {.UseShellExecute = False})
             p.WaitForExit()
         End Using
         Return file
