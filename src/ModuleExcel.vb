@@ -727,6 +727,7 @@ Module ModuleExcel
                     sB = LoadSheet.Cells(lnFstRow, 4).Value
                     sL = LoadSheet.Cells(lnFstRow, 5).Value
                     If Not QueryEdit("INSERT INTO Part VALUES (" & sDf & "," & sYr & "," & CStr(sI) & "," & nID & ",'" & Replace(sName, "'", "''") & "',1,1,1," & CStr(sQnt) & "," & Str(sH) & "," & Str(sB) & "," & Str(sL) & ")", True) Then Exit Do
+                    dtTemp.Rows.Add(nID, sName)
                 End If
                 lnFstRow += 1
             Loop Until LoadSheet.Cells(lnFstRow, 1).text = ""
@@ -808,9 +809,9 @@ Module ModuleExcel
                 stCurr = Trim(xlSheet.Cells(i, 6).Value)
                 stPrice = Trim(Str(xlSheet.Cells(i, 7).Value))
                 xlColumnCtrl = xlSheet.Cells(i, 8).Text
-                If xlColumnCtrl = "ИСТИНА" Then xlColumnCtrl = "True" Else xlColumnCtrl = "False"
+                If xlColumnCtrl = "ИСТИНА" Or xlColumnCtrl = "True" Then xlColumnCtrl = "True" Else xlColumnCtrl = "False"
                 xlColumnRd = xlSheet.Cells(i, 9).Text
-                If xlColumnRd = "ИСТИНА" Then xlColumnRd = "True" Else xlColumnRd = "False"
+                If xlColumnRd = "ИСТИНА" Or xlColumnRd = "True" Then xlColumnRd = "True" Else xlColumnRd = "False"
 
                 xlColumnGroup = xlSheet.Cells(i, 10).Text
                 If xlColumnGroup = "" Then xlColumnGroup = "0"
@@ -985,9 +986,9 @@ Module ModuleExcel
                 stCurr = Trim(xlSheet.Cells(i, 6).Value)
                 stPrice = Trim(Str(xlSheet.Cells(i, 7).Value))
                 xlColumnCtrl = xlSheet.Cells(i, 8).Text
-                If xlColumnCtrl = "ИСТИНА" Then xlColumnCtrl = "True" Else xlColumnCtrl = "False"
+                If xlColumnCtrl = "ИСТИНА" Or xlColumnCtrl = "True" Then xlColumnCtrl = "True" Else xlColumnCtrl = "False"
                 xlColumnRd = xlSheet.Cells(i, 9).Text
-                If xlColumnRd = "ИСТИНА" Then xlColumnRd = "True" Else xlColumnRd = "False"
+                If xlColumnRd = "ИСТИНА" Or xlColumnRd = "True" Then xlColumnRd = "True" Else xlColumnRd = "False"
 
                 xlColumnGroup = xlSheet.Cells(i, 10).Text
                 If xlColumnGroup = "" Then xlColumnGroup = "0"

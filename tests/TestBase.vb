@@ -67,14 +67,16 @@ Public Class Dialogs
         For Each f As Form In Application.OpenForms.Cast(Of Form).ToList()
             If Not f.Modal OrElse Not f.Visible Then Continue For
             Dim all = Flatten(f)
-            Dim boxes = all.OfType(Of TextBox)().ToList()
+            ' Mono's file dialogs take the file name in an editable ComboBox.
+            Dim boxes = all.Where(Function(x) TypeOf x Is TextBox OrElse (TypeOf x Is ComboBox AndAlso CType(x, ComboBox).DropDownStyle = ComboBoxStyle.DropDown)).ToList()
             Dim buttons = all.OfType(Of Button)().ToList()
             If f.GetType().FullName.Contains("MessageBox") Then
                 ' Mono's message box draws its text itself and keeps it in a private field.
                 Messages.Add(CStr(Field(f, "msgbox_text")))
                 buttons = CType(Field(f, "buttons"), Button()).Where(Function(x) x IsNot Nothing).ToList()
                 Dim a = If(Answers.Count > 0, Answers.Dequeue(), Nothing)
-                Dim b = buttons.FirstOrDefault(Function(x) a IsNot Nothing AndAlso x.DialogResult.ToString() = a)
+                ' Mono's buttons set the form's DialogResult when clicked; their own is None, their text the name.
+                Dim b = buttons.FirstOrDefault(Function(x) a IsNot Nothing AndAlso (x.DialogResult.ToString() = a OrElse x.Text = a))
                 If b Is Nothing Then b = buttons.First()
                 b.PerformClick()
             ElseIf boxes.Count > 0 Then
