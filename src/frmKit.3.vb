@@ -151,11 +151,10 @@ Partial Public Class frmKit
     Private Sub dgvKit_CellEnter(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles dgvKit.CellEnter
         cbParam.Visible = False
         cbPrmVal.Visible = False
-        dgvKit.AllowUserToAddRows = True
 
         ' On the new row only the article column can be edited, so a kit is always created from
-        ' its article.
-        flgNewRowKit = dgvKit.CurrentRow.IsNewRow
+        ' its article. The new row is the blank row FillDTKit adds, the one without an article.
+        flgNewRowKit = IsDBNull(dgvKit.CurrentRow.Cells("ID_Kit").Value)
         If flgNewRowKit Then
             If dgvKit.CurrentCell.ColumnIndex <> 0 Then
                 dgvKit.ReadOnly = True
@@ -178,7 +177,9 @@ Partial Public Class frmKit
             If ContainsFocus AndAlso Flag Then
 
 
+                Flag = False
                 cbGrpKit.Text = dgvKit.CurrentRow.Cells("_Grp").Value
+                Flag = True
                 If dgvKit.CurrentCell.ColumnIndex = 2 Then
                     cbGrpKit.Width = dgvKit.Columns("_Grp").Width - 1
 
@@ -275,17 +276,14 @@ Partial Public Class frmKit
         If flgNewRowKit Then
             If Not IsNothing(dgvKit.CurrentCell.Value) Then
                 If IsDBNull(dgvKit.CurrentCell.Value) Then
-                    If Not dgvKit.CurrentRow.IsNewRow Then
-                        dgvKit.Rows.RemoveAt(dgvKit.CurrentRow.Index)
-                    End If
+                    ' Nothing typed: the blank row stays for the next kit.
                 Else
                     If ExistArt(dgvKit.CurrentCell.Value) Then
                         MsgBox("Такой артикул уже есть!", vbInformation)
-                        dgvKit.Rows.RemoveAt(dgvKit.CurrentRow.Index)
+                        dgvKit.CurrentCell.Value = DBNull.Value
                         dgvKit.ReadOnly = True
-                        dgvKit.AllowUserToAddRows = False
-                        ' After the duplicate row is removed and adding is switched off, moving up
-                        ' then down re-enters an existing row so CellEnter runs again.
+                        ' After the duplicate article is cleared from the blank row, moving up then
+                        ' down re-enters it so CellEnter runs again.
                         SendKeys.Send("{UP}")
                         SendKeys.Send("{DOWN}")
                     Else
@@ -298,6 +296,8 @@ Partial Public Class frmKit
                             dgvKit.CurrentRow.Cells("_Grp").Value = "-"
                             dgvKit.CurrentRow.Cells("_UnGrp").Value = "-"
                             dgvKit.CurrentRow.Cells("_CalcBy").Value = False
+                            ' A new blank row takes the next kit.
+                            DT_Kit.Rows.Add()
                         End If
                     End If
                 End If
@@ -415,6 +415,9 @@ Partial Public Class frmKit
             End If
         End If
         If QueryDT(strSQL, DT_Kit, True) Then
+            ' Mono's grid loses or doubles the rows it adds to a bound table itself, so the row for
+            ' a new kit is a blank row of the table, as FillcbPrm adds its blank choice.
+            DT_Kit.Rows.Add()
             dgvKit.DataSource = DT_Kit
             cbGrpKit.Visible = False
             cbUnGrpKit.Visible = False

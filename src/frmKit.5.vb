@@ -28,19 +28,14 @@ Partial Public Class frmKit
                 e.KeyChar = ""
         End Select
     End Sub
-    ''' <summary>
-    ''' Like tbBm, but an emptied box is stored and shown as 0 rather than left out of the SQL.
-    ''' </summary>
     Private Sub tbStep_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles tbStep.Leave
-        If Flag AndAlso Not IsNothing(dgvKitItem.CurrentRow) Then
-            sender.Text = Val(sender.Text)
+        If Flag Then
             SaveInBaseNumberKitList("_Step", sender.Text)
             dgvKitItem.CurrentRow.Cells("_Step").Value = sender.Text
         End If
     End Sub
     Private Sub tbCut_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles tbCut.Leave
-        If Flag AndAlso Not IsNothing(dgvKitItem.CurrentRow) Then
-            sender.Text = Val(sender.Text)
+        If Flag Then
             SaveInBaseNumberKitList("_Cut", sender.Text)
             dgvKitItem.CurrentRow.Cells("_Cut").Value = sender.Text
         End If
@@ -49,13 +44,13 @@ Partial Public Class frmKit
     ''' The chosen texts are the ones CalcItem (frmProd.5.vb) tests.
     ''' </summary>
     Private Sub cbCalcAs_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles cbCalcAs.SelectedIndexChanged
-        If Flag AndAlso Not IsNothing(dgvKitItem.CurrentRow) Then
+        If Flag Then
             SaveInBaseStringKitList("_CalcAs", cbCalcAs.Text)
             dgvKitItem.CurrentRow.Cells("_CalcAs").Value = cbCalcAs.Text
         End If
     End Sub
     Private Sub cbCalcBy_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles cbCalcBy.SelectedIndexChanged
-        If Flag AndAlso Not IsNothing(dgvKitItem.CurrentRow) Then
+        If Flag Then
             SaveInBaseStringKitList("_CalcBy", cbCalcBy.Text)
             dgvKitItem.CurrentRow.Cells("_CalcBy").Value = cbCalcBy.Text
         End If
@@ -429,7 +424,8 @@ Partial Public Class frmKit
             Else
                 oldVarPrm = ""
             End If
-            flgNewRowPrm = dgvPrm.CurrentRow.IsNewRow
+            ' The new row is the blank row fillDTPrm adds, the one without a parameter.
+            flgNewRowPrm = IsDBNull(dgvPrm.CurrentRow.Cells("ID_Param").Value)
             ' The grid stays read-only; edits go through cbParam and cbPrmVal laid over the cell.
             dgvPrm.ReadOnly = True
             If Flag Then

@@ -15,9 +15,6 @@ Partial Public Class frmKit
 
         ' LEFT JOIN keeps parameters whose ID_PrmVal is 0 (no value chosen), with a NULL _Value.
         ' GROUP BY merges duplicate KitParam rows into one grid row.
-        ' Mono's grid drops the first row added while only its new row is shown, so the new row is
-        ' taken away during the reload.
-        dgvPrm.AllowUserToAddRows = False
         If QueryDT("SELECT k.ID_Kit,k.ID_Art,k.ID_Item,k.ID_Param,k.ID_PrmVal,p._Param,v._Value " & _
                    "FROM KitParam AS k INNER JOIN Param AS p ON k.ID_Param=p.ID_Param " & _
                    "LEFT JOIN ParamVal AS v ON k.ID_PrmVal=v.ID_Val " & _
@@ -25,11 +22,12 @@ Partial Public Class frmKit
                    "' AND k.ID_Art='" & Replace(ID_Art, "'", "''") & _
                    "' AND k.ID_Item=" & ID_Item & _
                    " GROUP BY k.ID_Kit , k.ID_Art, k.ID_Item, k.ID_Param, k.ID_PrmVal, p._Param, v._Value ", DT_PrmItem, True) Then
+            ' The row for a new condition is a blank row of the table, as for the kits (FillDTKit).
+            DT_PrmItem.Rows.Add()
             dgvPrm.DataSource = DT_PrmItem
             cbParam.Visible = False
             cbPrmVal.Visible = False
         End If
-        dgvPrm.AllowUserToAddRows = True
     End Sub
 
     Private Sub SetDGVParam()

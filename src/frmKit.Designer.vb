@@ -369,6 +369,7 @@ Partial Class frmKit
         '
         'dgvKit
         '
+        Me.dgvKit.AllowUserToAddRows = False
         Me.dgvKit.AllowUserToDeleteRows = False
         Me.dgvKit.BackgroundColor = System.Drawing.SystemColors.Control
         Me.dgvKit.BorderStyle = System.Windows.Forms.BorderStyle.None
@@ -1140,6 +1141,7 @@ Partial Class frmKit
         '
         'dgvPrm
         '
+        Me.dgvPrm.AllowUserToAddRows = False
         Me.dgvPrm.BackgroundColor = System.Drawing.SystemColors.Control
         DataGridViewCellStyle7.Alignment = System.Windows.Forms.DataGridViewContentAlignment.MiddleLeft
         DataGridViewCellStyle7.BackColor = System.Drawing.Color.DarkSeaGreen

@@ -268,14 +268,15 @@ Public Class frmSetSmeta
         End If
     End Sub
     Private Sub dgvLimit_CellEnter(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles dgvLim.CellEnter
-        If Not sender.CurrentRow.IsNewRow Then
+        If Not sender.CurrentRow.IsNewRow AndAlso Not IsDBNull(sender.CurrentCell.Value) Then
             oldVar = sender.CurrentCell.Value
         Else : oldVar = ""
         End If
 
         If Flag Then
             If Me.ContainsFocus AndAlso dgvLim.ContainsFocus Then
-                flgNewRow = dgvLim.CurrentRow.IsNewRow
+                ' Mono commits the row for new records as soon as it is entered: a row without a limit is the new one.
+                flgNewRow = dgvLim.CurrentRow.IsNewRow Or IsDBNull(dgvLim.CurrentRow.Cells("ID_Lim").Value)
                 dgvLim.ReadOnly = True
                 Flag = False
                 If flgNewRow Then

@@ -34,20 +34,17 @@ Public Class ExcelTests
     Private Const Arts As String =
         "INSERT INTO Art VALUES ('W1','w','Сборка','шт',300,'р',300,0,1,0,0); INSERT INTO Art VALUES ('M1','m','ЛДСП','м2',5,'$',500,1,0,0,0);"
 
-    ''' <summary>A new base holding the given rows, opened by frmMain from Base.ini as at the start.</summary>
+    ''' <summary>The main window on a new base holding the given rows.</summary>
     Private Sub Start(sql As String)
         Environment.CurrentDirectory = Dir
         Dim logo = IO.Path.Combine(Dir, "logo.png")
         Using b As New Drawing.Bitmap(40, 20) : b.Save(logo, Drawing.Imaging.ImageFormat.Png) : End Using
-        Dim base = NewBase()
+        Main = MainOn()
+        Dim base = BaseName
         IO.File.WriteAllText(base & ".sql", sql.Replace("{logo}", logo))
         Using p = Diagnostics.Process.Start(New Diagnostics.ProcessStartInfo("sqlite3", base & " "".read " & base & ".sql""") With {.UseShellExecute = False})
             p.WaitForExit()
         End Using
-        IO.File.WriteAllText(Ini, base & vbLf)
-        Main = Global.AlmeLia.My.MyProject.Forms.frmMain
-        Main.Show()
-        Application.DoEvents()
     End Sub
 
     Private Function OpenList() As frmListSmet

@@ -32,6 +32,27 @@ Public Module TestBase
         Return file
     End Function
 
+    ''' <summary>
+    ''' The program's main window (the default instance its forms take as parent) without children,
+    ''' on a new base holding the given rows. The first call starts it as the program starts, from
+    ''' Base.ini; later calls find it open and connected to the new base.
+    ''' </summary>
+    Public Function MainOn(ParamArray rows() As String) As frmMain
+        Dim m = Global.AlmeLia.My.MyProject.Forms.frmMain
+        For Each c In m.MdiChildren : c.Close() : Next
+        Dim base = UseNewBase()
+        For Each r In rows : QueryEdit(r, True) : Next
+        If Not m.Visible Then
+            Dim ini = Environment.GetFolderPath(Environment.SpecialFolder.CommonApplicationData) & "\SOLVIBEX\AlmeLia\Base.ini"
+            Dim keep = If(IO.File.Exists(ini), IO.File.ReadAllText(ini), Nothing)
+            IO.File.WriteAllText(ini, base & vbLf)
+            m.Show()
+            Application.DoEvents()
+            If keep IsNot Nothing Then IO.File.WriteAllText(ini, keep)
+        End If
+        Return m
+    End Function
+
     Public Function Scalar(sql As String) As Object
         Dim r = QuerySclrStr(sql, True)
         Return r
@@ -60,6 +81,8 @@ Public Class Dialogs
 
     Public Sub New(ParamArray answers() As String)
         For Each a In answers : Me.Answers.Enqueue(a) : Next
+        ' Mono's file dialog starts on the desktop folder and refuses to open a file without it.
+        IO.Directory.CreateDirectory(Environment.GetFolderPath(Environment.SpecialFolder.DesktopDirectory))
         Tick.Start()
     End Sub
 
