@@ -234,8 +234,9 @@ A:
 
     Private Sub tbKMat_Leave(sender As Object, e As EventArgs) Handles tbKMat.Leave
         ' Empty or zero input is refused: the value saved on Enter is put back and nothing is
-        ' written. Only a changed value reaches tbKMat_Edit.
-        If tbKMat.Text = "" Or Val(tbKMat.Text) = 0 Then
+        ' written. Only a changed value reaches tbKMat_Edit. Val reads only "." as the decimal
+        ' point, so the comma the box types is turned into one first.
+        If tbKMat.Text = "" Or Val(Replace(tbKMat.Text, ",", ".")) = 0 Then
             tbKMat.Text = oldVar
         ElseIf oldVar <> tbKMat.Text Then
             tbKMat_Edit()
@@ -291,7 +292,7 @@ A:
     End Sub
 
     Private Sub tbKWork_Leave(sender As Object, e As EventArgs) Handles tbKWork.Leave
-        If tbKWork.Text = "" Or Val(tbKWork.Text) = 0 Then
+        If tbKWork.Text = "" Or Val(Replace(tbKWork.Text, ",", ".")) = 0 Then
             tbKWork.Text = oldVar
         ElseIf oldVar <> tbKWork.Text Then
             tbKWork_Edit()
@@ -344,7 +345,7 @@ A:
     End Sub
 
     Private Sub tbKExp_Leave(sender As Object, e As EventArgs) Handles tbKExp.Leave
-        If tbKExp.Text = "" Or Val(tbKExp.Text) = 0 Then
+        If tbKExp.Text = "" Or Val(Replace(tbKExp.Text, ",", ".")) = 0 Then
             tbKExp.Text = oldVar
         ElseIf oldVar <> tbKExp.Text Then
             tbKExp_Edit()

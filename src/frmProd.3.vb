@@ -329,13 +329,13 @@ Public Sub LoadKit()
                             " ORDER BY [_Name]"
                 Else
                     sSQL = "SELECT [ID_Kit],[_Name],'' FROM Kit WHERE [ID_Grp]=" & sGrp & _
-                            "AND [_CalcBy]='False'" & _
+                            " AND [ID_UnGrp]=" & sUnGrp & _
                             " ORDER BY [_Name]"
                 End If
             Else
                 If sUnGrp = "0" Then
                     sSQL = "SELECT [ID_Kit],[_Name],'' FROM Kit WHERE [ID_Grp]=" & sGrp & _
-                            " AND [ID_UnGrp]=" & sUnGrp & _
+                            "AND [_CalcBy]='False'" & _
                             " ORDER BY [_Name]"
                 Else
                     sSQL = "SELECT [ID_Kit],[_Name],'' FROM Kit WHERE [ID_Grp]=" & sGrp & _
@@ -491,9 +491,11 @@ Private Sub AddArt(ByVal Tip As String)
     npQ = QuerySclrVal("SELECT [_Qnt] FROM Prod WHERE [ID_Def]=" & sDf & " AND [ID_Year]=" & sYr & " AND [ID_Prod]=" & sI, False)
     ndQ = QuerySclrVal("SELECT [_Qnt] FROM Part WHERE [ID_Def]=" & sDf & " AND [ID_Year]=" & sYr & " AND [ID_Prod]=" & sI & " AND [ID_Part]=" & sD, False)
 
-    ' A zero quantity is written as 1.
+    ' A zero quantity, and the coefficient of a product or part that is not there, is written as 1.
     If npQ = 0 Then npQ = 1
     If ndQ = 0 Then ndQ = 1
+    If nPP = 0 Then nPP = 1
+    If nPD = 0 Then nPD = 1
 
     ' The catalog row must exist, because Rows(0) is read without a count check.
     If Not QueryDT("SELECT * FROM Art WHERE [ID_Art]='" & sArt & "'", dt, False) Then Exit Sub
@@ -515,7 +517,7 @@ Private Sub AddArt(ByVal Tip As String)
                      "''" & ", " & _
                      "'" & sArt & "', " & _
                      CStr(newItemID) & ", " & _
-                     "'m', " & _
+                     "'" & Tip & "', " & _
                      "'" & Replace(sName, "'", "''") & "', " & _
                      "'" & Replace(sUnit, "'", "''") & "', " & _
                      "0, " & _
@@ -601,13 +603,14 @@ Private Sub dgvPrm_CellEnter(ByVal sender As Object, ByVal e As System.Windows.F
     ' do nothing here.
     If Not (Me.ContainsFocus AndAlso dgvPrm.ContainsFocus = True) Then Exit Sub
 
-    If Not sender.CurrentRow.IsNewRow Then
+    If Not sender.CurrentRow.IsNewRow AndAlso Not IsDBNull(sender.CurrentCell.Value) Then
         oldVarPrm = sender.CurrentCell.Value
     Else
         oldVarPrm = ""
     End If
 
-    flgNewRowPrm = dgvPrm.CurrentRow.IsNewRow
+    ' The new row is the blank row fillDTPrm adds, the one without a parameter.
+    flgNewRowPrm = IsDBNull(dgvPrm.CurrentRow.Cells("ID_Param").Value)
     ' The grid stays read-only. Values are changed only through the combos laid over its cells.
     dgvPrm.ReadOnly = True
     ' Flag is cleared while cbParam.Text is set and restored afterwards. While it is False, this
@@ -646,7 +649,7 @@ Private Sub dgvPrm_CellEnter(ByVal sender As Object, ByVal e As System.Windows.F
             cbParam.Visible = False
             cbPrmVal.Visible = True
             FillcbPrmVal()
-            cbPrmVal.Text = dgvPrm.CurrentRow.Cells("_Value").Value
+            cbPrmVal.Text = dgvPrm.CurrentRow.Cells("_Value").Value.ToString
         Else
             dgvPrm.ReadOnly = True
             cbParam.Visible = False
@@ -697,6 +700,8 @@ Private Sub fillDTPrm()
                " AND [ID_Year]=" & sYr & _
                " AND [ID_Prod]=" & sI & _
                " ORDER BY [_Param] ASC", DT_PrmProd, True) Then Exit Sub
+    ' The row for a new parameter is a blank row of the table: Mono's grid loses rows around its own new row.
+    DT_PrmProd.Rows.Add()
 
     dgvPrm.DataSource = DT_PrmProd
     ' The row positions may have shifted, so the combos are hidden.

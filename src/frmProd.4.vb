@@ -58,7 +58,7 @@ Partial Public Class frmProd
 
     Private Sub cbPrmVal_SelectedValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cbPrmVal.SelectedValueChanged
         ' Skips the write when the text is unchanged, for example when the combo only repositions.
-        If Flag AndAlso Not dgvPrm.CurrentRow.Cells("_Param").Value = "" AndAlso Not cbPrmVal.Text = dgvPrm.CurrentRow.Cells("_Value").Value Then
+        If Flag AndAlso Not dgvPrm.CurrentRow.Cells("_Param").Value = "" AndAlso Not cbPrmVal.Text = dgvPrm.CurrentRow.Cells("_Value").Value.ToString Then
             Dim ID_Param As String = dgvPrm.CurrentRow.Cells("ID_Param").Value.ToString
             Dim ID_Val As String = cbPrmVal.SelectedValue
             Dim NewVal As String = cbPrmVal.Text
@@ -202,8 +202,9 @@ Partial Public Class frmProd
             If flgNofind Then
                 If DT_KitList.Rows(i).Item("_Tip") = "k" Then
                     ' A Nothing result from the sub-kit, including a missing product parameter
-                    ' inside it, only drops that sub-kit. The parent calculation continues.
-                    DT_SubKit = CalcKit(ID_Prod, ID_Part, ID_Art, DT_KitList.Rows(i).Item("_Qnt"))
+                    ' inside it, only drops that sub-kit. The parent calculation continues. The
+                    ' sub-kit is expanded for one piece: its count (Qnt) multiplies below.
+                    DT_SubKit = CalcKit(ID_Prod, ID_Part, ID_Art, 1)
                     Qnt = DT_KitList.Rows(i).Item("_Qnt") : KF = DT_KitList.Rows(i).Item("_Kf")
                     If Not IsNothing(DT_SubKit) AndAlso DT_SubKit.Rows.Count <> 0 Then
                         If flgCalcBy Then

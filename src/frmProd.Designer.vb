@@ -569,7 +569,6 @@ Partial Class frmProd
         Me.SplitContainer5.Panel1.Controls.Add(Me.tbQntProd)
         Me.SplitContainer5.Panel1.Controls.Add(Me.Label9)
         Me.SplitContainer5.Panel1.Controls.Add(Me.gbSize)
-        Me.SplitContainer5.Panel1.Controls.Add(Me.mainMenuProd)
         '
         'SplitContainer5.Panel2
         '
@@ -892,6 +891,7 @@ Partial Class frmProd
         '
         'dgvPrm
         '
+        Me.dgvPrm.AllowUserToAddRows = False
         Me.dgvPrm.BackgroundColor = System.Drawing.SystemColors.Control
         DataGridViewCellStyle5.Alignment = System.Windows.Forms.DataGridViewContentAlignment.MiddleLeft
         DataGridViewCellStyle5.BackColor = System.Drawing.Color.DarkSeaGreen
@@ -1139,6 +1139,7 @@ Partial Class frmProd
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
         Me.ClientSize = New System.Drawing.Size(947, 506)
         Me.Controls.Add(Me.SplitContainer1)
+        Me.Controls.Add(Me.mainMenuProd)
         Me.Name = "frmProd"
         Me.Text = "Работа со сметой"
         Me.gbSize.ResumeLayout(False)

@@ -66,6 +66,8 @@ Partial Public Class frmProd
                 dgvDefKit.Enabled = False
 
             End If
+            ' Windows' tree selects its first node when it takes the focus, before Shown; Mono's does not.
+            tvProduct.SelectedNode = tvProduct.Nodes("Main")
 
         End If
 

@@ -172,7 +172,9 @@ end1:
 
         dgvArt.AllowUserToAddRows = True
 
-        FlagNewRow = dgvArt.CurrentRow.IsNewRow
+        ' The new row is the row without a code: Mono's grid adds the bound row as soon as its new
+        ' row is entered, and may leave a saved row last, where IsNewRow holds.
+        FlagNewRow = Convert.ToString(dgvArt.CurrentRow.Cells("ID_Art").Value) = ""
 
         ' On the new row only column 0 is editable.
         If FlagNewRow Then
@@ -563,7 +565,11 @@ end1:
 
         ' The grid columns are generated from this SELECT. SetdgvArt, the overlay positions and
         ' the width settings all rely on its column order 0 to 9.
+        ' Mono's grid begins rows of its own when the table under its new row is emptied and
+        ' refilled, and then shows rows that are not in it; the new row is offered again after.
+        dgvArt.AllowUserToAddRows = False
         If QueryDT(SQL_str, DT_Art, True) Then dgvArt.DataSource = DT_Art
+        dgvArt.AllowUserToAddRows = True
 
     End Sub
 
@@ -941,8 +947,8 @@ end1:
                     FillGrp()
                     FillGrpFlt()
                     ' The selection is restored by ID, because rebinding moves it to the first
-                    ' row.
-                    cbGrpFlt.SelectedValue = ID
+                    ' row. The ID is given as the number the list holds (Mono compares it as is).
+                    cbGrpFlt.SelectedValue = CInt(ID)
                     Flag = True
                     FillDTArt()
 
@@ -965,9 +971,11 @@ end1:
                     Flag = False
                     FillUnGrp()
                     FillUnGrpFlt()
+                    ' The renamed subgroup is selected before the list is reloaded: Mono leaves a
+                    ' refilled combo with no selection, and the ID is given as the number it holds.
+                    cbUnGrpFlt.SelectedValue = CInt(ID)
                     FillDTArt()
                     Flag = True
-                    cbUnGrpFlt.SelectedValue = ID
                 End If
             End If
         End If

@@ -11,9 +11,13 @@ Public Class frmSetLim
     End Sub
 
     Private Sub FillDGVLim()
+        ' Mono's grid begins rows of its own when the table under its new row is emptied and
+        ' refilled, and then shows rows that are not in it; the new row is offered again after.
+        dgvLim.AllowUserToAddRows = False
         If QueryDT("SELECT * FROM Lim", DT_Lim, True) Then
             dgvLim.DataSource = DT_Lim
         End If
+        dgvLim.AllowUserToAddRows = True
     End Sub
 
     Private Sub SetDGVLim()
@@ -58,12 +62,16 @@ Public Class frmSetLim
                 Exit Sub
             End If
         End If
-        FillDGVLim()
+        ' The list is reloaded once the grid has left the cell (Mono's grid fails when its rows are
+        ' rebuilt in the middle of a move).
+        BeginInvoke(New MethodInvoker(AddressOf FillDGVLim))
     End Sub
 
     Private Sub dgvLimitExp_CellEnter(sender As Object, e As DataGridViewCellEventArgs) Handles dgvLim.CellEnter
         ' CellEndEdit relies on this flag and on oldVar to choose between INSERT and UPDATE.
-        FlagNewRow = dgvLim.CurrentRow.IsNewRow
+        ' The new row is the row without a key: Mono's grid adds the bound row as soon as its new
+        ' row is entered, and may leave a saved row last, where IsNewRow holds.
+        FlagNewRow = Convert.ToString(dgvLim.CurrentRow.Cells("ID_Lim").Value) = ""
         If FlagNewRow Then
             oldVar = ""
             Exit Sub

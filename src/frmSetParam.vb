@@ -28,6 +28,9 @@ Public Class frmSetParam
         If dgvParam.RowCount > 1 Then dgvParam.Focus()
     End Sub
     Private Sub frmSetParam_Shown(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Shown
+        ' Under Mono the grid enters its first cell while Flag is still off, so the values of the
+        ' current parameter are loaded here.
+        ValParamFillDT()
         ' Runs after Load has bound the grids, so the columns indexed here already exist.
         dgvParam.Columns(1).Width = My.Settings.ParamCol1
         dgvParam.Columns(2).Width = My.Settings.ParamCol2
@@ -54,7 +57,9 @@ Public Class frmSetParam
     End Sub
     Private Sub dgvParam_CellEnter(ByVal sender As Object, ByVal e As DataGridViewCellEventArgs) Handles dgvParam.CellEnter
         If Flag Then
-            flNewRowParam = dgvParam.CurrentRow.IsNewRow
+            ' The new row is the row without a key: Mono's grid adds the bound row as soon as its
+            ' new row is entered, and may leave a saved row last, where IsNewRow holds.
+            flNewRowParam = Convert.ToString(dgvParam.CurrentRow.Cells("ID_Param").Value) = ""
             ' On the new row, the visibility column stays read-only until a name is saved. A
             ' record with an ID must exist before _Visible can be updated.
             If flNewRowParam And dgvParam.CurrentCell.ColumnIndex = 2 Then dgvParam.ReadOnly = True Else dgvParam.ReadOnly = False
@@ -143,8 +148,12 @@ Public Class frmSetParam
         SetDGVParam()
     End Sub
     Public Sub ParamFillDT()
+        ' Mono's grid begins rows of its own when the table under its new row is emptied and
+        ' refilled, and then shows rows that are not in it; the new row is offered again after.
+        dgvParam.AllowUserToAddRows = False
         ' The grid is rebound only when the query succeeds. Otherwise it keeps the previous data.
         If QueryDT("SELECT * FROM Param ORDER BY [_Param] ASC", DT_Param, True) Then dgvParam.DataSource = DT_Param
+        dgvParam.AllowUserToAddRows = True
     End Sub
     Public Sub SetDGVParam()
         ' Indexes follow the table order ID_Param, _Param, _Visible. The width settings rely on
@@ -168,7 +177,7 @@ Public Class frmSetParam
     End Sub
     Private Sub dgvParamVal_CellEnter(ByVal sender As Object, ByVal e As DataGridViewCellEventArgs) Handles dgvValParam.CellEnter
         If Flag Then
-            flNewRowVal = dgvValParam.CurrentRow.IsNewRow
+            flNewRowVal = Convert.ToString(dgvValParam.CurrentRow.Cells("ID_Val").Value) = ""
             ' A new row has no stored value to restore.
             If flNewRowVal Then oldVarVal = "" : Exit Sub
             oldVarVal = sender.CurrentCell.Value        'Запоминаем начальное значение
@@ -233,8 +242,10 @@ Public Class frmSetParam
     End Sub
     Public Sub ValParamFillDT()
         Dim sIdParam As String
-        ' A parameter row not yet saved has no ID, so "0" is used.
-        If Not IsDBNull(dgvParam.CurrentRow.Cells("ID_Param").Value) Then sIdParam = dgvParam.CurrentRow.Cells("ID_Param").Value.ToString Else sIdParam = "0"
+        ' A parameter row not yet saved has no ID, so "0" is used (Mono's new row holds Nothing).
+        sIdParam = Convert.ToString(dgvParam.CurrentRow.Cells("ID_Param").Value)
+        If sIdParam = "" Then sIdParam = "0"
+        dgvValParam.AllowUserToAddRows = False  ' as in ParamFillDT
         If QueryDT("SELECT * FROM ParamVal WHERE [ID_Param]=" & sIdParam & " ORDER BY [_Value] ASC", DT_ValParam, True) Then
             dgvValParam.DataSource = DT_ValParam
             ' Hides ID_Param and ID_Val. The INSERT order shows these are columns 0 and 1.
@@ -242,6 +253,7 @@ Public Class frmSetParam
             dgvValParam.Columns(1).Visible = False
             dgvValParam.Columns(2).HeaderText = "Значения параметра"
         End If
+        dgvValParam.AllowUserToAddRows = True
     End Sub
 #End Region
 End Class

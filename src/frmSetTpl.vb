@@ -103,8 +103,10 @@ Public Class frmSetTpl
 
                 ' Flag is lowered so that setting the text does not trigger
                 ' cbGrp_SelectedIndexChanged, which would write to Tpl.
+                ' A group that is not in the list ("-") leaves none selected (Mono's Text keeps the
+                ' selection), so any group can then be chosen.
                 Flag = False
-                Me.cbGrp.Text = Me.dgvTpl.CurrentRow.Cells("_Grp").Value.ToString
+                Me.cbGrp.SelectedIndex = Me.cbGrp.FindStringExact(Me.dgvTpl.CurrentRow.Cells("_Grp").Value.ToString)
                 Flag = True
                 Me.cbGrp.Visible = True
 
@@ -555,7 +557,7 @@ Public Class frmSetTpl
 
                     ' The same group is reselected after the filter list is rebound.
                     Flag = False
-                    FillGrp() : FillGrpFlt() : Me.cbGrpFlt.SelectedValue = ID_Grp
+                    FillGrp() : FillGrpFlt() : Me.cbGrpFlt.SelectedValue = CInt(ID_Grp)
                     Flag = True : TplFillDT()
 
                 Else : Exit Sub : End If
@@ -579,11 +581,12 @@ Public Class frmSetTpl
 
                 If QueryEdit("UPDATE UnGrp SET [_UnGrp]='" + Replace(NewNameUnGrp, "'", "''") + "' WHERE [ID_UnGrp]=" + ID_UnGrp, False) Then
 
+                    ' The renamed subgroup is selected before the list is reloaded: Mono leaves a
+                    ' refilled combo with no selection, and the ID is given as the number it holds.
                     Flag = False
                     FillUnGrp() : FillUnGrpFlt()
+                    Me.cbUnGrpFlt.SelectedValue = CInt(ID_UnGrp)
                     TplFillDT() : Flag = True
-
-                    Me.cbUnGrpFlt.SelectedValue = ID_UnGrp
 
                 Else : Exit Sub : End If
 

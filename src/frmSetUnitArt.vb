@@ -31,6 +31,9 @@ Public Class frmSetUnitArt
     End Sub
 
     Private Sub FillDGVUnit()
+        ' Mono's grid begins rows of its own when the table under its new row is emptied and
+        ' refilled, and then shows rows that are not in it; the new row is offered again after.
+        dgvUnit.AllowUserToAddRows = False
         ' Quotes are doubled so Tip stays inside the SQL literal.
         If QueryDT("SELECT * FROM ArtUnit WHERE [_Tip]='" & Replace(Me.Tip, "'", "''") & "'", DT_Unit, True) Then
             dgvUnit.DataSource = DT_Unit
@@ -39,12 +42,15 @@ Public Class frmSetUnitArt
             dgvUnit.Columns(2).HeaderText = "Ед.изм."
             dgvUnit.Columns(2).Width = My.Settings.SetUnitCol2
         End If
+        dgvUnit.AllowUserToAddRows = True
     End Sub
 
     Private Sub dgvUnit_CellEnter(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles dgvUnit.CellEnter
         ' The new-row flag and the old value are kept here so CellEndEdit can choose between
         ' INSERT and UPDATE.
-        FlagNewRow = dgvUnit.CurrentRow.IsNewRow
+        ' The new row is the row without a key: Mono's grid adds the bound row as soon as its new
+        ' row is entered, and may leave a saved row last, where IsNewRow holds.
+        FlagNewRow = Convert.ToString(dgvUnit.CurrentRow.Cells("ID_Unit").Value) = ""
         If FlagNewRow Then
             oldVar = ""
         Else
@@ -88,8 +94,9 @@ Public Class frmSetUnitArt
             End If
         End If
 
-        ' Reloading shows the stored rows, including the key just assigned.
-        FillDGVUnit()
+        ' Reloading shows the stored rows, including the key just assigned. It waits until the
+        ' grid has left the cell: Mono's grid fails when its rows are rebuilt in the middle of a move.
+        BeginInvoke(New MethodInvoker(AddressOf FillDGVUnit))
     End Sub
 
     Private Sub dgvUnit_KeyUp(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles dgvUnit.KeyUp

@@ -5,7 +5,7 @@ Public Class StartTests
 
     Private Shared ReadOnly Ini As String = Environment.GetFolderPath(Environment.SpecialFolder.CommonApplicationData) & "\SOLVIBEX\AlmeLia\Base.ini"
 
-    Private Shared Function Start(base As String, dlg As Dialogs) As frmMain
+    Friend Shared Function Start(base As String, dlg As Dialogs) As frmMain
         IO.Directory.CreateDirectory(IO.Path.GetDirectoryName(Ini.Replace("\", "/")))
         IO.File.WriteAllText(Ini, base & vbLf)
         Dim f As New frmMain
