@@ -135,6 +135,7 @@ Partial Class frmSetArt
         Me.dgvArt.EnableHeadersVisualStyles = False
         Me.dgvArt.Location = New System.Drawing.Point(0, 186)
         Me.dgvArt.MultiSelect = False
+        Me.dgvArt.AllowUserToAddRows = False
         Me.dgvArt.Name = "dgvArt"
         DataGridViewCellStyle3.Alignment = System.Windows.Forms.DataGridViewContentAlignment.MiddleLeft
         DataGridViewCellStyle3.BackColor = System.Drawing.SystemColors.Control

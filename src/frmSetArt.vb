@@ -170,10 +170,7 @@ end1:
             Exit Sub
         End If
 
-        dgvArt.AllowUserToAddRows = True
-
-        ' The new row is the row without a code: Mono's grid adds the bound row as soon as its new
-        ' row is entered, and may leave a saved row last, where IsNewRow holds.
+        ' The new row is the row without a code, the blank row FillDTArt adds.
         FlagNewRow = Convert.ToString(dgvArt.CurrentRow.Cells("ID_Art").Value) = ""
 
         ' On the new row only column 0 is editable.
@@ -310,16 +307,13 @@ end1:
             If FlagNewRow Then
                 If Not IsNothing(dgvArt.CurrentCell.Value) Then
                     If IsDBNull(dgvArt.CurrentCell.Value) Then
-                        ' A new row whose key was cleared is dropped without any INSERT.
-                        dgvArt.Rows.RemoveAt(dgvArt.CurrentRow.Index)
+                        ' Nothing typed: the blank row stays for the next article, without any INSERT.
 
                     ElseIf ExistArt(dgvArt.CurrentCell.Value) Then
                         MsgBox("Такой артикул уже есть!", MsgBoxStyle.Information)
-                        dgvArt.Rows.RemoveAt(dgvArt.CurrentRow.Index)
+                        dgvArt.CurrentCell.Value = DBNull.Value
                         dgvArt.ReadOnly = True
-                        dgvArt.AllowUserToAddRows = False
-                        ' Moving the current cell away and back makes CellEnter run again on a
-                        ' data row, which turns adding rows back on.
+                        ' Moving the current cell away and back makes CellEnter run again.
                         SendKeys.Send("{UP}")
                         SendKeys.Send("{DOWN}")
                     Else
@@ -338,6 +332,8 @@ end1:
                             dgvArt.CurrentRow.Cells("_UnGrp").Value = "-"
                             dgvArt.CurrentRow.Cells("_Ctrl").Value = False
                             dgvArt.CurrentRow.Cells("_Round").Value = False
+                            ' A new blank row takes the next article.
+                            DT_Art.Rows.Add()
 
                         End If
                     End If
@@ -565,11 +561,9 @@ end1:
 
         ' The grid columns are generated from this SELECT. SetdgvArt, the overlay positions and
         ' the width settings all rely on its column order 0 to 9.
-        ' Mono's grid begins rows of its own when the table under its new row is emptied and
-        ' refilled, and then shows rows that are not in it; the new row is offered again after.
-        dgvArt.AllowUserToAddRows = False
-        If QueryDT(SQL_str, DT_Art, True) Then dgvArt.DataSource = DT_Art
-        dgvArt.AllowUserToAddRows = True
+        ' Mono's grid loses or doubles the rows it adds to a bound table itself, so the row for a
+        ' new article is a blank row of the table, as in frmKit.
+        If QueryDT(SQL_str, DT_Art, True) Then DT_Art.Rows.Add() : dgvArt.DataSource = DT_Art
 
     End Sub
 

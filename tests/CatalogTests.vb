@@ -35,6 +35,8 @@ Public Class CatalogTests
     ''' <summary>Types a text into a cell as a user does: enters the cell, edits it, leaves it.</summary>
     Private Shared Sub Type(g As DataGridView, row As Integer, column As String, text As String)
         g.Focus()
+        ' A user who is already in the cell leaves it and comes back, as the form's own SendKeys do.
+        If g.CurrentCellAddress = New Drawing.Point(g.Columns(column).Index, row) Then g.CurrentCell = g.Rows(If(row = 0, 1, row - 1)).Cells(column)
         g.CurrentCell = g.Rows(row).Cells(column)
         Application.DoEvents()
         g.BeginEdit(True)
@@ -48,7 +50,7 @@ Public Class CatalogTests
     End Function
 
     Private Shared Function Shown(g As DataGridView, column As String) As String
-        Return String.Join(";", g.Rows.Cast(Of DataGridViewRow).Where(Function(r) Not r.IsNewRow).Select(Function(r) Convert.ToString(r.Cells(column).Value)))
+        Return String.Join(";", g.Rows.Cast(Of DataGridViewRow).Where(Function(r) Not r.IsNewRow AndAlso Not IsDBNull(r.Cells(0).Value)).Select(Function(r) Convert.ToString(r.Cells(column).Value)))
     End Function
 
     Private Shared Function Stored(sql As String) As String
@@ -126,17 +128,19 @@ Public Class CatalogTests
     End Sub
 
     <Fact>
-    Public Sub ACodeUsedByAnArticleOrAKitIsRefused()
+    Public Sub ArticleIsAddedInTheNewRowAndACodeUsedByAnArticleOrAKitIsRefused()
         Using p As New Program(), dlg As New Dialogs()
             Materials()
             Dim f = p.Open(Of frmSetArt)(p.Main.m2Catalog_Mat)
             f.dgvArt.Focus()
             f.dgvArt.CurrentCell = f.dgvArt.Rows(1).Cells(0)
-            Type(f.dgvArt, Row(f.dgvArt, "ID_Art", "A-100"), "ID_Art", "b-200")
-            Type(f.dgvArt, Row(f.dgvArt, "ID_Art", "A-100"), "ID_Art", "kit-1")
-            Assert.Equal({"Такой артикул уже есть!", "Такой артикул уже есть!"}, dlg.Messages)
+            Type(f.dgvArt, f.dgvArt.Rows.Count - 1, "ID_Art", "b-200")
+            Type(f.dgvArt, f.dgvArt.Rows.Count - 1, "ID_Art", "kit-1")
+            Type(f.dgvArt, Row(f.dgvArt, "ID_Art", "A-100"), "ID_Art", "c-300")
+            Assert.Equal({"Такой артикул уже есть!", "Такой артикул уже есть!", "Такой артикул уже есть!"}, dlg.Messages)
+            Type(f.dgvArt, f.dgvArt.Rows.Count - 1, "ID_Art", "N-1")
             Type(f.dgvArt, Row(f.dgvArt, "ID_Art", "A-100"), "ID_Art", "A-101")
-            Assert.Equal("A-101;B-200;C-300;W-1", Stored("SELECT [ID_Art] FROM Art ORDER BY [ID_Art]"))
+            Assert.Equal("A-101;B-200;C-300;N-1", Stored("SELECT [ID_Art] FROM Art WHERE [_Tip]='m' ORDER BY [ID_Art]"))
         End Using
     End Sub
 
