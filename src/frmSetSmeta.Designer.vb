@@ -439,6 +439,7 @@ Partial Class frmSetSmeta
         '
         'dgvLim
         '
+        Me.dgvLim.AllowUserToAddRows = False
         Me.dgvLim.AllowUserToDeleteRows = False
         Me.dgvLim.BackgroundColor = System.Drawing.SystemColors.Control
         DataGridViewCellStyle1.Alignment = System.Windows.Forms.DataGridViewContentAlignment.MiddleLeft

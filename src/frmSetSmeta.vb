@@ -275,8 +275,8 @@ Public Class frmSetSmeta
 
         If Flag Then
             If Me.ContainsFocus AndAlso dgvLim.ContainsFocus Then
-                ' Mono commits the row for new records as soon as it is entered: a row without a limit is the new one.
-                flgNewRow = dgvLim.CurrentRow.IsNewRow Or IsDBNull(dgvLim.CurrentRow.Cells("ID_Lim").Value)
+                ' The new row is the blank row DGVFillLimit adds, the one without a limit.
+                flgNewRow = IsDBNull(dgvLim.CurrentRow.Cells("ID_Lim").Value)
                 dgvLim.ReadOnly = True
                 Flag = False
                 If flgNewRow Then
@@ -360,6 +360,9 @@ Public Class frmSetSmeta
 
     Private Sub DGVFillLimit()
         If QueryDT("SELECT d.ID_Def,d.ID_Year,d.ID_Lim,l._Lim,d._Qnt,d._Tip FROM DefLim AS d INNER JOIN Lim AS l ON l.ID_Lim=d.ID_Lim WHERE [ID_Def]=" & sDf & " AND [ID_Year]=" & sYr, DT_DefLim, True) Then
+            ' Mono's grid loses or doubles the rows it adds to a bound table itself, so the row for a
+            ' new limit is a blank row of the table, as in frmKit.
+            DT_DefLim.Rows.Add()
             dgvLim.DataSource = DT_DefLim
         End If
     End Sub

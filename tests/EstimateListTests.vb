@@ -230,13 +230,14 @@ Public Class EstimateListTests
             Dim l = OpenList(Main())
             Dim s = OpenInputData(l)
             s.dgvLim.Focus()
-            ' The row for new records shows the combo of limits over its name.
-            s.dgvLim.CurrentCell = s.dgvLim.Rows(s.dgvLim.NewRowIndex).Cells("_Lim")
+            ' The blank last row, for a new limit, shows the combo of limits over its name.
+            s.dgvLim.CurrentCell = s.dgvLim.Rows(s.dgvLim.Rows.Count - 1).Cells("_Lim")
             Application.DoEvents()
             Assert.True(s.cbNameL.Visible)
             s.cbNameL.SelectedValue = 2
             Application.DoEvents()
             Assert.Equal("Скидка", Scalar("SELECT [_Name] FROM DefLim WHERE ID_Lim=2 AND ID_Def=3 AND ID_Year=25"))
+            Assert.Equal("Доставка;Скидка;", String.Join(";", s.dgvLim.Rows.Cast(Of DataGridViewRow).Select(Function(r) Convert.ToString(r.Cells("_Lim").Value))))
             s.dgvLim.Focus()
             s.dgvLim.CurrentCell = LimRow(s, 2).Cells("_Qnt")
             s.dgvLim.BeginEdit(True)
@@ -248,8 +249,7 @@ Public Class EstimateListTests
             Assert.True(s.cbUnitL.Visible)
             s.cbUnitL.SelectedIndex = 1
             Assert.Equal("р", Scalar("SELECT [_Tip] FROM DefLim WHERE ID_Lim=2"))
-            ' Delete by the key, then, in the window opened again, by the grid's context menu (after
-            ' an add, Mono's grid no longer shows the rows as they are).
+            ' Delete by the key, then, in the window opened again, by the grid's context menu.
             GetType(Control).GetMethod("OnKeyUp", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(s.dgvLim, {New KeyEventArgs(Keys.Delete)})
             Assert.Equal("1", Scalar("SELECT GROUP_CONCAT(ID_Lim) FROM DefLim"))
             s.Close()
