@@ -147,6 +147,17 @@ Public Class frmMain
     End Sub
 
     ''' <summary>
+    ''' Under Mono a modal box (MsgBox, InputBox, a dialog) disables the open forms and enables them
+    ''' again when it closes, yet gives the focus back to none, and a click then gives it to none
+    ''' either, so a child's handlers that need ContainsFocus stop. The active child's last active
+    ''' control takes it back once the children are enabled too. Windows leaves Enabled as it is
+    ''' around a modal box, so this does not run there.
+    ''' </summary>
+    Private Sub frmMain_EnabledChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.EnabledChanged
+        If Enabled Then BeginInvoke(New MethodInvoker(Sub() If Not IsNothing(ActiveMdiChild) AndAlso Not IsNothing(ActiveMdiChild.ActiveControl) Then ActiveMdiChild.ActiveControl.Focus()))
+    End Sub
+
+    ''' <summary>
     ''' The previous name and connection string are kept so they can be restored if the new base
     ''' fails to open. Child windows are closed first so none of them keeps working against the old
     ''' base.

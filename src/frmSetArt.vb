@@ -164,14 +164,16 @@ end1:
 
     Private Sub dgvArt_CellEnter(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles dgvArt.CellEnter
 
+        ' The new row is the row without a code, the blank row FillDTArt adds. It is told before
+        ' the guard below: Mono raises no CellEnter when the grid takes the focus (Windows does),
+        ' so a first edit of the cell made current by binding finds the flag of that cell.
+        FlagNewRow = Convert.ToString(dgvArt.CurrentRow.Cells("ID_Art").Value) = ""
+
         ' Runs only for user navigation inside the grid after loading. Rebinding and programmatic
         ' cell changes do not move the overlays.
         If Not (Me.ContainsFocus AndAlso dgvArt.ContainsFocus AndAlso Flag) Then
             Exit Sub
         End If
-
-        ' The new row is the row without a code, the blank row FillDTArt adds.
-        FlagNewRow = Convert.ToString(dgvArt.CurrentRow.Cells("ID_Art").Value) = ""
 
         ' On the new row only column 0 is editable.
         If FlagNewRow Then

@@ -144,6 +144,47 @@ Public Class CatalogTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub ArticlesAreAddedOneAfterTheOtherOnAnEmptyCatalogue()
+        Using p As New Program(), dlg As New Dialogs()
+            Dim f = p.Open(Of frmSetArt)(p.Main.m2Catalog_Mat)
+            ' A click on the cell the binding made current enters nothing: the code is typed in it.
+            f.dgvArt.Focus()
+            f.dgvArt.BeginEdit(True)
+            f.dgvArt.EditingControl.Text = "A-100"
+            f.dgvArt.EndEdit()
+            Type(f.dgvArt, 0, "_Name", "Board")
+            Type(f.dgvArt, 1, "ID_Art", "B-200")
+            Type(f.dgvArt, 1, "_Name", "Glue")
+            Assert.Equal("A-100|Board;B-200|Glue", Stored("SELECT [ID_Art] || '|' || [_Name] FROM Art ORDER BY [ID_Art]"))
+            Assert.Empty(dlg.Messages)
+        End Using
+    End Sub
+
+    ''' <summary>
+    ''' After an input box a click on a group cell shows the combo over it (under Mono no form had the
+    ''' focus back, and a click, which selects the grid, gave it to none).
+    ''' </summary>
+    <Fact>
+    Public Sub GroupComboShowsOverTheCellAfterAnInputBox()
+        Using p As New Program(), dlg As New Dialogs("Wood", "Doors")
+            Materials()
+            Assert.True(QueryEdit("INSERT INTO Tpl VALUES (1, 'Door', 1, 1, 1, 1, 'False', 0, 0)", True))
+            Dim a = p.Open(Of frmSetArt)(p.Main.m2Catalog_Mat)
+            a.btnAddGrp.PerformClick()
+            Application.DoEvents()
+            a.dgvArt.Select()
+            a.dgvArt.CurrentCell = a.dgvArt.Rows(Row(a.dgvArt, "ID_Art", "A-100")).Cells("_Grp")
+            Assert.True(a.cbGrp.Visible)
+            Dim t = p.Open(Of frmSetTpl)(p.Main.m2Catalog_Tpl)
+            t.btnAddGrpT.PerformClick()
+            Application.DoEvents()
+            t.dgvTpl.Select()
+            t.dgvTpl.CurrentCell = t.dgvTpl.Rows(Row(t.dgvTpl, "_Name", "Door")).Cells("_Grp")
+            Assert.True(t.cbGrp.Visible)
+        End Using
+    End Sub
+
     ''' <summary>Presses a key in a control, as the keyboard does.</summary>
     Private Shared Sub Press(c As Control, key As Keys)
         GetType(Control).GetMethod("OnKeyUp", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(c, {New KeyEventArgs(key)})

@@ -224,6 +224,23 @@ Public Class KitTests
         Assert.Equal("KB,KA", Row("SELECT ID_Kit, ID_Art FROM KitList"))
     End Sub
 
+    ' After a message box a click on another kit's group cell loads its items and shows the combo
+    ' (under Mono no form had the focus back, and a click gave it to none).
+    <Fact>
+    Public Sub AfterAMessageBoxAClickedKitLoadsItsItemsAndShowsTheCombo()
+        Dim f = Kits(Catalogue, {Item("KA", "M1", 1, "m"), Item("KB", "W1", 1, "w")})
+        Enter(f.dgvKit, Idx(f.dgvKit, "KA"), 1)
+        Using dlg As New Dialogs()
+            AddFromList(f, f.btnSubKit, "KA")
+        End Using
+        ' A click selects the grid, as Mono's mouse-down does, then makes the cell current.
+        f.dgvKit.Select()
+        f.dgvKit.CurrentCell = f.dgvKit.Rows(Idx(f.dgvKit, "KB")).Cells(2)
+        Application.DoEvents()
+        Assert.Equal("W1", f.dgvKitItem.Rows(0).Cells("ID_Art").Value)
+        Assert.True(f.cbGrpKit.Visible)
+    End Sub
+
     <Fact>
     Public Sub QuantityAndFactorAreSavedAndAnItemIsDeleted()
         Dim f = Kits(Catalogue, {Item("KB", "M1", 1, "m"), Item("KB", "W1", 2, "w"), "INSERT INTO KitParam VALUES ('KB','W1',2,1,0)"})
