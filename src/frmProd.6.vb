@@ -262,6 +262,8 @@ Partial Public Class frmProd
                 _Price = tDL1.Rows(i1)("_Price")
 
                 'КОЭФФИЦИЕНТЫ
+                ' The blocks below set no query for a component ("c"), whose coefficients are 1.
+                strSql = "SELECT 1"
                 'Коэф. для детали
                 If _Tip = "m" Then
                     '---------------------
