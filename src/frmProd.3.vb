@@ -649,7 +649,7 @@ Private Sub dgvPrm_CellEnter(ByVal sender As Object, ByVal e As System.Windows.F
             cbParam.Visible = False
             cbPrmVal.Visible = True
             FillcbPrmVal()
-            cbPrmVal.Text = dgvPrm.CurrentRow.Cells("_Value").Value.ToString
+            cbPrmVal.SelectedIndex = cbPrmVal.FindStringExact(dgvPrm.CurrentRow.Cells("_Value").Value.ToString)
         Else
             dgvPrm.ReadOnly = True
             cbParam.Visible = False

@@ -52,7 +52,7 @@ Partial Public Class frmProd
                 dgvPrm.CurrentRow.Cells("_Param").Value = cbParam.Text
                 dgvPrm.CurrentRow.Cells("_Value").Value = ""
             End If
-            Flag = False : Call FillcbPrmVal() : cbPrmVal.Text = "" : Flag = True
+            Flag = False : Call FillcbPrmVal() : cbPrmVal.SelectedIndex = -1 : Flag = True
         End If
     End Sub
 
