@@ -251,9 +251,10 @@ CH:         For I = 0 To DT.Rows.Count - 1
         ' All rows for the user are removed first, then one row is inserted per setting. The first
         ' failed insert ends the save, and Base.ini is then not written.
         If Not QueryEdit("DELETE FROM Setting WHERE [_User]='" & SafeUser & "'", True) Then Exit Sub
-        Dim SPV As Configuration.SettingsPropertyValue
-        For Each SPV In My.Settings.PropertyValues
-            If Not QueryEdit("INSERT INTO Setting ([_User], [_Name], [_Val]) VALUES ('" & SafeUser & "', '" & Replace(SPV.Name, "'", "''") & "', '" & Replace(CStr(SPV.PropertyValue), "'", "''") & "')", True) Then Exit Sub
+        ' Properties lists every setting; PropertyValues holds only those read in this session.
+        Dim SPV As Configuration.SettingsProperty
+        For Each SPV In My.Settings.Properties
+            If Not QueryEdit("INSERT INTO Setting ([_User], [_Name], [_Val]) VALUES ('" & SafeUser & "', '" & Replace(SPV.Name, "'", "''") & "', '" & Replace(CStr(My.Settings(SPV.Name)), "'", "''") & "')", True) Then Exit Sub
         Next
         CN.Close()
         ' Base.ini is written where frmMain reads it at the start.

@@ -20,22 +20,31 @@ Public Class StartTests
         Dim keep = If(IO.File.Exists(Ini), IO.File.ReadAllText(Ini), Nothing)
         Try
             Using sq As New Diagnostics.Process
-                sq.StartInfo = New Diagnostics.ProcessStartInfo("sqlite3", base & " ""INSERT INTO Setting VALUES ('Admin','SetUnitCol2','123')""") With {.UseShellExecute = False}
+                sq.StartInfo = New Diagnostics.ProcessStartInfo("sqlite3", base & " ""INSERT INTO Setting VALUES ('Admin','SetUnitCol2','123'),('Admin','FilterListSmetMy','True'),('Admin','KursDollar','92,5')""") With {.UseShellExecute = False}
                 sq.Start() : sq.WaitForExit()
             End Using
             Using dlg As New Dialogs()
+                ' A session that opens no window and reads no setting (a new process has read none).
+                Global.AlmeLia.My.MySettings.Default.Reload()
                 Dim f = Start(base, dlg)
                 Assert.Empty(dlg.Messages)
                 Assert.True(f.m2Smeta_List.Enabled)
                 Assert.True(f.m2Catalog_Kit.Enabled)
                 Assert.Equal(base, f.StatusLabelBase.Text)
-                Assert.Equal(123, Global.AlmeLia.My.MySettings.Default.SetUnitCol2)
                 IO.File.Delete(Ini)
                 f.m2File_Exit.PerformClick()
                 Application.DoEvents()
+                Assert.Equal("123|True|92,5", String.Join("|", {"SetUnitCol2", "FilterListSmetMy", "KursDollar"}.Select(Function(n) Scalar("SELECT [_Val] FROM Setting WHERE [_User]='Admin' AND [_Name]='" & n & "'"))))
+                Assert.Equal(base, IO.File.ReadAllLines(Ini)(0))
+                ' Started again, the program uses them.
+                Global.AlmeLia.My.MySettings.Default.Reload()
+                f = Start(base, dlg)
+                With Global.AlmeLia.My.MySettings.Default
+                    Assert.Equal("123|True|92,5", String.Join("|", .SetUnitCol2, .FilterListSmetMy, .KursDollar))
+                End With
+                f.Close()
+                Assert.Empty(dlg.Messages)
             End Using
-            Assert.Equal("123", CStr(Scalar("SELECT [_Val] FROM Setting WHERE [_User]='Admin' AND [_Name]='SetUnitCol2'")))
-            Assert.Equal(base, IO.File.ReadAllLines(Ini)(0))
         Finally
             If keep IsNot Nothing Then IO.File.WriteAllText(Ini, keep)
         End Try
