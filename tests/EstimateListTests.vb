@@ -114,6 +114,10 @@ Public Class EstimateListTests
             Assert.True(s.Visible)
             Assert.Equal("3", s.lblIDSmeta.Text)
             Assert.Equal("20", s.tbNDS.Text)
+            ' Выход hides the input data; the list behind shows the new estimate.
+            s.btnExit.PerformClick()
+            Application.DoEvents()
+            Assert.Contains("3/" & YY, Shown(l))
             Assert.Empty(dlg.Messages)
         End Using
     End Sub
@@ -216,6 +220,9 @@ Public Class EstimateListTests
             Assert.True(p.Visible)
             Assert.Equal("3/25", p.sDf & "/" & p.sYr)
             Assert.False(s.Visible)
+            ' The list behind shows the changes.
+            Dim row = m.MdiChildren.OfType(Of frmListSmet).Single().dgvListSmet.Rows.Cast(Of DataGridViewRow).Single(Function(x) x.Cells("ID_Def").Value & "/" & x.Cells("ID_Year").Value = "3/25")
+            Assert.Equal("Дача True", row.Cells("_Object").Value & " " & row.Cells("_Lock").Value)
             Assert.Empty(dlg.Messages)
         End Using
     End Sub
