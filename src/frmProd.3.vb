@@ -649,6 +649,7 @@ Private Sub dgvPrm_CellEnter(ByVal sender As Object, ByVal e As System.Windows.F
             cbParam.Visible = False
             cbPrmVal.Visible = True
             FillcbPrmVal()
+            ' By index: Mono's list combo keeps its first value when Text is set to "" (no value yet).
             cbPrmVal.SelectedIndex = cbPrmVal.FindStringExact(dgvPrm.CurrentRow.Cells("_Value").Value.ToString)
         Else
             dgvPrm.ReadOnly = True

@@ -52,6 +52,7 @@ Partial Public Class frmProd
                 dgvPrm.CurrentRow.Cells("_Param").Value = cbParam.Text
                 dgvPrm.CurrentRow.Cells("_Value").Value = ""
             End If
+            ' Cleared by index: Mono's list combo keeps its first value when Text is set to "".
             Flag = False : Call FillcbPrmVal() : cbPrmVal.SelectedIndex = -1 : Flag = True
         End If
     End Sub

@@ -43,7 +43,7 @@ Public Class frmSetSmeta
 
     ' Mono raises no Activated for the list behind when this window is hidden or closed, so the
     ' list is reloaded here, as its Activated does.
-    Private Sub frmSetSmeta_Gone(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnExit.Click, btnEditSmeta.Click, MyBase.FormClosed
+    Private Sub ReloadListSmet(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnExit.Click, btnEditSmeta.Click, MyBase.FormClosed
         For Each l As frmListSmet In MdiParent.MdiChildren.OfType(Of frmListSmet)() : l.FillDGVDef() : Next
     End Sub
 
