@@ -124,7 +124,7 @@ Public Class frmSetTpl
 
                 Me.cbGrp.Visible = False
 
-                ' The subgroup list is loaded for the group currently selected in cbGrp.
+                ' The subgroup list is loaded for the row's own group.
                 FillUnGrp()
 
                 Flag = False
@@ -292,6 +292,9 @@ Public Class frmSetTpl
 
         ' If the query fails, the grid keeps its previous rows.
         If QueryDT(SQL, DT_Tpl, True) Then Me.dgvTpl.DataSource = DT_Tpl
+        ' The combos laid over a cell belong to the row they were opened on, which a refill may
+        ' remove or move; they are shown again when a cell is entered.
+        Me.cbGrp.Visible = False : Me.cbUnGrp.Visible = False
 
     End Sub
 
@@ -393,10 +396,11 @@ Public Class frmSetTpl
 
         If Flag Then
 
-            Dim ID_Grp As String = cbGrp.SelectedValue
+            ' The row's own group, from the base: cbGrp may hold another group's, or none for "-".
+            Dim ID_Tpl As String = Me.dgvTpl.CurrentRow.Cells("ID_Tpl").Value.ToString
             Flag = False
 
-            If QueryDT("SELECT * FROM UnGrp WHERE ID_Grp=" + ID_Grp + " ORDER BY _UnGrp ASC", DT_UnGrp, True) Then
+            If QueryDT("SELECT * FROM UnGrp WHERE ID_Grp=(SELECT ID_Grp FROM Tpl WHERE ID_Tpl=" + ID_Tpl + ") ORDER BY _UnGrp ASC", DT_UnGrp, True) Then
 
                 cbUnGrp.DataSource = DT_UnGrp
                 cbUnGrp.DisplayMember = "_UnGrp"
