@@ -29,6 +29,12 @@ Partial Public Class frmKit
     End Sub
 
     Private Sub frmKit_Shown(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Shown
+        ' Mono raises Shown inside Show(), before frmMain maximises the form, and the maximise would
+        ' rescale the restored splitters. They are restored after it, where Windows raises Shown.
+        BeginInvoke(New MethodInvoker(AddressOf RestoreLayout))
+    End Sub
+
+    Private Sub RestoreLayout()
         SplitContainer1.SplitterDistance = My.Settings.SetKitSplit1
         SplitContainer2.SplitterDistance = My.Settings.SetKitSplit2
         SplitContainer3.SplitterDistance = My.Settings.SetKitSplit3

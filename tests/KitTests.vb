@@ -24,8 +24,8 @@ Public Class KitTests
     ' The program's main window on a new base holding seed, then Справочники → Наборы.
     Private Shared Function Kits(ParamArray seed()() As String) As frmKit
         MainOn(seed.SelectMany(Function(x) x).ToArray())
-        ' A new base has no saved settings. (The form's splitters shrink a little at each opening,
-        ' and Mono's grid fails when the kit list is too low to show a row.)
+        ' A new base has no saved settings. (Mono's grid fails when the kit list is too low to show
+        ' a row.)
         Global.AlmeLia.My.MySettings.Default.Reload()
         Return Reopen()
     End Function
@@ -259,10 +259,14 @@ Public Class KitTests
         f.cbParam.SelectedValue = 1
         Enter(f.dgvPrm, 0, 6)
         f.cbPrmVal.SelectedValue = 2
+        ' The panels come back where they were left.
+        Dim splits = Function() String.Join(",", {f.SplitContainer1, f.SplitContainer2, f.SplitContainer3, f.SplitContainer4, f.SplitContainer5}.Select(Function(s) s.SplitterDistance))
+        Dim left = splits()
         f.Close()
         Assert.Equal("Необрезной п/м,площади B*L,300,5,2", Row("SELECT _CalcAs, _CalcBy, _Step, _Cut, _Glu FROM KitList"))
         Assert.Equal("KA,M1,1,1,2", Row("SELECT * FROM KitParam"))
         f = Reopen()
+        Assert.Equal(left, splits())
         Enter(f.dgvKit, Idx(f.dgvKit, "KA"), 1)
         Assert.Equal("Необрезной п/м|площади B*L|300|5", String.Join("|", f.cbCalcAs.Text, f.cbCalcBy.Text, f.tbStep.Text, f.tbCut.Text))
         Assert.True(f.rbGlu2.Checked)
