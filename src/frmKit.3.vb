@@ -159,8 +159,9 @@ Partial Public Class frmKit
         cbPrmVal.Visible = False
 
         ' On the new row only the article column can be edited, so a kit is always created from
-        ' its article. The new row is the blank row FillDTKit adds, the one without an article.
-        flgNewRowKit = IsDBNull(dgvKit.CurrentRow.Cells("ID_Kit").Value)
+        ' its article. The new row is the blank row FillDTKit adds, the one without an article
+        ' (DBNull, or "" once Mono has left a cleared cell there).
+        flgNewRowKit = Convert.ToString(dgvKit.CurrentRow.Cells("ID_Kit").Value) = ""
         If flgNewRowKit Then
             If dgvKit.CurrentCell.ColumnIndex <> 0 Then
                 dgvKit.ReadOnly = True
@@ -281,8 +282,9 @@ Partial Public Class frmKit
         If dgvKit.CurrentCell.ColumnIndex = 2 Or dgvKit.CurrentCell.ColumnIndex = 3 Then Exit Sub
         If flgNewRowKit Then
             If Not IsNothing(dgvKit.CurrentCell.Value) Then
-                If IsDBNull(dgvKit.CurrentCell.Value) Then
-                    ' Nothing typed: the blank row stays for the next kit.
+                If Convert.ToString(dgvKit.CurrentCell.Value) = "" Then
+                    ' Nothing typed (DBNull, or "" under Mono): the blank row stays for the next
+                    ' kit.
                 Else
                     If ExistArt(dgvKit.CurrentCell.Value) Then
                         MsgBox("Такой артикул уже есть!", vbInformation)
@@ -309,8 +311,9 @@ Partial Public Class frmKit
                 End If
             End If
         Else
-            ' A cleared cell is not saved. The previous value is put back instead.
-            If IsDBNull(dgvKit.CurrentCell.Value) Then
+            ' A cleared cell (DBNull, or "" under Mono) is not saved. The previous value is put
+            ' back instead.
+            If Convert.ToString(dgvKit.CurrentCell.Value) = "" Then
                 dgvKit.CurrentCell.Value = oldVarKit
             Else
                 If dgvKit.CurrentCell.Value.ToString <> oldVarKit Then
@@ -554,7 +557,7 @@ Partial Public Class frmKit
     ''' Only _Qnt and _Kf can be edited (SetDGVKitItem). A cleared cell gets its old value back.
     ''' </summary>
     Private Sub dgvKitItem_CellEndEdit(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles dgvKitItem.CellEndEdit
-        If IsDBNull(dgvKitItem.CurrentCell.Value) Then
+        If Convert.ToString(dgvKitItem.CurrentCell.Value) = "" Then
             dgvKitItem.CurrentCell.Value = oldVarItem
         ElseIf dgvKitItem.CurrentCell.Value.ToString <> oldVarItem Then
             ' Str writes "." whatever the culture, so 1,5 typed in the cell goes into the SQL as 1.5.

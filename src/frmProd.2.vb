@@ -25,8 +25,9 @@ Partial Public Class frmProd
     Private Sub dgvDefKit_CellEndEdit(sender As Object, e As DataGridViewCellEventArgs) Handles dgvDefKit.CellEndEdit
         ' В таблице Состав записываем в соответствующие таблицы Материалы, Работы, Расходы при условии
         ' Старое значение ячейки и новое значение ячейки не равны и новое значение ячейки не пустое
-        If IsDBNull(dgvDefKit.CurrentCell.Value) Then
-            ' An emptied cell gets back the value saved in CellBeginEdit, and nothing is written.
+        If Convert.ToString(dgvDefKit.CurrentCell.Value) = "" Then
+            ' An emptied cell (DBNull, or "" under Mono) gets back the value saved in CellBeginEdit,
+            ' and nothing is written.
             dgvDefKit.CurrentCell.Value = oldVar
         ElseIf dgvDefKit.CurrentCell.Value <> oldVar And Not IsDBNull(dgvDefKit.CurrentCell.Value) Then
             Dim Qnt As Double = dgvDefKit.CurrentRow.Cells("_Qnt").Value

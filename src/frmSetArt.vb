@@ -306,8 +306,9 @@ end1:
 
             If FlagNewRow Then
                 If Not IsNothing(dgvArt.CurrentCell.Value) Then
-                    If IsDBNull(dgvArt.CurrentCell.Value) Then
-                        ' Nothing typed: the blank row stays for the next article, without any INSERT.
+                    If Convert.ToString(dgvArt.CurrentCell.Value) = "" Then
+                        ' Nothing typed (DBNull, or "" under Mono): the blank row stays for the
+                        ' next article, without any INSERT.
 
                     ElseIf ExistArt(dgvArt.CurrentCell.Value) Then
                         MsgBox("Такой артикул уже есть!", MsgBoxStyle.Information)
@@ -339,8 +340,8 @@ end1:
                     End If
                 End If
             Else
-                If IsDBNull(dgvArt.CurrentCell.Value) Then
-                    ' Clearing a cell puts the entry value back. DBNull is never written.
+                If Convert.ToString(dgvArt.CurrentCell.Value) = "" Then
+                    ' Clearing a cell (DBNull, or "" under Mono) puts the entry value back.
                     dgvArt.CurrentCell.Value = oldVar
                 ElseIf dgvArt.CurrentCell.Value.ToString <> oldVar Then
                     If Not IsNothing(dgvArt.CurrentCell.Value) Then

@@ -94,6 +94,8 @@ Public Class KitTests
         Dim g = f.dgvKit
         Type(g, 0, 0, "K1")
         Type(g, 0, 1, "Шкаф")
+        ' A cleared name gets its old one back.
+        Type(g, 0, 1, "")
         Type(g, 0, 4, True)
         Assert.Equal("K1,Шкаф,True,0,0", Row("SELECT * FROM Kit"))
         Assert.True(f.TabControl.Visible)
