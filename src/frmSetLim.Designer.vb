@@ -58,6 +58,7 @@ Partial Class frmSetLim
         Me.dgvLim.Dock = System.Windows.Forms.DockStyle.Fill
         Me.dgvLim.EditMode = System.Windows.Forms.DataGridViewEditMode.EditOnKeystroke
         Me.dgvLim.Location = New System.Drawing.Point(0, 0)
+        Me.dgvLim.AllowUserToAddRows = False
         Me.dgvLim.Name = "dgvLim"
         DataGridViewCellStyle6.Alignment = System.Windows.Forms.DataGridViewContentAlignment.MiddleLeft
         DataGridViewCellStyle6.BackColor = System.Drawing.SystemColors.Control

@@ -11,13 +11,12 @@ Public Class frmSetLim
     End Sub
 
     Private Sub FillDGVLim()
-        ' Mono's grid begins rows of its own when the table under its new row is emptied and
-        ' refilled, and then shows rows that are not in it; the new row is offered again after.
-        dgvLim.AllowUserToAddRows = False
         If QueryDT("SELECT * FROM Lim", DT_Lim, True) Then
+            ' Mono's grid loses or doubles the rows it adds to a bound table itself, so the row for a
+            ' new limit is a blank row of the table, as in frmKit.
+            DT_Lim.Rows.Add()
             dgvLim.DataSource = DT_Lim
         End If
-        dgvLim.AllowUserToAddRows = True
     End Sub
 
     Private Sub SetDGVLim()
@@ -30,7 +29,8 @@ Public Class frmSetLim
         Dim DT_ As New DataTable
         Dim ID As String
         If FlagNewRow Then
-            If IsNothing(dgvLim.CurrentCell.Value) Then
+            ' Nothing typed (Mono's grid leaves "" there): the blank row stays for the next limit.
+            If Convert.ToString(dgvLim.CurrentCell.Value) = "" Then
                 Exit Sub
             End If
             If Not QueryDT("SELECT [ID_Lim] FROM Lim", DT_, False) Then
@@ -42,6 +42,10 @@ Public Class frmSetLim
             ' Doubling quotes keeps the name inside the SQL string literal.
             If QueryEdit("INSERT INTO Lim VALUES (" & ID & ", '" & Replace(Convert.ToString(dgvLim.CurrentCell.Value), "'", "''") & "')", True) Then
                 FlagNewRow = False
+                ' The row keeps its key for a rename or a delete, and a new blank row takes the
+                ' next limit.
+                dgvLim.CurrentRow.Cells("ID_Lim").Value = ID
+                DT_Lim.Rows.Add()
             Else
                 Exit Sub
             End If
@@ -62,15 +66,11 @@ Public Class frmSetLim
                 Exit Sub
             End If
         End If
-        ' The list is reloaded once the grid has left the cell (Mono's grid fails when its rows are
-        ' rebuilt in the middle of a move).
-        BeginInvoke(New MethodInvoker(AddressOf FillDGVLim))
     End Sub
 
     Private Sub dgvLimitExp_CellEnter(sender As Object, e As DataGridViewCellEventArgs) Handles dgvLim.CellEnter
         ' CellEndEdit relies on this flag and on oldVar to choose between INSERT and UPDATE.
-        ' The new row is the row without a key: Mono's grid adds the bound row as soon as its new
-        ' row is entered, and may leave a saved row last, where IsNewRow holds.
+        ' The new row is the row without a key, the blank row FillDGVLim adds.
         FlagNewRow = Convert.ToString(dgvLim.CurrentRow.Cells("ID_Lim").Value) = ""
         If FlagNewRow Then
             oldVar = ""
@@ -81,8 +81,8 @@ Public Class frmSetLim
 
     Private Sub dgvLim_KeyUp(sender As Object, e As KeyEventArgs) Handles dgvLim.KeyUp
         Dim ID As String
-        ' A new row has no stored ID to delete.
-        If FlagNewRow Then
+        ' A new row has no stored ID to delete; Mono leaves no current row after the last one is.
+        If FlagNewRow OrElse IsNothing(dgvLim.CurrentRow) Then
             Exit Sub
         End If
         If e.KeyCode = Keys.Delete Then
@@ -98,6 +98,8 @@ Public Class frmSetLim
 
     Private Sub cntmDel_Click(sender As Object, e As EventArgs) Handles cntMenuLimDel.Click
         Dim ID As String
+        If FlagNewRow OrElse IsNothing(dgvLim.CurrentRow) Then Exit Sub
+        dgvLim.EndEdit()    ' as in frmSetUnitArt's cntmDel_Click
         ID = dgvLim.CurrentRow.Cells("ID_Lim").Value
         If Not QueryEdit("DELETE FROM Lim WHERE [ID_Lim]=" + ID, True) Then
             Exit Sub

@@ -92,6 +92,7 @@ Partial Class frmSetParam
         Me.dgvParam.EditMode = System.Windows.Forms.DataGridViewEditMode.EditOnKeystroke
         Me.dgvParam.Location = New System.Drawing.Point(0, 0)
         Me.dgvParam.MultiSelect = False
+        Me.dgvParam.AllowUserToAddRows = False
         Me.dgvParam.Name = "dgvParam"
         DataGridViewCellStyle3.Alignment = System.Windows.Forms.DataGridViewContentAlignment.MiddleLeft
         DataGridViewCellStyle3.BackColor = System.Drawing.SystemColors.Control
@@ -143,6 +144,7 @@ Partial Class frmSetParam
         Me.dgvValParam.Dock = System.Windows.Forms.DockStyle.Fill
         Me.dgvValParam.EditMode = System.Windows.Forms.DataGridViewEditMode.EditOnKeystroke
         Me.dgvValParam.Location = New System.Drawing.Point(0, 0)
+        Me.dgvValParam.AllowUserToAddRows = False
         Me.dgvValParam.Name = "dgvValParam"
         Me.dgvValParam.RowHeadersWidth = 30
         Me.dgvValParam.Size = New System.Drawing.Size(911, 228)

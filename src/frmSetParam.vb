@@ -37,7 +37,8 @@ Public Class frmSetParam
 
         dgvValParam.Columns(2).Width = My.Settings.ParamValCol2
     End Sub
-    Private Sub frmSetParam_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
+    Private Sub frmSetParam_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
+        ' Read while closing, as frmSetUnitArt does: by FormClosed Mono has emptied the grids.
         My.Settings.ParamCol1 = dgvParam.Columns(1).Width
         My.Settings.ParamCol2 = dgvParam.Columns(2).Width
 
@@ -57,8 +58,7 @@ Public Class frmSetParam
     End Sub
     Private Sub dgvParam_CellEnter(ByVal sender As Object, ByVal e As DataGridViewCellEventArgs) Handles dgvParam.CellEnter
         If Flag Then
-            ' The new row is the row without a key: Mono's grid adds the bound row as soon as its
-            ' new row is entered, and may leave a saved row last, where IsNewRow holds.
+            ' The new row is the row without a key, the blank row ParamFillDT adds.
             flNewRowParam = Convert.ToString(dgvParam.CurrentRow.Cells("ID_Param").Value) = ""
             ' On the new row, the visibility column stays read-only until a name is saved. A
             ' record with an ID must exist before _Visible can be updated.
@@ -79,15 +79,8 @@ Public Class frmSetParam
         If dgvParam.CurrentCell.ColumnIndex = 1 Then
             dgvParam.ReadOnly = False
             If flNewRowParam Then '  NewElement
-                If Not IsNothing(dgvParam.CurrentCell.Value) Then
-                    If IsDBNull(dgvParam.CurrentCell.Value) Then
-                        ' A cleared new row is dropped by reloading the table. The cursor then
-                        ' returns to the same row index.
-                        Dim index As UInteger = dgvParam.CurrentRow.Index
-                        ParamFillDT()
-                        dgvParam.CurrentCell = dgvParam.Rows(index).Cells("_Param")
-                        Exit Sub
-                    End If
+                ' Nothing typed (Mono's grid leaves "" there): the blank row stays for the next one.
+                If Convert.ToString(dgvParam.CurrentCell.Value) <> "" Then
                     ' The INSERT writes an empty name and 'False' visibility. The UPDATE below
                     ' then stores the typed name under the new ID.
                     AddNewParam()
@@ -100,6 +93,8 @@ Public Class frmSetParam
                         ' this row address the new record.
                         dgvParam.CurrentRow.Cells("ID_Param").Value = newRowParam
                         dgvParam.CurrentRow.Cells("_Visible").Value = False
+                        ' A new blank row takes the next parameter.
+                        DT_Param.Rows.Add()
                     Else : dgvParam.CurrentCell.Value = oldVarParam
                     End If
                 End If
@@ -138,6 +133,9 @@ Public Class frmSetParam
     Private Sub cntMenuDelParam_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cntMenuDelParam.Click
         If flNewRowParam Then Exit Sub
         If IsNothing(dgvParam.CurrentRow) Then Exit Sub
+        ' Mono's grid begins an edit on a click into the current cell, and breaks if its rows are
+        ' reloaded under that edit.
+        dgvParam.EndEdit()
         If MsgBox("Удалить параметр '" & dgvParam.CurrentRow.Cells("_Param").Value & "'?", MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
             ' Column 0 holds ID_Param, as the INSERT column order in AddNewParam shows.
             Dim sVal As String = dgvParam.CurrentRow.Cells(0).Value.ToString
@@ -148,12 +146,10 @@ Public Class frmSetParam
         SetDGVParam()
     End Sub
     Public Sub ParamFillDT()
-        ' Mono's grid begins rows of its own when the table under its new row is emptied and
-        ' refilled, and then shows rows that are not in it; the new row is offered again after.
-        dgvParam.AllowUserToAddRows = False
         ' The grid is rebound only when the query succeeds. Otherwise it keeps the previous data.
-        If QueryDT("SELECT * FROM Param ORDER BY [_Param] ASC", DT_Param, True) Then dgvParam.DataSource = DT_Param
-        dgvParam.AllowUserToAddRows = True
+        ' Mono's grid loses or doubles the rows it adds to a bound table itself, so the row for a
+        ' new parameter is a blank row of the table, as in frmKit.
+        If QueryDT("SELECT * FROM Param ORDER BY [_Param] ASC", DT_Param, True) Then DT_Param.Rows.Add() : dgvParam.DataSource = DT_Param
     End Sub
     Public Sub SetDGVParam()
         ' Indexes follow the table order ID_Param, _Param, _Visible. The width settings rely on
@@ -185,13 +181,8 @@ Public Class frmSetParam
     End Sub
     Private Sub dgvParamVal_CellEndEdit(ByVal sender As Object, ByVal e As DataGridViewCellEventArgs) Handles dgvValParam.CellEndEdit
         If flNewRowVal Then 'NewElement
-            If Not IsNothing(dgvValParam.CurrentCell.Value) Then
-                If IsDBNull(dgvValParam.CurrentCell.Value) Then
-                    ' A cleared new value row is removed from the grid only. Nothing has been
-                    ' written yet.
-                    dgvValParam.Rows.RemoveAt(dgvValParam.CurrentRow.Index)  'udaialem
-                    Exit Sub
-                End If
+            ' Nothing typed (Mono's grid leaves "" there): the blank row stays for the next value.
+            If Convert.ToString(dgvValParam.CurrentCell.Value) <> "" Then
                 AddNewValParam()
                 flNewRowVal = False
                 ' The new value is bound to the parameter selected in the upper grid.
@@ -200,6 +191,8 @@ Public Class frmSetParam
                 If QueryEdit("UPDATE ParamVal SET [_Value]='" & Replace(sText, "'", "''") & "' WHERE [ID_Param]=" & sIdParam & " AND [ID_Val]=" & Trim(Str(newRowVal)), True) Then
                     dgvValParam.CurrentRow.Cells("ID_Val").Value = newRowVal
                     dgvValParam.CurrentRow.Cells("ID_Param").Value = sIdParam
+                    ' A new blank row takes the next value.
+                    DT_ValParam.Rows.Add()
                 End If
             End If
         Else
@@ -213,6 +206,7 @@ Public Class frmSetParam
     End Sub
     Private Sub dgvParamVal_KeyUp(ByVal sender As Object, ByVal e As KeyEventArgs) Handles dgvValParam.KeyUp
         If e.KeyCode = Keys.Delete Then
+            If flNewRowVal OrElse IsNothing(dgvValParam.CurrentRow) Then Exit Sub
             If MsgBox("Удалить значение '" & dgvValParam.CurrentRow.Cells("_Value").Value.ToString & "'", MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
                 Dim cmdDel As New SqlServerCe.SqlCeCommand
                 Dim sIdVal As String = dgvValParam.CurrentRow.Cells("ID_Val").Value.ToString
@@ -222,6 +216,8 @@ Public Class frmSetParam
         End If
     End Sub
     Private Sub cntMenuDelValParam_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cntMenuDelValParam.Click
+        If flNewRowVal OrElse IsNothing(dgvValParam.CurrentRow) Then Exit Sub
+        dgvValParam.EndEdit()   ' as in cntMenuDelParam_Click
         If MsgBox("Удалить значение '" & dgvValParam.CurrentRow.Cells("_Value").Value & "'", MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
             Dim cmdDel As New SqlServerCe.SqlCeCommand
             Dim sIdParam As String = dgvValParam.CurrentRow.Cells("ID_Param").Value.ToString
@@ -242,18 +238,17 @@ Public Class frmSetParam
     End Sub
     Public Sub ValParamFillDT()
         Dim sIdParam As String
-        ' A parameter row not yet saved has no ID, so "0" is used (Mono's new row holds Nothing).
-        sIdParam = Convert.ToString(dgvParam.CurrentRow.Cells("ID_Param").Value)
-        If sIdParam = "" Then sIdParam = "0"
-        dgvValParam.AllowUserToAddRows = False  ' as in ParamFillDT
+        ' A parameter row not yet saved has no ID, so "0" is used.
+        If Not IsDBNull(dgvParam.CurrentRow.Cells("ID_Param").Value) Then sIdParam = dgvParam.CurrentRow.Cells("ID_Param").Value.ToString Else sIdParam = "0"
         If QueryDT("SELECT * FROM ParamVal WHERE [ID_Param]=" & sIdParam & " ORDER BY [_Value] ASC", DT_ValParam, True) Then
+            ' The row for a new value is a blank row of the table, as for the parameters.
+            DT_ValParam.Rows.Add()
             dgvValParam.DataSource = DT_ValParam
             ' Hides ID_Param and ID_Val. The INSERT order shows these are columns 0 and 1.
             dgvValParam.Columns(0).Visible = False
             dgvValParam.Columns(1).Visible = False
             dgvValParam.Columns(2).HeaderText = "Значения параметра"
         End If
-        dgvValParam.AllowUserToAddRows = True
     End Sub
 #End Region
 End Class

@@ -69,6 +69,7 @@ Partial Class frmSetUnitArt
         Me.dgvUnit.Dock = System.Windows.Forms.DockStyle.Fill
         Me.dgvUnit.EditMode = System.Windows.Forms.DataGridViewEditMode.EditOnKeystroke
         Me.dgvUnit.Location = New System.Drawing.Point(0, 0)
+        Me.dgvUnit.AllowUserToAddRows = False
         Me.dgvUnit.Name = "dgvUnit"
         DataGridViewCellStyle19.Alignment = System.Windows.Forms.DataGridViewContentAlignment.MiddleLeft
         DataGridViewCellStyle19.BackColor = System.Drawing.SystemColors.Control

@@ -31,25 +31,23 @@ Public Class frmSetUnitArt
     End Sub
 
     Private Sub FillDGVUnit()
-        ' Mono's grid begins rows of its own when the table under its new row is emptied and
-        ' refilled, and then shows rows that are not in it; the new row is offered again after.
-        dgvUnit.AllowUserToAddRows = False
         ' Quotes are doubled so Tip stays inside the SQL literal.
         If QueryDT("SELECT * FROM ArtUnit WHERE [_Tip]='" & Replace(Me.Tip, "'", "''") & "'", DT_Unit, True) Then
+            ' Mono's grid loses or doubles the rows it adds to a bound table itself, so the row for a
+            ' new unit is a blank row of the table, as in frmKit.
+            DT_Unit.Rows.Add()
             dgvUnit.DataSource = DT_Unit
             dgvUnit.Columns(0).Visible = False
             dgvUnit.Columns(1).Visible = False
             dgvUnit.Columns(2).HeaderText = "Ед.изм."
             dgvUnit.Columns(2).Width = My.Settings.SetUnitCol2
         End If
-        dgvUnit.AllowUserToAddRows = True
     End Sub
 
     Private Sub dgvUnit_CellEnter(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles dgvUnit.CellEnter
         ' The new-row flag and the old value are kept here so CellEndEdit can choose between
         ' INSERT and UPDATE.
-        ' The new row is the row without a key: Mono's grid adds the bound row as soon as its new
-        ' row is entered, and may leave a saved row last, where IsNewRow holds.
+        ' The new row is the row without a key, the blank row FillDGVUnit adds.
         FlagNewRow = Convert.ToString(dgvUnit.CurrentRow.Cells("ID_Unit").Value) = ""
         If FlagNewRow Then
             oldVar = ""
@@ -61,7 +59,9 @@ Public Class frmSetUnitArt
 
     Private Sub dgvUnit_CellEndEdit(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles dgvUnit.CellEndEdit
         If FlagNewRow Then
-            If IsNothing(dgvUnit.CurrentCell.Value) Then Exit Sub
+            ' Nothing typed (Mono's grid leaves "" there): the blank row stays for the next unit,
+            ' without any INSERT.
+            If Convert.ToString(dgvUnit.CurrentCell.Value) = "" Then Exit Sub
             ' The new key is the largest ID_Unit in the whole table plus one, not per Tip; a
             ' maximum of 7 gives 8, and 0 gives 1.
             Dim ID_Unit As UInt16 = CUShort(QuerySclrVal("SELECT MAX([ID_Unit]) FROM ArtUnit", False))
@@ -75,6 +75,10 @@ Public Class frmSetUnitArt
 
             If QueryEdit("INSERT INTO ArtUnit VALUES (" & ID_Unit_Str & ", '" & Replace(Me.Tip, "'", "''") & "', '" & Replace(Convert.ToString(dgvUnit.CurrentCell.Value), "'", "''") & "')", True) Then
                 FlagNewRow = False
+                ' The row keeps its key for a rename or a delete, and a new blank row takes the
+                ' next unit.
+                dgvUnit.CurrentRow.Cells("ID_Unit").Value = ID_Unit
+                DT_Unit.Rows.Add()
             Else
                 Exit Sub
             End If
@@ -93,15 +97,12 @@ Public Class frmSetUnitArt
                 Exit Sub
             End If
         End If
-
-        ' Reloading shows the stored rows, including the key just assigned. It waits until the
-        ' grid has left the cell: Mono's grid fails when its rows are rebuilt in the middle of a move.
-        BeginInvoke(New MethodInvoker(AddressOf FillDGVUnit))
     End Sub
 
     Private Sub dgvUnit_KeyUp(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles dgvUnit.KeyUp
-        ' A new row has no record yet, so Delete does nothing there.
-        If FlagNewRow Then Exit Sub
+        ' A new row has no record yet, so Delete does nothing there, nor without a current row
+        ' (Mono leaves none after the last unit is deleted).
+        If FlagNewRow OrElse IsNothing(dgvUnit.CurrentRow) Then Exit Sub
         Select Case e.KeyCode
             Case Keys.Delete
                 If MsgBox("Удалить строку '" & dgvUnit.CurrentRow.Cells("_Unit").Value.ToString & "'", MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
@@ -114,6 +115,10 @@ Public Class frmSetUnitArt
     End Sub
 
     Private Sub cntmDel_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles cntmDel.Click
+        If FlagNewRow OrElse IsNothing(dgvUnit.CurrentRow) Then Exit Sub
+        ' Mono's grid begins an edit on a click into the current cell, and breaks if its rows are
+        ' reloaded under that edit.
+        dgvUnit.EndEdit()
         Dim Rez As String = CStr(dgvUnit.CurrentRow.Cells("ID_Unit").Value)
         If QueryEdit("DELETE FROM ArtUnit WHERE [ID_Unit]=" & Rez, True) Then
             FillDGVUnit()

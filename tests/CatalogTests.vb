@@ -250,12 +250,35 @@ Public Class CatalogTests
             Assert.Equal({"Удалить строку 'pcs'"}, dlg.Messages)
             Assert.Equal("kilo", Stored("SELECT [_Unit] FROM ArtUnit WHERE [_Tip]='m'"))
             Assert.Equal("h", Stored("SELECT [_Unit] FROM ArtUnit WHERE [_Tip]='w'"))
-            Type(f.dgvUnit, f.dgvUnit.NewRowIndex, "_Unit", "m2")
-            Assert.Equal("2|kilo;4|m2", Stored("SELECT [ID_Unit] || '|' || [_Unit] FROM ArtUnit WHERE [_Tip]='m' ORDER BY [ID_Unit]"))
+            ' An edit left empty adds nothing. Then two units one after the other, each in the blank
+            ' row under the list; the second renamed.
+            Type(f.dgvUnit, f.dgvUnit.Rows.Count - 1, "_Unit", "")
+            Type(f.dgvUnit, f.dgvUnit.Rows.Count - 1, "_Unit", "m2")
+            Type(f.dgvUnit, f.dgvUnit.Rows.Count - 1, "_Unit", "m3")
+            Type(f.dgvUnit, Row(f.dgvUnit, "_Unit", "m3"), "_Unit", "l")
+            Assert.Equal("kilo;m2;l", Shown(f.dgvUnit, "_Unit"))
+            Assert.Equal("2|kilo;4|m2;5|l", Stored("SELECT [ID_Unit] || '|' || [_Unit] FROM ArtUnit WHERE [_Tip]='m' ORDER BY [ID_Unit]"))
+            ' Deleting the blank row does nothing.
+            f.dgvUnit.CurrentCell = f.dgvUnit.Rows(f.dgvUnit.Rows.Count - 1).Cells("_Unit")
+            Press(f.dgvUnit, Keys.Delete)
+            f.cntmDel.PerformClick()
+            ' Under Mono a click into the current cell begins an edit, as before a right-click.
             f.dgvUnit.CurrentCell = f.dgvUnit.Rows(Row(f.dgvUnit, "_Unit", "kilo")).Cells("_Unit")
+            f.dgvUnit.BeginEdit(True)
             f.cntmDel.PerformClick()
             Application.DoEvents()
-            Assert.Equal("m2", Stored("SELECT [_Unit] FROM ArtUnit WHERE [_Tip]='m'"))
+            Type(f.dgvUnit, f.dgvUnit.Rows.Count - 1, "_Unit", "kg")
+            Assert.Equal({"Удалить строку 'pcs'"}, dlg.Messages)
+            Assert.Equal("m2;l;kg", Stored("SELECT [_Unit] FROM ArtUnit WHERE [_Tip]='m' ORDER BY [ID_Unit]"))
+            Assert.Equal("m2;l;kg", Shown(f.dgvUnit, "_Unit"))
+            ' With the last unit deleted only the blank row is left, where Delete does nothing.
+            For Each u In {"m2", "l", "kg"}
+                f.dgvUnit.CurrentCell = f.dgvUnit.Rows(Row(f.dgvUnit, "_Unit", u)).Cells("_Unit")
+                f.cntmDel.PerformClick()
+            Next
+            Press(f.dgvUnit, Keys.Delete)
+            Assert.Equal({"Удалить строку 'pcs'"}, dlg.Messages)
+            Assert.Equal("", Stored("SELECT [_Unit] FROM ArtUnit WHERE [_Tip]='m'"))
         End Using
     End Sub
 
@@ -270,12 +293,34 @@ Public Class CatalogTests
             Press(f.dgvLim, Keys.Delete)
             Assert.Equal({"Удалить строку 'Transport'"}, dlg.Messages)
             Assert.Equal("2|Rebate", Stored("SELECT [ID_Lim] || '|' || [_Lim] FROM Lim"))
-            Type(f.dgvLim, f.dgvLim.NewRowIndex, "_Lim", "Packing")
-            Assert.Equal("1|Packing;2|Rebate", Stored("SELECT [ID_Lim] || '|' || [_Lim] FROM Lim ORDER BY [ID_Lim]"))
+            ' An edit left empty adds nothing. Then two limits one after the other, each in the blank
+            ' row under the list; the second renamed.
+            Type(f.dgvLim, f.dgvLim.Rows.Count - 1, "_Lim", "")
+            Type(f.dgvLim, f.dgvLim.Rows.Count - 1, "_Lim", "Packing")
+            Type(f.dgvLim, f.dgvLim.Rows.Count - 1, "_Lim", "Fee")
+            Type(f.dgvLim, Row(f.dgvLim, "_Lim", "Fee"), "_Lim", "Fees")
+            Assert.Equal("Rebate;Packing;Fees", Shown(f.dgvLim, "_Lim"))
+            Assert.Equal("1|Packing;2|Rebate;3|Fees", Stored("SELECT [ID_Lim] || '|' || [_Lim] FROM Lim ORDER BY [ID_Lim]"))
+            ' Deleting the blank row does nothing.
+            f.dgvLim.CurrentCell = f.dgvLim.Rows(f.dgvLim.Rows.Count - 1).Cells("_Lim")
+            Press(f.dgvLim, Keys.Delete)
+            f.cntMenuLimDel.PerformClick()
             f.dgvLim.CurrentCell = f.dgvLim.Rows(Row(f.dgvLim, "_Lim", "Rebate")).Cells("_Lim")
+            f.dgvLim.BeginEdit(True)
             f.cntMenuLimDel.PerformClick()
             Application.DoEvents()
-            Assert.Equal("Packing", Stored("SELECT [_Lim] FROM Lim"))
+            Type(f.dgvLim, f.dgvLim.Rows.Count - 1, "_Lim", "Tax")
+            Assert.Equal({"Удалить строку 'Transport'"}, dlg.Messages)
+            Assert.Equal("1|Packing;2|Tax;3|Fees", Stored("SELECT [ID_Lim] || '|' || [_Lim] FROM Lim ORDER BY [ID_Lim]"))
+            Assert.Equal("Packing;Fees;Tax", Shown(f.dgvLim, "_Lim"))
+            ' With the last limit deleted only the blank row is left, where Delete does nothing.
+            For Each l In {"Packing", "Fees", "Tax"}
+                f.dgvLim.CurrentCell = f.dgvLim.Rows(Row(f.dgvLim, "_Lim", l)).Cells("_Lim")
+                f.cntMenuLimDel.PerformClick()
+            Next
+            Press(f.dgvLim, Keys.Delete)
+            Assert.Equal({"Удалить строку 'Transport'"}, dlg.Messages)
+            Assert.Equal("", Stored("SELECT [_Lim] FROM Lim"))
         End Using
     End Sub
 
@@ -302,20 +347,59 @@ Public Class CatalogTests
             Assert.Equal("Blue;Red", Shown(f.dgvValParam, "_Value"))
             Type(f.dgvValParam, Row(f.dgvValParam, "_Value", "Red"), "_Value", "Dark red")
             f.dgvValParam.CurrentCell = f.dgvValParam.Rows(Row(f.dgvValParam, "_Value", "Blue")).Cells("_Value")
+            f.dgvValParam.BeginEdit(True)
             f.cntMenuDelValParam.PerformClick()
             Application.DoEvents()
             Assert.Equal("1|1|Dark red;2|3|Large", Stored("SELECT [ID_Param] || '|' || [ID_Val] || '|' || [_Value] FROM ParamVal ORDER BY [ID_Val]"))
-            Type(f.dgvValParam, f.dgvValParam.NewRowIndex, "_Value", "Green")
-            Assert.Equal("1|1|Dark red;1|2|Green;2|3|Large", Stored("SELECT [ID_Param] || '|' || [ID_Val] || '|' || [_Value] FROM ParamVal ORDER BY [ID_Val]"))
+            ' An edit left empty adds nothing, then two values one after the other in the blank row,
+            ' the second renamed; Delete on the blank row does nothing.
+            Type(f.dgvValParam, f.dgvValParam.Rows.Count - 1, "_Value", "")
+            Type(f.dgvValParam, f.dgvValParam.Rows.Count - 1, "_Value", "Green")
+            Type(f.dgvValParam, f.dgvValParam.Rows.Count - 1, "_Value", "Pink")
+            Type(f.dgvValParam, Row(f.dgvValParam, "_Value", "Pink"), "_Value", "Rose")
+            Assert.Equal("Dark red;Green;Rose", Shown(f.dgvValParam, "_Value"))
+            Assert.Equal("1|1|Dark red;1|2|Green;2|3|Large;1|4|Rose", Stored("SELECT [ID_Param] || '|' || [ID_Val] || '|' || [_Value] FROM ParamVal ORDER BY [ID_Val]"))
+            f.dgvValParam.CurrentCell = f.dgvValParam.Rows(f.dgvValParam.Rows.Count - 1).Cells("_Value")
+            Press(f.dgvValParam, Keys.Delete)
+            f.cntMenuDelValParam.PerformClick()
             ' Deleting a parameter deletes its values.
             f.dgvParam.CurrentCell = f.dgvParam.Rows(Row(f.dgvParam, "_Param", "Width")).Cells("_Param")
+            f.dgvParam.BeginEdit(True)
             f.cntMenuDelParam.PerformClick()
             Application.DoEvents()
             Assert.Equal({"Удалить значение 'Blue'", "Удалить параметр 'Width'?"}, dlg.Messages)
             Assert.Equal("Color", Stored("SELECT [_Param] FROM Param"))
-            Assert.Equal("Dark red;Green", Stored("SELECT [_Value] FROM ParamVal ORDER BY [ID_Val]"))
-            Type(f.dgvParam, f.dgvParam.NewRowIndex, "_Param", "Depth")
-            Assert.Equal("1|Color|1;2|Depth|0", Stored("SELECT [ID_Param] || '|' || [_Param] || '|' || [_Visible] FROM Param ORDER BY [ID_Param]"))
+            Assert.Equal("Dark red;Green;Rose", Stored("SELECT [_Value] FROM ParamVal ORDER BY [ID_Val]"))
+            Type(f.dgvParam, f.dgvParam.Rows.Count - 1, "_Param", "")
+            Type(f.dgvParam, f.dgvParam.Rows.Count - 1, "_Param", "Depth")
+            Type(f.dgvParam, f.dgvParam.Rows.Count - 1, "_Param", "Height")
+            Type(f.dgvParam, Row(f.dgvParam, "_Param", "Height"), "_Param", "Length")
+            f.dgvParam.CurrentCell = f.dgvParam.Rows(f.dgvParam.Rows.Count - 1).Cells("_Param")
+            Press(f.dgvParam, Keys.Delete)
+            f.cntMenuDelParam.PerformClick()
+            ' Depth has no values: only the blank row, where Delete does nothing.
+            f.dgvParam.CurrentCell = f.dgvParam.Rows(Row(f.dgvParam, "_Param", "Depth")).Cells("_Param")
+            Application.DoEvents()
+            Assert.Equal("", Shown(f.dgvValParam, "_Value"))
+            Press(f.dgvValParam, Keys.Delete)
+            f.cntMenuDelValParam.PerformClick()
+            Assert.Equal("Color;Depth;Length", Shown(f.dgvParam, "_Param"))
+            Assert.Equal("1|Color|1;2|Depth|0;3|Length|0", Stored("SELECT [ID_Param] || '|' || [_Param] || '|' || [_Visible] FROM Param ORDER BY [ID_Param]"))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ParametersOpenOnANewBaseAndCloseByTheirXOrCloseAll()
+        Using p As New Program(), dlg As New Dialogs()
+            Dim f = p.Open(Of frmSetParam)(p.Main.m2Catalog_Param)
+            Assert.Equal("", Shown(f.dgvParam, "_Param"))
+            f.Close()
+            Application.DoEvents()
+            p.Open(Of frmSetParam)(p.Main.m2Catalog_Param)
+            p.Main.m2Win_CloseAll.PerformClick()
+            Application.DoEvents()
+            Assert.Empty(p.Main.MdiChildren)
+            Assert.Empty(dlg.Messages)
         End Using
     End Sub
 
