@@ -46,8 +46,6 @@ Public Class frmSetLim
                 ' next limit.
                 dgvLim.CurrentRow.Cells("ID_Lim").Value = ID
                 DT_Lim.Rows.Add()
-            Else
-                Exit Sub
             End If
         Else
             ' A cleared cell holds DBNull; the old name is put back instead of storing an empty
@@ -62,9 +60,7 @@ Public Class frmSetLim
                 Exit Sub
             End If
             ID = dgvLim.CurrentRow.Cells("ID_Lim").Value
-            If Not QueryEdit("UPDATE Lim SET [_Lim]='" & Replace(Convert.ToString(dgvLim.CurrentCell.Value), "'", "''") & "' WHERE [ID_Lim]=" & ID, True) Then
-                Exit Sub
-            End If
+            QueryEdit("UPDATE Lim SET [_Lim]='" & Replace(Convert.ToString(dgvLim.CurrentCell.Value), "'", "''") & "' WHERE [ID_Lim]=" & ID, True)
         End If
     End Sub
 

@@ -79,8 +79,6 @@ Public Class frmSetUnitArt
                 ' next unit.
                 dgvUnit.CurrentRow.Cells("ID_Unit").Value = ID_Unit
                 DT_Unit.Rows.Add()
-            Else
-                Exit Sub
             End If
         Else
             ' A cleared cell in an existing row gets its old name back instead of being written.
@@ -93,9 +91,7 @@ Public Class frmSetUnitArt
             ' saved.
             If dgvUnit.CurrentCell.Value = oldVar Then Exit Sub
             Dim ID_Unit_Str As String = dgvUnit.CurrentRow.Cells("ID_Unit").Value.ToString
-            If Not QueryEdit("UPDATE ArtUnit SET [_Unit]='" & Replace(Convert.ToString(dgvUnit.CurrentCell.Value), "'", "''") & "' WHERE [ID_Unit]=" & ID_Unit_Str, True) Then
-                Exit Sub
-            End If
+            QueryEdit("UPDATE ArtUnit SET [_Unit]='" & Replace(Convert.ToString(dgvUnit.CurrentCell.Value), "'", "''") & "' WHERE [ID_Unit]=" & ID_Unit_Str, True)
         End If
     End Sub
 
