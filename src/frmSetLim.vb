@@ -48,9 +48,9 @@ Public Class frmSetLim
                 DT_Lim.Rows.Add()
             End If
         Else
-            ' A cleared cell holds DBNull; the old name is put back instead of storing an empty
-            ' one.
-            If IsDBNull(dgvLim.CurrentCell.Value) Then
+            ' A cleared cell holds DBNull, or "" under Mono; the old name is put back instead of
+            ' storing an empty one.
+            If Convert.ToString(dgvLim.CurrentCell.Value) = "" Then
                 dgvLim.CurrentCell.Value = oldVar
                 Exit Sub
             End If

@@ -196,7 +196,8 @@ Public Class frmSetParam
                 End If
             End If
         Else
-            If IsDBNull(dgvValParam.CurrentCell.Value) Then dgvValParam.CurrentCell.Value = oldVarVal : Exit Sub
+            ' A cleared value (DBNull, or "" under Mono) gets its old text back.
+            If Convert.ToString(dgvValParam.CurrentCell.Value) = "" Then dgvValParam.CurrentCell.Value = oldVarVal : Exit Sub
             If dgvValParam.CurrentCell.Value = oldVarVal Then Exit Sub
             Dim sIdParam As String = dgvValParam.CurrentRow.Cells("ID_Param").Value.ToString
             Dim sIdVal As String = dgvValParam.CurrentRow.Cells("ID_Val").Value.ToString

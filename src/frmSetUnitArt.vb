@@ -81,8 +81,9 @@ Public Class frmSetUnitArt
                 DT_Unit.Rows.Add()
             End If
         Else
-            ' A cleared cell in an existing row gets its old name back instead of being written.
-            If IsDBNull(dgvUnit.CurrentCell.Value) Then
+            ' A cleared cell (DBNull, or "" under Mono) in an existing row gets its old name back
+            ' instead of being written.
+            If Convert.ToString(dgvUnit.CurrentCell.Value) = "" Then
                 dgvUnit.CurrentCell.Value = oldVar
                 Exit Sub
             End If

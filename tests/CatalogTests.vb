@@ -297,6 +297,8 @@ Public Class CatalogTests
             Type(f.dgvUnit, f.dgvUnit.Rows.Count - 1, "_Unit", "m2")
             Type(f.dgvUnit, f.dgvUnit.Rows.Count - 1, "_Unit", "m3")
             Type(f.dgvUnit, Row(f.dgvUnit, "_Unit", "m3"), "_Unit", "l")
+            ' A cleared name gets its old one back.
+            Type(f.dgvUnit, Row(f.dgvUnit, "_Unit", "l"), "_Unit", "")
             Assert.Equal("kilo;m2;l", Shown(f.dgvUnit, "_Unit"))
             Assert.Equal("2|kilo;4|m2;5|l", Stored("SELECT [ID_Unit] || '|' || [_Unit] FROM ArtUnit WHERE [_Tip]='m' ORDER BY [ID_Unit]"))
             ' Deleting the blank row does nothing.
