@@ -191,6 +191,35 @@ Public Class CatalogTests
         Application.DoEvents()
     End Sub
 
+    ''' <summary>
+    ''' An edit left empty in the blank row under the list, then two entries one after the other
+    ''' there, the second renamed.
+    ''' </summary>
+    Private Shared Sub AddTwoAndRenameTheSecond(g As DataGridView, column As String, first As String, second As String, renamed As String)
+        Type(g, g.Rows.Count - 1, column, "")
+        Type(g, g.Rows.Count - 1, column, first)
+        Type(g, g.Rows.Count - 1, column, second)
+        Type(g, Row(g, column, second), column, renamed)
+    End Sub
+
+    ''' <summary>Delete and the context menu's delete on the blank row.</summary>
+    Private Shared Sub DeleteOnTheBlankRow(g As DataGridView, column As String, delete As ToolStripMenuItem)
+        g.CurrentCell = g.Rows(g.Rows.Count - 1).Cells(column)
+        Press(g, Keys.Delete)
+        delete.PerformClick()
+    End Sub
+
+    ''' <summary>
+    ''' The context menu's delete on a row whose cell is in edit: under Mono a click into the current
+    ''' cell begins an edit, as before a right-click.
+    ''' </summary>
+    Private Shared Sub DeleteWhileEditing(g As DataGridView, column As String, value As String, delete As ToolStripMenuItem)
+        g.CurrentCell = g.Rows(Row(g, column, value)).Cells(column)
+        g.BeginEdit(True)
+        delete.PerformClick()
+        Application.DoEvents()
+    End Sub
+
     <Fact>
     Public Sub GroupsAndSubgroupsOfArticles()
         Using p As New Program(), dlg As New Dialogs(Nothing, "Wood", "Planks", "Timber", "Boards")
@@ -293,23 +322,14 @@ Public Class CatalogTests
             Assert.Equal("h", Stored("SELECT [_Unit] FROM ArtUnit WHERE [_Tip]='w'"))
             ' An edit left empty adds nothing. Then two units one after the other, each in the blank
             ' row under the list; the second renamed.
-            Type(f.dgvUnit, f.dgvUnit.Rows.Count - 1, "_Unit", "")
-            Type(f.dgvUnit, f.dgvUnit.Rows.Count - 1, "_Unit", "m2")
-            Type(f.dgvUnit, f.dgvUnit.Rows.Count - 1, "_Unit", "m3")
-            Type(f.dgvUnit, Row(f.dgvUnit, "_Unit", "m3"), "_Unit", "l")
+            AddTwoAndRenameTheSecond(f.dgvUnit, "_Unit", "m2", "m3", "l")
             ' A cleared name gets its old one back.
             Type(f.dgvUnit, Row(f.dgvUnit, "_Unit", "l"), "_Unit", "")
             Assert.Equal("kilo;m2;l", Shown(f.dgvUnit, "_Unit"))
             Assert.Equal("2|kilo;4|m2;5|l", Stored("SELECT [ID_Unit] || '|' || [_Unit] FROM ArtUnit WHERE [_Tip]='m' ORDER BY [ID_Unit]"))
             ' Deleting the blank row does nothing.
-            f.dgvUnit.CurrentCell = f.dgvUnit.Rows(f.dgvUnit.Rows.Count - 1).Cells("_Unit")
-            Press(f.dgvUnit, Keys.Delete)
-            f.cntmDel.PerformClick()
-            ' Under Mono a click into the current cell begins an edit, as before a right-click.
-            f.dgvUnit.CurrentCell = f.dgvUnit.Rows(Row(f.dgvUnit, "_Unit", "kilo")).Cells("_Unit")
-            f.dgvUnit.BeginEdit(True)
-            f.cntmDel.PerformClick()
-            Application.DoEvents()
+            DeleteOnTheBlankRow(f.dgvUnit, "_Unit", f.cntmDel)
+            DeleteWhileEditing(f.dgvUnit, "_Unit", "kilo", f.cntmDel)
             Type(f.dgvUnit, f.dgvUnit.Rows.Count - 1, "_Unit", "kg")
             Assert.Equal({"Удалить строку 'pcs'"}, dlg.Messages)
             Assert.Equal("m2;l;kg", Stored("SELECT [_Unit] FROM ArtUnit WHERE [_Tip]='m' ORDER BY [ID_Unit]"))
@@ -338,20 +358,12 @@ Public Class CatalogTests
             Assert.Equal("2|Rebate", Stored("SELECT [ID_Lim] || '|' || [_Lim] FROM Lim"))
             ' An edit left empty adds nothing. Then two limits one after the other, each in the blank
             ' row under the list; the second renamed.
-            Type(f.dgvLim, f.dgvLim.Rows.Count - 1, "_Lim", "")
-            Type(f.dgvLim, f.dgvLim.Rows.Count - 1, "_Lim", "Packing")
-            Type(f.dgvLim, f.dgvLim.Rows.Count - 1, "_Lim", "Fee")
-            Type(f.dgvLim, Row(f.dgvLim, "_Lim", "Fee"), "_Lim", "Fees")
+            AddTwoAndRenameTheSecond(f.dgvLim, "_Lim", "Packing", "Fee", "Fees")
             Assert.Equal("Rebate;Packing;Fees", Shown(f.dgvLim, "_Lim"))
             Assert.Equal("1|Packing;2|Rebate;3|Fees", Stored("SELECT [ID_Lim] || '|' || [_Lim] FROM Lim ORDER BY [ID_Lim]"))
             ' Deleting the blank row does nothing.
-            f.dgvLim.CurrentCell = f.dgvLim.Rows(f.dgvLim.Rows.Count - 1).Cells("_Lim")
-            Press(f.dgvLim, Keys.Delete)
-            f.cntMenuLimDel.PerformClick()
-            f.dgvLim.CurrentCell = f.dgvLim.Rows(Row(f.dgvLim, "_Lim", "Rebate")).Cells("_Lim")
-            f.dgvLim.BeginEdit(True)
-            f.cntMenuLimDel.PerformClick()
-            Application.DoEvents()
+            DeleteOnTheBlankRow(f.dgvLim, "_Lim", f.cntMenuLimDel)
+            DeleteWhileEditing(f.dgvLim, "_Lim", "Rebate", f.cntMenuLimDel)
             Type(f.dgvLim, f.dgvLim.Rows.Count - 1, "_Lim", "Tax")
             Assert.Equal({"Удалить строку 'Transport'"}, dlg.Messages)
             Assert.Equal("1|Packing;2|Tax;3|Fees", Stored("SELECT [ID_Lim] || '|' || [_Lim] FROM Lim ORDER BY [ID_Lim]"))
@@ -389,37 +401,21 @@ Public Class CatalogTests
             Application.DoEvents()
             Assert.Equal("Blue;Red", Shown(f.dgvValParam, "_Value"))
             Type(f.dgvValParam, Row(f.dgvValParam, "_Value", "Red"), "_Value", "Dark red")
-            f.dgvValParam.CurrentCell = f.dgvValParam.Rows(Row(f.dgvValParam, "_Value", "Blue")).Cells("_Value")
-            f.dgvValParam.BeginEdit(True)
-            f.cntMenuDelValParam.PerformClick()
-            Application.DoEvents()
+            DeleteWhileEditing(f.dgvValParam, "_Value", "Blue", f.cntMenuDelValParam)
             Assert.Equal("1|1|Dark red;2|3|Large", Stored("SELECT [ID_Param] || '|' || [ID_Val] || '|' || [_Value] FROM ParamVal ORDER BY [ID_Val]"))
             ' An edit left empty adds nothing, then two values one after the other in the blank row,
             ' the second renamed; Delete on the blank row does nothing.
-            Type(f.dgvValParam, f.dgvValParam.Rows.Count - 1, "_Value", "")
-            Type(f.dgvValParam, f.dgvValParam.Rows.Count - 1, "_Value", "Green")
-            Type(f.dgvValParam, f.dgvValParam.Rows.Count - 1, "_Value", "Pink")
-            Type(f.dgvValParam, Row(f.dgvValParam, "_Value", "Pink"), "_Value", "Rose")
+            AddTwoAndRenameTheSecond(f.dgvValParam, "_Value", "Green", "Pink", "Rose")
             Assert.Equal("Dark red;Green;Rose", Shown(f.dgvValParam, "_Value"))
             Assert.Equal("1|1|Dark red;1|2|Green;2|3|Large;1|4|Rose", Stored("SELECT [ID_Param] || '|' || [ID_Val] || '|' || [_Value] FROM ParamVal ORDER BY [ID_Val]"))
-            f.dgvValParam.CurrentCell = f.dgvValParam.Rows(f.dgvValParam.Rows.Count - 1).Cells("_Value")
-            Press(f.dgvValParam, Keys.Delete)
-            f.cntMenuDelValParam.PerformClick()
+            DeleteOnTheBlankRow(f.dgvValParam, "_Value", f.cntMenuDelValParam)
             ' Deleting a parameter deletes its values.
-            f.dgvParam.CurrentCell = f.dgvParam.Rows(Row(f.dgvParam, "_Param", "Width")).Cells("_Param")
-            f.dgvParam.BeginEdit(True)
-            f.cntMenuDelParam.PerformClick()
-            Application.DoEvents()
+            DeleteWhileEditing(f.dgvParam, "_Param", "Width", f.cntMenuDelParam)
             Assert.Equal({"Удалить значение 'Blue'", "Удалить параметр 'Width'?"}, dlg.Messages)
             Assert.Equal("Color", Stored("SELECT [_Param] FROM Param"))
             Assert.Equal("Dark red;Green;Rose", Stored("SELECT [_Value] FROM ParamVal ORDER BY [ID_Val]"))
-            Type(f.dgvParam, f.dgvParam.Rows.Count - 1, "_Param", "")
-            Type(f.dgvParam, f.dgvParam.Rows.Count - 1, "_Param", "Depth")
-            Type(f.dgvParam, f.dgvParam.Rows.Count - 1, "_Param", "Height")
-            Type(f.dgvParam, Row(f.dgvParam, "_Param", "Height"), "_Param", "Length")
-            f.dgvParam.CurrentCell = f.dgvParam.Rows(f.dgvParam.Rows.Count - 1).Cells("_Param")
-            Press(f.dgvParam, Keys.Delete)
-            f.cntMenuDelParam.PerformClick()
+            AddTwoAndRenameTheSecond(f.dgvParam, "_Param", "Depth", "Height", "Length")
+            DeleteOnTheBlankRow(f.dgvParam, "_Param", f.cntMenuDelParam)
             ' Depth has no values: only the blank row, where Delete does nothing.
             f.dgvParam.CurrentCell = f.dgvParam.Rows(Row(f.dgvParam, "_Param", "Depth")).Cells("_Param")
             Application.DoEvents()
