@@ -18,6 +18,7 @@ Public Class frmListSmet
         ' does not set InWork or refill the grid again.
         Flag = True 'событие rowEnter для заполнения переменной GlobalVariables.InWork
         m2Print_KP.Enabled = True
+        If Not IsNothing(Type.GetType("Mono.Runtime")) Then RemoveHandler Activated, AddressOf frmListSmet_Activated : AddHandler Application.Idle, AddressOf ReloadWhenActive
     End Sub
 
     'Заполнение датагрида с расчетами
@@ -25,6 +26,16 @@ Public Class frmListSmet
         ' Runs on every activation, so changes made in forms opened from here are reloaded, with
         ' the filters, when the user returns.
         FillDGVDef()
+    End Sub
+
+    ' Mono raises Activated only when the list is shown or activated in code, not when the Окна list
+    ' or a click brings it forward or the window in front is hidden or closed. So under Mono the list
+    ' looks whenever the program goes idle whether it has become the active child, and reloads then.
+    Dim WasActive As Boolean
+    Private Sub ReloadWhenActive(ByVal sender As Object, ByVal e As System.EventArgs)
+        If (MdiParent.ActiveMdiChild Is Me) = WasActive Then Exit Sub
+        WasActive = Not WasActive
+        If WasActive Then FillDGVDef()
     End Sub
 
     Private Sub frmListSmet_Shown(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Shown
@@ -67,6 +78,7 @@ Public Class frmListSmet
     Private Sub frmListSmet_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles MyBase.FormClosed
         ' After closing, RowEnter no longer updates InWork.
         Flag = False
+        RemoveHandler Application.Idle, AddressOf ReloadWhenActive
     End Sub
 
     Private Sub m2MenuEditSmeta_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles m2SmetaOpen.Click

@@ -221,9 +221,9 @@ Partial Class frmSetSmeta
         '
         Me.lblIDYear.BackColor = System.Drawing.Color.Transparent
         Me.lblIDYear.Font = New System.Drawing.Font("Tahoma", 9.75!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(204, Byte))
-        Me.lblIDYear.Location = New System.Drawing.Point(167, 14)
+        Me.lblIDYear.Location = New System.Drawing.Point(167, 13)
         Me.lblIDYear.Name = "lblIDYear"
-        Me.lblIDYear.Size = New System.Drawing.Size(25, 13)
+        Me.lblIDYear.Size = New System.Drawing.Size(25, 16)
         Me.lblIDYear.TabIndex = 64
         Me.lblIDYear.Text = "99"
         Me.lblIDYear.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
@@ -243,9 +243,9 @@ Partial Class frmSetSmeta
         '
         Me.lblIDSmeta.BackColor = System.Drawing.Color.Transparent
         Me.lblIDSmeta.Font = New System.Drawing.Font("Tahoma", 9.75!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(204, Byte))
-        Me.lblIDSmeta.Location = New System.Drawing.Point(117, 14)
+        Me.lblIDSmeta.Location = New System.Drawing.Point(117, 13)
         Me.lblIDSmeta.Name = "lblIDSmeta"
-        Me.lblIDSmeta.Size = New System.Drawing.Size(42, 13)
+        Me.lblIDSmeta.Size = New System.Drawing.Size(42, 16)
         Me.lblIDSmeta.TabIndex = 62
         Me.lblIDSmeta.Text = "9999"
         Me.lblIDSmeta.TextAlign = System.Drawing.ContentAlignment.MiddleRight
@@ -634,8 +634,8 @@ Partial Class frmSetSmeta
         Me.SplitContainer1.Panel1.Controls.Add(Me.tbMail)
         Me.SplitContainer1.Panel1.Controls.Add(Me.tbNumDog)
         Me.SplitContainer1.Panel1.Controls.Add(Me.chbBlok)
-        Me.SplitContainer1.Panel1.Controls.Add(Me.Label8)
         Me.SplitContainer1.Panel1.Controls.Add(Me.lblIDSmeta)
+        Me.SplitContainer1.Panel1.Controls.Add(Me.Label8)
         Me.SplitContainer1.Panel1.Controls.Add(Me.lblIDYear)
         Me.SplitContainer1.Panel1.Controls.Add(Me.chbInWork)
         Me.SplitContainer1.Size = New System.Drawing.Size(1171, 571)

@@ -23,6 +23,8 @@ Public Class frmSetSmeta
         Flag = True
         Me.cbNameL.Visible = False
         Me.cbUnitL.Visible = False
+        ' Mono scales the controls to its font but not the fixed panel's width; the designed margin is 12.
+        SplitContainer1.SplitterDistance = Math.Max(SplitContainer1.SplitterDistance, SplitContainer1.Panel1.Controls.Cast(Of Control)().Max(Function(c) c.Right) + 12)
     End Sub
 
     Private Sub frmKit_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
@@ -39,12 +41,6 @@ Public Class frmSetSmeta
 
     Private Sub btnExit_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnExit.Click
         Me.Hide()
-    End Sub
-
-    ' Mono raises no Activated for the list behind when this window is hidden or closed, so the
-    ' list is reloaded here, as its Activated does.
-    Private Sub ReloadListSmet(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnExit.Click, btnEditSmeta.Click, MyBase.FormClosed
-        For Each l As frmListSmet In MdiParent.MdiChildren.OfType(Of frmListSmet)() : l.FillDGVDef() : Next
     End Sub
 
     Private Sub btnEditSmeta_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnEditSmeta.Click

@@ -29,7 +29,7 @@ Public Class EstimateListTests
     ' Смета → Список смет of the main menu.
     Private Shared Function OpenList(m As frmMain) As frmListSmet
         m.m2Smeta_List.PerformClick()
-        Application.DoEvents()
+        Pump()
         Return m.MdiChildren.OfType(Of frmListSmet).Single()
     End Function
 
@@ -92,10 +92,10 @@ Public Class EstimateListTests
             Dim l = OpenList(m)
             l.chbInWork.Checked = True
             l.m2SmetaView.PerformClick()
-            Application.DoEvents()
+            Pump()
             QueryEdit("UPDATE Customer SET [_InWork]=1 WHERE ID_Def=2", True)
             l.Activate()
-            Application.DoEvents()
+            Pump()
             Assert.Equal("3/25 2/" & YY, Shown(l))
         End Using
     End Sub
@@ -106,7 +106,7 @@ Public Class EstimateListTests
             Dim m = Main()
             Dim l = OpenList(m)
             l.m2SmetaCreate.PerformClick()
-            Application.DoEvents()
+            Pump()
             Dim r = Rows("SELECT * FROM Customer WHERE ID_Def=3 AND ID_Year=" & YY).Rows(0)
             Assert.Equal(Today, CDate(r("_Date")))
             Assert.Equal("Admin", r("_User"))
@@ -114,9 +114,12 @@ Public Class EstimateListTests
             Assert.True(s.Visible)
             Assert.Equal("3", s.lblIDSmeta.Text)
             Assert.Equal("20", s.tbNDS.Text)
+            ' Every control shows whole, the number too.
+            Assert.All(s.SplitContainer1.Panel1.Controls.Cast(Of Control), Sub(c) Assert.InRange(c.Right, 0, s.SplitContainer1.Panel1.Width))
+            Assert.InRange(s.lblIDSmeta.Font.Height, 0, s.lblIDSmeta.Height)
             ' Выход hides the input data; the list behind shows the new estimate.
             s.btnExit.PerformClick()
-            Application.DoEvents()
+            Pump()
             Assert.Contains("3/" & YY, Shown(l))
             Assert.Empty(dlg.Messages)
         End Using
@@ -128,7 +131,7 @@ Public Class EstimateListTests
             Dim l = OpenList(Main())
             Pick(l, "3", "25")
             l.m2SmetaCopy.PerformClick()
-            Application.DoEvents()
+            Pump()
             Dim r = Rows("SELECT * FROM Customer WHERE ID_Def=3 AND ID_Year=" & YY).Rows(0)
             Assert.Equal("Копия", r("_Number"))
             Assert.Equal("Дом", r("_Object"))
@@ -180,7 +183,7 @@ Public Class EstimateListTests
     Private Shared Function OpenInputData(l As frmListSmet) As frmSetSmeta
         Pick(l, "3", "25")
         l.m2SmetaSet.PerformClick()
-        Application.DoEvents()
+        Pump()
         Return l.MdiParent.MdiChildren.OfType(Of frmSetSmeta).Single()
     End Function
 
@@ -189,7 +192,7 @@ Public Class EstimateListTests
         box.Focus()
         box.Text = text
         next_.Focus()
-        Application.DoEvents()
+        Pump()
     End Sub
 
     <Fact>
@@ -207,7 +210,7 @@ Public Class EstimateListTests
             s.chbInWork.Focus() : s.chbInWork.Checked = False : s.chbBlok.Focus() : s.chbBlok.Checked = True : s.tbDate.Focus()
             s.tbDate.Value = #4/7/2025# : s.tbNote.Focus()
             s.cbSetNDS.SelectedIndex = 1
-            Application.DoEvents()
+            Pump()
             Dim r = Rows("SELECT * FROM Customer WHERE ID_Def=3 AND ID_Year=25").Rows(0)
             Assert.Equal({"Дача", "1.5", "10", "2.25", "False", "True", "07.04.2025", "False"},
                          {r("_Object"), r("K_Mat"), r("_NDS"), r("Kdf_Mat"), r("_InWork"), r("_Lock"), CDate(r("_Date")).ToString("dd.MM.yyyy"), r("_VidItog")}.Select(Function(x) Convert.ToString(x, Globalization.CultureInfo.InvariantCulture)))
@@ -215,15 +218,34 @@ Public Class EstimateListTests
             Assert.Equal(1.5, CDbl(Scalar("SELECT K_Def FROM DefList WHERE ID_Def=3 AND [_Tip]='m'")))
             Assert.Equal(1.2, CDbl(Scalar("SELECT K_Def FROM DefList WHERE ID_Def=3 AND [_Tip]='w'")))
             s.btnEditSmeta.PerformClick()
-            Application.DoEvents()
+            Pump()
             Dim p = m.MdiChildren.OfType(Of frmProd).Single()
             Assert.True(p.Visible)
             Assert.Equal("3/25", p.sDf & "/" & p.sYr)
             Assert.False(s.Visible)
-            ' The list behind shows the changes.
+            ' Closing the editor brings the list back, showing the changes.
+            p.Close()
+            Pump()
             Dim row = m.MdiChildren.OfType(Of frmListSmet).Single().dgvListSmet.Rows.Cast(Of DataGridViewRow).Single(Function(x) x.Cells("ID_Def").Value & "/" & x.Cells("ID_Year").Value = "3/25")
             Assert.Equal("Дача True", row.Cells("_Object").Value & " " & row.Cells("_Lock").Value)
             Assert.Empty(dlg.Messages)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub TheWindowMenuBringsTheListForwardReloaded()
+        Using dlg As New Dialogs()
+            Dim m = Main()
+            Dim s = OpenInputData(OpenList(m))
+            Enter(s.tbObject, "Дача", s.tbAdres)
+            ' Окна → Список смет, the input data staying open.
+            m.m1Win.ShowDropDown()
+            m.m1Win.DropDownItems.OfType(Of ToolStripMenuItem).Single(Function(i) i.Text.EndsWith("Список смет")).PerformClick()
+            Pump()
+            Dim l = m.MdiChildren.OfType(Of frmListSmet).Single()
+            Assert.Same(l, m.ActiveMdiChild)
+            Assert.True(s.Visible)
+            Assert.Equal("Дача", l.dgvListSmet.Rows.Cast(Of DataGridViewRow).Single(Function(x) x.Cells("ID_Def").Value & "/" & x.Cells("ID_Year").Value = "3/25").Cells("_Object").Value)
         End Using
     End Sub
 
@@ -239,10 +261,10 @@ Public Class EstimateListTests
             s.dgvLim.Focus()
             ' The blank last row, for a new limit, shows the combo of limits over its name.
             s.dgvLim.CurrentCell = s.dgvLim.Rows(s.dgvLim.Rows.Count - 1).Cells("_Lim")
-            Application.DoEvents()
+            Pump()
             Assert.True(s.cbNameL.Visible)
             s.cbNameL.SelectedValue = 2
-            Application.DoEvents()
+            Pump()
             Assert.Equal("Скидка", Scalar("SELECT [_Name] FROM DefLim WHERE ID_Lim=2 AND ID_Def=3 AND ID_Year=25"))
             Assert.Equal("Доставка;Скидка;", String.Join(";", s.dgvLim.Rows.Cast(Of DataGridViewRow).Select(Function(r) Convert.ToString(r.Cells("_Lim").Value))))
             s.dgvLim.Focus()
@@ -252,7 +274,7 @@ Public Class EstimateListTests
             s.dgvLim.EndEdit()
             Assert.Equal(-3.5, CDbl(Scalar("SELECT [_Qnt] FROM DefLim WHERE ID_Lim=2")))
             s.dgvLim.CurrentCell = LimRow(s, 2).Cells("_Tip")
-            Application.DoEvents()
+            Pump()
             Assert.True(s.cbUnitL.Visible)
             s.cbUnitL.SelectedIndex = 1
             Assert.Equal("р", Scalar("SELECT [_Tip] FROM DefLim WHERE ID_Lim=2"))
@@ -275,7 +297,7 @@ Public Class EstimateListTests
             Dim l = OpenList(Main())
             Pick(l, "3", "25")
             l.m2SmetaView.PerformClick()
-            Application.DoEvents()
+            Pump()
             Dim v = l.MdiParent.MdiChildren.OfType(Of frmViewtSmeta).Single()
             Dim arts = Function() String.Join(" ", v.dgvDef.Rows.Cast(Of DataGridViewRow).Where(Function(r) Not r.IsNewRow).Select(Function(r) r.Cells("ID_Art").Value))
             Assert.Equal("Смета 3/25", v.tvProd.Nodes(0).Text)

@@ -64,6 +64,13 @@ Public Module TestBase
         Return dt
     End Function
 
+    ' The waiting messages, then the idle handlers, as the program's message loop runs them (Mono's
+    ' DoEvents raises no Idle).
+    Public Sub Pump()
+        Application.DoEvents()
+        Application.RaiseIdle(EventArgs.Empty)
+    End Sub
+
 End Module
 
 ''' <summary>
