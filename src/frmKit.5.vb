@@ -425,7 +425,7 @@ Partial Public Class frmKit
                 oldVarPrm = ""
             End If
             ' The new row is the blank row fillDTPrm adds, the one without a parameter.
-            flgNewRowPrm = IsDBNull(dgvPrm.CurrentRow.Cells("ID_Param").Value)
+            flgNewRowPrm = Convert.ToString(dgvPrm.CurrentRow.Cells("ID_Param").Value) = ""
             ' The grid stays read-only; edits go through cbParam and cbPrmVal laid over the cell.
             dgvPrm.ReadOnly = True
             If Flag Then

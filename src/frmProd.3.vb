@@ -610,7 +610,7 @@ Private Sub dgvPrm_CellEnter(ByVal sender As Object, ByVal e As System.Windows.F
     End If
 
     ' The new row is the blank row fillDTPrm adds, the one without a parameter.
-    flgNewRowPrm = IsDBNull(dgvPrm.CurrentRow.Cells("ID_Param").Value)
+    flgNewRowPrm = Convert.ToString(dgvPrm.CurrentRow.Cells("ID_Param").Value) = ""
     ' The grid stays read-only. Values are changed only through the combos laid over its cells.
     dgvPrm.ReadOnly = True
     ' Flag is cleared while cbParam.Text is set and restored afterwards. While it is False, this

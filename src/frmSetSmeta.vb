@@ -278,7 +278,7 @@ Public Class frmSetSmeta
         If Flag Then
             If Me.ContainsFocus AndAlso dgvLim.ContainsFocus Then
                 ' The new row is the blank row DGVFillLimit adds, the one without a limit.
-                flgNewRow = IsDBNull(dgvLim.CurrentRow.Cells("ID_Lim").Value)
+                flgNewRow = Convert.ToString(dgvLim.CurrentRow.Cells("ID_Lim").Value) = ""
                 dgvLim.ReadOnly = True
                 Flag = False
                 If flgNewRow Then
