@@ -400,7 +400,10 @@ Public Class frmSetSmeta
                     DGVFillLimit()
                     flgNewRow = False
                     cbNameL.Visible = False
-                    dgvLim.CurrentCell = dgvLim.CurrentRow.Cells("_Qnt")
+                    ' The refilled grid is back on its first row: the new limit's quantity is entered with the
+                    ' grid focused, so that CellEnter opens it for typing (Mono raises none when the grid gets the focus).
+                    dgvLim.Focus()
+                    dgvLim.CurrentCell = dgvLim.Rows.Cast(Of DataGridViewRow)().First(Function(r) Convert.ToString(r.Cells("ID_Lim").Value) = id_l).Cells("_Qnt")
                     dgvLim.CurrentCell.Selected = True
                 End If
             ElseIf cbNameL.Text <> dgvLim.CurrentRow.Cells("_Lim").Value.ToString Then

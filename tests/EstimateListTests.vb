@@ -267,6 +267,9 @@ Public Class EstimateListTests
             Pump()
             Assert.Equal("Скидка", Scalar("SELECT [_Name] FROM DefLim WHERE ID_Lim=2 AND ID_Def=3 AND ID_Year=25"))
             Assert.Equal("Доставка;Скидка;", String.Join(";", s.dgvLim.Rows.Cast(Of DataGridViewRow).Select(Function(r) Convert.ToString(r.Cells("_Lim").Value))))
+            ' The new limit's quantity is current and open for typing.
+            Assert.Same(LimRow(s, 2).Cells("_Qnt"), s.dgvLim.CurrentCell)
+            Assert.False(s.dgvLim.ReadOnly)
             s.dgvLim.Focus()
             s.dgvLim.CurrentCell = LimRow(s, 2).Cells("_Qnt")
             s.dgvLim.BeginEdit(True)

@@ -44,6 +44,7 @@ Public Module TestBase
         For Each r In rows : QueryEdit(r, True) : Next
         If Not m.Visible Then
             Dim ini = Environment.GetFolderPath(Environment.SpecialFolder.CommonApplicationData) & "\SOLVIBEX\AlmeLia\Base.ini"
+            IO.Directory.CreateDirectory(IO.Path.GetDirectoryName(ini.Replace("\", "/")))
             Dim keep = If(IO.File.Exists(ini), IO.File.ReadAllText(ini), Nothing)
             IO.File.WriteAllText(ini, base & vbLf)
             m.Show()
