@@ -6,7 +6,6 @@ Public Class CatalogTests
     ''' <summary>The program started on a base as a user starts it; closing it runs Файл → Выход.</summary>
     Private NotInheritable Class Program
         Implements IDisposable
-        Public Shared ReadOnly Ini As String = Environment.GetFolderPath(Environment.SpecialFolder.CommonApplicationData) & "\SOLVIBEX\AlmeLia\Base.ini"
         Private ReadOnly Keep As String = If(IO.File.Exists(Ini), IO.File.ReadAllText(Ini), Nothing)
         Public ReadOnly Main As frmMain
 
@@ -89,7 +88,7 @@ Public Class CatalogTests
             p.Main.m2File_Exit.PerformClick()
             Application.DoEvents()
             ' Файл → Выход keeps the chosen base for the next start.
-            Assert.Equal(other, IO.File.ReadAllLines(Program.Ini)(0))
+            Assert.Equal(other, IO.File.ReadAllLines(Ini)(0))
         End Using
     End Sub
 

@@ -8,7 +8,6 @@ Imports ClosedXML.Excel
 Public Class ExcelTests
     Implements IDisposable
 
-    Private Shared ReadOnly Ini As String = Environment.GetFolderPath(Environment.SpecialFolder.CommonApplicationData) & "\SOLVIBEX\AlmeLia\Base.ini"
     Private ReadOnly KeepIni As String = If(IO.File.Exists(Ini), IO.File.ReadAllText(Ini), Nothing)
     Private ReadOnly KeepDir As String = Environment.CurrentDirectory
     Private ReadOnly Dir As String = IO.Directory.CreateDirectory(IO.Path.Combine(IO.Path.GetTempPath(), "almelia-xl-" & Guid.NewGuid().ToString("N"))).FullName

@@ -3,11 +3,8 @@
 <Collection("forms")>
 Public Class StartTests
 
-    Private Shared ReadOnly Ini As String = Environment.GetFolderPath(Environment.SpecialFolder.CommonApplicationData) & "\SOLVIBEX\AlmeLia\Base.ini"
-
     Friend Shared Function Start(base As String, dlg As Dialogs) As frmMain
-        IO.Directory.CreateDirectory(IO.Path.GetDirectoryName(Ini.Replace("\", "/")))
-        IO.File.WriteAllText(Ini, base & vbLf)
+        WriteIni(base)
         Dim f As New frmMain
         f.Show()
         Application.DoEvents()

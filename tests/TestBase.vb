@@ -12,6 +12,15 @@ Public Module TestBase
         Return d.FullName
     End Function
 
+    ''' <summary>Base.ini, where the program reads its base's path at the start (/usr/share under Mono).</summary>
+    Public ReadOnly Ini As String = Environment.GetFolderPath(Environment.SpecialFolder.CommonApplicationData) & "\SOLVIBEX\AlmeLia\Base.ini"
+
+    ''' <summary>Points Base.ini at a base, making its folder on a new machine.</summary>
+    Public Sub WriteIni(base As String)
+        IO.Directory.CreateDirectory(IO.Path.GetDirectoryName(Ini.Replace("\", "/")))
+        IO.File.WriteAllText(Ini, base & vbLf)
+    End Sub
+
     ''' <summary>A new base file, made as the README says: sqlite3 file &lt; src/Schema.sql.</summary>
     Public Function NewBase() As String
         Dim file = IO.Path.Combine(IO.Path.GetTempPath(), "almelia-" & Guid.NewGuid().ToString("N") & ".sdf")
@@ -43,13 +52,11 @@ Public Module TestBase
         Dim base = UseNewBase()
         For Each r In rows : QueryEdit(r, True) : Next
         If Not m.Visible Then
-            Dim ini = Environment.GetFolderPath(Environment.SpecialFolder.CommonApplicationData) & "\SOLVIBEX\AlmeLia\Base.ini"
-            IO.Directory.CreateDirectory(IO.Path.GetDirectoryName(ini.Replace("\", "/")))
-            Dim keep = If(IO.File.Exists(ini), IO.File.ReadAllText(ini), Nothing)
-            IO.File.WriteAllText(ini, base & vbLf)
+            Dim keep = If(IO.File.Exists(Ini), IO.File.ReadAllText(Ini), Nothing)
+            WriteIni(base)
             m.Show()
             Application.DoEvents()
-            If keep IsNot Nothing Then IO.File.WriteAllText(ini, keep)
+            If keep IsNot Nothing Then IO.File.WriteAllText(Ini, keep)
         End If
         Return m
     End Function
