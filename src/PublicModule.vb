@@ -147,10 +147,14 @@ Module PublicModule
         DA.Fill(DT)
     End Function
 
-    Public Function QueryEdit(ByVal strQuery As String, ByVal ClosedCN As Boolean) As Boolean
+    Public Function QueryEdit(ByVal strQuery As String, ByVal ClosedCN As Boolean, ByVal ParamArray Values() As Object) As Boolean
         QueryEdit = True
         Dim sqlcmd As System.Data.SqlServerCe.SqlCeCommand
         sqlcmd = New System.Data.SqlServerCe.SqlCeCommand(strQuery, CN)
+        ' Values go to the parameters @p0, @p1, ... of the statement, in that order.
+        For I As Integer = 0 To Values.Length - 1
+            sqlcmd.Parameters.AddWithValue("@p" & I, Values(I))
+        Next
         Try
             If CN.State = ConnectionState.Closed Then
                 CN.Open()

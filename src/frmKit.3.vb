@@ -83,7 +83,8 @@ Partial Public Class frmKit
         My.Settings.SetKitCol3 = dgvKit.Columns(3).Width
         My.Settings.SetKitCol4 = dgvKit.Columns(4).Width
 
-        If dgvKitItem.Rows.Count = 0 Then Exit Sub
+        ' dgvKitItem has columns once a kit's items have been loaded (FillDTKitItem), even with none.
+        If dgvKitItem.ColumnCount < 8 Then Exit Sub
 
         My.Settings.SetKitItemCol1 = dgvKitItem.Columns(1).Width
         My.Settings.SetKitItemCol4 = dgvKitItem.Columns(4).Width

@@ -9,10 +9,12 @@ Partial Public Class frmKit
 #Region "Сохранение единичное в базу"
     ''' <summary>
     ''' Each field is saved to KitList and copied into the matching dgvKitItem cell when focus
-    ''' leaves it, not on each keystroke.
+    ''' leaves it, not on each keystroke. The box's text is read as a number first, so a cleared
+    ''' box holds 0 and pasted text only the number it starts with.
     ''' </summary>
     Private Sub tbBm_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles tbBm.Leave
         If Flag Then
+            sender.Text = Val(sender.Text)
             SaveInBaseNumberKitList("_Bm", sender.Text)
             dgvKitItem.CurrentRow.Cells("_Bm").Value = sender.Text
         End If
@@ -30,12 +32,14 @@ Partial Public Class frmKit
     End Sub
     Private Sub tbStep_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles tbStep.Leave
         If Flag Then
+            sender.Text = Val(sender.Text)
             SaveInBaseNumberKitList("_Step", sender.Text)
             dgvKitItem.CurrentRow.Cells("_Step").Value = sender.Text
         End If
     End Sub
     Private Sub tbCut_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles tbCut.Leave
         If Flag Then
+            sender.Text = Val(sender.Text)
             SaveInBaseNumberKitList("_Cut", sender.Text)
             dgvKitItem.CurrentRow.Cells("_Cut").Value = sender.Text
         End If
@@ -57,6 +61,7 @@ Partial Public Class frmKit
     End Sub
     Private Sub tbHmin_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles tbHmin.Leave
         If Flag Then
+            sender.Text = Val(sender.Text)
             SaveInBaseNumberKitList("_minH", sender.Text)
             dgvKitItem.CurrentRow.Cells("_minH").Value = sender.Text
         End If
@@ -72,6 +77,7 @@ Partial Public Class frmKit
 
     Private Sub tbHmax_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles tbHmax.Leave
         If Flag Then
+            sender.Text = Val(sender.Text)
             SaveInBaseNumberKitList("_maxH", sender.Text)
             dgvKitItem.CurrentRow.Cells("_maxH").Value = sender.Text
         End If
@@ -85,6 +91,7 @@ Partial Public Class frmKit
     End Sub
     Private Sub tbBmin_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles tbBmin.Leave
         If Flag Then
+            sender.Text = Val(sender.Text)
             SaveInBaseNumberKitList("_minB", sender.Text)
             dgvKitItem.CurrentRow.Cells("_minB").Value = sender.Text
         End If
@@ -99,6 +106,7 @@ Partial Public Class frmKit
 
     Private Sub tbBmax_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles tbBmax.Leave
         If Flag Then
+            sender.Text = Val(sender.Text)
             SaveInBaseNumberKitList("_maxB", sender.Text)
             dgvKitItem.CurrentRow.Cells("_maxB").Value = sender.Text
         End If
@@ -113,6 +121,7 @@ Partial Public Class frmKit
 
     Private Sub tbLmin_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles tbLmin.Leave
         If Flag Then
+            sender.Text = Val(sender.Text)
             SaveInBaseNumberKitList("_minL", sender.Text)
             dgvKitItem.CurrentRow.Cells("_minL").Value = sender.Text
         End If
@@ -127,6 +136,7 @@ Partial Public Class frmKit
 
     Private Sub tbLmax_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles tbLmax.Leave
         If Flag Then
+            sender.Text = Val(sender.Text)
             SaveInBaseNumberKitList("_maxL", sender.Text)
             dgvKitItem.CurrentRow.Cells("_maxL").Value = sender.Text
         End If
@@ -191,6 +201,7 @@ Partial Public Class frmKit
     End Sub
     Private Sub tbStepH_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles tbStepH.Leave
         If Flag Then
+            sender.Text = Val(sender.Text)
             SaveInBaseNumberKitList("_StepH", sender.Text)
             dgvKitItem.CurrentRow.Cells("_StepH").Value = sender.Text
         End If
@@ -204,6 +215,7 @@ Partial Public Class frmKit
     End Sub
     Private Sub tbStepB_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles tbStepB.Leave
         If Flag Then
+            sender.Text = Val(sender.Text)
             SaveInBaseNumberKitList("_StepB", sender.Text)
             dgvKitItem.CurrentRow.Cells("_StepB").Value = sender.Text
         End If
@@ -217,6 +229,7 @@ Partial Public Class frmKit
     End Sub
     Private Sub tbStepL_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles tbStepL.Leave
         If Flag Then
+            sender.Text = Val(sender.Text)
             SaveInBaseNumberKitList("_StepL", sender.Text)
             dgvKitItem.CurrentRow.Cells("_StepL").Value = sender.Text
         End If
@@ -230,6 +243,7 @@ Partial Public Class frmKit
     End Sub
     Private Sub tbPlusB_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles tbPlusB.Leave
         If Flag Then
+            sender.Text = Val(sender.Text)
             SaveInBaseNumberKitList("_PlusB", sender.Text)
             dgvKitItem.CurrentRow.Cells("_PlusB").Value = sender.Text
         End If
@@ -327,6 +341,7 @@ Partial Public Class frmKit
     End Sub
     Private Sub tbLkmP_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles tbCurve.Leave
         If Flag Then
+            sender.Text = Val(sender.Text)
             SaveInBaseNumberKitList("_Curve", sender.Text)
             dgvKitItem.CurrentRow.Cells("_Curve").Value = sender.Text
         End If
@@ -340,6 +355,7 @@ Partial Public Class frmKit
     End Sub
     Private Sub tbP_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles tbP.Leave
         If Flag Then
+            sender.Text = Val(sender.Text)
             SaveInBaseNumberKitList("_P", sender.Text)
             dgvKitItem.CurrentRow.Cells("_P").Value = sender.Text
         End If
@@ -353,8 +369,9 @@ Partial Public Class frmKit
     End Sub
     Private Sub tbLkmS_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles tbS.Leave
         If Flag Then
-            ' The box uses a comma as separator, but the value goes into the SQL text as a number,
-            ' so the comma becomes a period here. "2,5" is shown as 2,5 and stored as 2.5.
+            ' The box uses a comma as separator, but the value goes to the base as a number, so the
+            ' comma becomes a period here. "2,5" is shown as 2,5 and stored as 2.5.
+            sender.Text = Val(Replace(sender.Text, ",", "."))
             SaveInBaseNumberKitList("_S", Replace(sender.Text, ",", "."))
             dgvKitItem.CurrentRow.Cells("_S").Value = sender.Text
         End If
@@ -385,8 +402,8 @@ Partial Public Class frmKit
         QueryEdit("UPDATE KitList SET [" & Pole & "]='" & Replace(tText, "'", "''") & "' WHERE [ID_Kit]='" & Replace(ID_Kit, "'", "''") & "' AND [ID_Art]='" & Replace(ID_Art, "'", "''") & "' AND [ID_Item]=" & ID_Item, True)
     End Sub
     ''' <summary>
-    ''' tNum goes into the statement unquoted, as a numeric literal, so callers pass only digits or
-    ''' a period-separated number. The row is picked by ID_Kit and ID_Art as quoted text and by
+    ''' tNum goes to the statement as its parameter, so callers pass only digits or a
+    ''' period-separated number. The row is picked by ID_Kit and ID_Art as quoted text and by
     ''' ID_Item unquoted. dgvKitItem must have a current row.
     ''' </summary>
     Private Sub SaveInBaseNumberKitList(ByVal Pole As String, ByVal tNum As String)
@@ -394,7 +411,7 @@ Partial Public Class frmKit
         ID_Kit = dgvKitItem.CurrentRow.Cells("ID_Kit").Value
         ID_Art = dgvKitItem.CurrentRow.Cells("ID_Art").Value
         ID_Item = dgvKitItem.CurrentRow.Cells("ID_Item").Value.ToString
-        QueryEdit("UPDATE KitList SET [" & Pole & "]=" & tNum & " WHERE [ID_Kit]='" & Replace(ID_Kit, "'", "''") & "' AND [ID_Art]='" & Replace(ID_Art, "'", "''") & "' AND [ID_Item]=" & ID_Item, True)
+        QueryEdit("UPDATE KitList SET [" & Pole & "]=@p0 WHERE [ID_Kit]='" & Replace(ID_Kit, "'", "''") & "' AND [ID_Art]='" & Replace(ID_Art, "'", "''") & "' AND [ID_Item]=" & ID_Item, True, tNum)
     End Sub
     Public Sub TabManager(ByVal TabPageName As Control, ByVal ShowHide_True_False As Boolean, ByVal Index As Integer)
         If ShowHide_True_False Then

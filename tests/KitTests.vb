@@ -264,6 +264,22 @@ Public Class KitTests
         Assert.Equal("", Row("SELECT * FROM KitParam"))
     End Sub
 
+    ' Text pasted past a box's key filter, or a cleared box, is saved as its number (0 when cleared)
+    ' and shown so in the box and the item's row.
+    <Fact>
+    Public Sub PastedOrClearedBoxIsSavedAsItsNumber()
+        Dim f = Kits(Catalogue, {Item("KA", "M1", 1, "m")})
+        Enter(f.dgvKit, Idx(f.dgvKit, "KA"), 1)
+        Using dlg As New Dialogs()
+            f.tbStep.Text = "300 mm" : Raise(f.tbStep, "OnLeave", EventArgs.Empty)
+            f.tbCut.Text = "5" : Raise(f.tbCut, "OnLeave", EventArgs.Empty)
+            f.tbCut.Text = "" : Raise(f.tbCut, "OnLeave", EventArgs.Empty)
+            Assert.Empty(dlg.Messages)
+        End Using
+        Assert.Equal("300,0", Row("SELECT _Step, _Cut FROM KitList"))
+        Assert.Equal("300|0|300|0", String.Join("|", f.tbStep.Text, f.tbCut.Text, f.dgvKitItem.CurrentRow.Cells("_Step").Value, f.dgvKitItem.CurrentRow.Cells("_Cut").Value))
+    End Sub
+
     <Fact>
     Public Sub CalculationSettingsAndConditionComeBackAfterReopening()
         Dim f = Kits(Catalogue, {Item("KA", "M1", 1, "m"), "INSERT INTO Param VALUES (1,'Цвет','True')",
