@@ -88,7 +88,7 @@ A:
         ' Заполняем таблицу Состав выбранной смет изделия и детали
         If QueryDT("SELECT d.ID_Art,d.ID_Item,a._Tip,a._Name,a._Unit,d._Qnt,a._Price FROM DefKit AS d INNER JOIN " &
                    "Art as a ON d.ID_Art=a.ID_Art WHERE d.ID_Def=" & sDf & " AND d.ID_Year=" & sYr & " AND d.ID_Prod=" & sI & " AND d.ID_Part=" & sD &
-                   "UNION SELECT d.ID_Art,d.ID_Item,'k',k._Name,'',d._Qnt,0 FROM DefKit AS d INNER JOIN " &
+                   " UNION SELECT d.ID_Art,d.ID_Item,'k',k._Name,'',d._Qnt,0 FROM DefKit AS d INNER JOIN " &
                    "Kit as k ON d.ID_Art=k.ID_Kit WHERE d.ID_Def=" & sDf & " AND d.ID_Year=" & sYr & " AND d.ID_Prod=" & sI & " AND d.ID_Part=" & sD &
                    " ORDER BY d.ID_Art ", DT_DefKit, True) = True Then
             ' The grid is bound only when QueryDT returns True; otherwise it keeps its previous
@@ -470,13 +470,13 @@ A:
 #Region " H,B,L "
     Private Sub tbH_Enter(sender As Object, e As EventArgs) Handles tbH.Enter
         ' Запоминаем значение в ячейке до редактирования
-        oldVar = tbH.Text
+        oldVar = Val(tbH.Text)
     End Sub
 
     Private Sub tbH_Leave(sender As Object, e As EventArgs) Handles tbH.Leave
         If tbH.Text = "" Or Val(tbH.Text) = 0 Then
             tbH.Text = oldVar
-        ElseIf oldVar <> tbH.Text Then
+        ElseIf oldVar <> Val(tbH.Text) Then
             tbH_Edit()
         End If
     End Sub

@@ -16,13 +16,13 @@ End Sub
 Private Sub tbB_Enter(ByVal sender As Object, ByVal e As System.EventArgs) Handles tbB.Enter
     ' The value on entry is kept so an empty or zero entry can be reverted, and an unchanged one
     ' is not written.
-    oldVar = CDbl(tbB.Text)
+    oldVar = Val(tbB.Text)
 End Sub
 Private Sub tbB_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles tbB.Leave
     ' A zero or blank dimension is never saved. The previous value comes back instead.
     If tbB.Text = "" Or Val(tbB.Text) = 0 Then
         tbB.Text = oldVar
-    ElseIf oldVar <> CDbl(tbB.Text) Then
+    ElseIf oldVar <> Val(tbB.Text) Then
         tbB_Edit()
     End If
 End Sub
@@ -41,12 +41,12 @@ End Sub
 
 '================================================
 Private Sub tbL_Enter(ByVal sender As Object, ByVal e As System.EventArgs) Handles tbL.Enter
-    oldVar = CDbl(tbL.Text)
+    oldVar = Val(tbL.Text)
 End Sub
 Private Sub tbL_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles tbL.Leave
     If tbL.Text = "" Or Val(tbL.Text) = 0 Then
         tbL.Text = oldVar
-    ElseIf oldVar <> CDbl(tbL.Text) Then
+    ElseIf oldVar <> Val(tbL.Text) Then
         tbL_Edit()
     End If
 End Sub
@@ -335,7 +335,7 @@ Public Sub LoadKit()
             Else
                 If sUnGrp = "0" Then
                     sSQL = "SELECT [ID_Kit],[_Name],'' FROM Kit WHERE [ID_Grp]=" & sGrp & _
-                            "AND [_CalcBy]='False'" & _
+                            " AND [_CalcBy]='False'" & _
                             " ORDER BY [_Name]"
                 Else
                     sSQL = "SELECT [ID_Kit],[_Name],'' FROM Kit WHERE [ID_Grp]=" & sGrp & _
@@ -402,8 +402,8 @@ Private Sub AddKit()
     Dim newItemID As Integer
 
     If Not QueryDT("SELECT * FROM KitParam WHERE [ID_Kit]='" & sKit & "'", dtK, False) Then Exit Sub
-    ' At level 0 a kit that has parameters is rejected.
-    If Not tvProduct.SelectedNode.Level <> 0 Then
+    ' At level 0 (sI "0", as the INSERT below takes it) a kit that has parameters is rejected.
+    If sI = "0" Then
 
         If dtK.Rows.Count > 0 Then
             MsgBox("Невозможно вставить набор с параметрами на уровне заказа!", MsgBoxStyle.Critical)
@@ -412,7 +412,7 @@ Private Sub AddKit()
 
     End If
     'проверка на наличие параметров у изделия при добавлении набора с параметрами
-    If Not tvProduct.SelectedNode.Level > 0 Then GoTo 11
+    If sI = "0" Then GoTo 11
     If Not QueryDT("SELECT * FROM ProdPrm WHERE [ID_Def]=" & sDf & " AND [ID_Year]=" & sYr & " AND [ID_Prod]=" & sI, dtP, False) Then
         Exit Sub
     Else

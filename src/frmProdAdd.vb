@@ -76,7 +76,7 @@ Partial Public Class frmProd
     Private Sub m2Prod_LoadPart_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles m2Prod_LoadPart.Click
         ' Loading parts needs a product context, so the root is excluded. ModuleExcel keeps its
         ' own estimate and year, which must be set before the call.
-        If Not Me.tvProduct.SelectedNode.Level = 0 Then
+        If Not IsNothing(Me.tvProduct.SelectedNode) AndAlso Not Me.tvProduct.SelectedNode.Level = 0 Then
             ModuleExcel.sDf = sDf
             ModuleExcel.sYr = sYr
             LoadPartFromExcel(sI)
@@ -192,7 +192,6 @@ Partial Public Class frmProd
                 SumDef()
                 SumProd()
                 SumPart()
-                Exit Sub
             Else                                            'Part
                 sI = selProd(e.Node.Name)
                 sD = selPart(e.Node.Name)
@@ -237,7 +236,7 @@ Partial Public Class frmProd
     End Sub
 
     Private Sub tvProduct_LostFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles tvProduct.LostFocus
-        Me.tvProduct.SelectedNode.BackColor = Color.LightGreen
+        If Not IsNothing(Me.tvProduct.SelectedNode) Then Me.tvProduct.SelectedNode.BackColor = Color.LightGreen
     End Sub
 
 #End Region
@@ -260,7 +259,7 @@ Partial Public Class frmProd
     End Sub
 
     Private Sub cntMenuLoadPartExcel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cntMenuLoadPartExcel.Click
-        If Not Me.tvProduct.SelectedNode.Level = 0 Then
+        If Not IsNothing(Me.tvProduct.SelectedNode) AndAlso Not Me.tvProduct.SelectedNode.Level = 0 Then
             ModuleExcel.sDf = sDf
             ModuleExcel.sYr = sYr
             LoadPartFromExcel(sI)
@@ -424,7 +423,7 @@ Partial Public Class frmProd
     ''' Parts can only be added while a product node (level 1) is selected.
     ''' </summary>
     Private Sub PartAdd()
-        If tvProduct.SelectedNode.Level = 1 Then
+        If Not IsNothing(tvProduct.SelectedNode) AndAlso tvProduct.SelectedNode.Level = 1 Then
             Dim _DT As New DataTable
             Dim sMax, sRt As String
             sMax = "" : sRt = ""
@@ -570,12 +569,13 @@ Partial Public Class frmProd
 #Region "ValueParam check"
     ''' <summary>
     ''' The cast assumes the editing control is a text box. The key filter is attached each time
-    ''' editing starts.
+    ''' editing starts, after the one attached before is taken off: the grid reuses its control.
     ''' </summary>
     Private Sub dgvDefKit_EditingControlShowing(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewEditingControlShowingEventArgs) Handles dgvDefKit.EditingControlShowing
         Dim tb As DataGridViewTextBoxEditingControl = e.Control
 
         ' Add an event handler to the control.
+        RemoveHandler tb.KeyPress, AddressOf TextCell_KeyPress
         AddHandler tb.KeyPress, AddressOf TextCell_KeyPress
     End Sub
     ''' <summary>
