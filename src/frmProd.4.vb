@@ -85,7 +85,7 @@ Partial Public Class frmProd
             Dim ID_Param As String = dgvPrm.CurrentRow.Cells("ID_Param").Value.ToString
             Flag = False
 
-            If Not QueryDT("SELECT * FROM ParamVal WHERE [ID_Param]=" & ID_Param & " ORDER BY [_Value] ASC", DT_ValPrm, True) Then Exit Sub
+            If Not QueryDT("SELECT * FROM ParamVal WHERE [ID_Param]=" & ID_Param & " ORDER BY [_Value] ASC", DT_ValPrm, True) Then Flag = True : Exit Sub
             cbPrmVal.DataSource = DT_ValPrm
             cbPrmVal.DisplayMember = "_Value"
             cbPrmVal.ValueMember = "ID_Val"

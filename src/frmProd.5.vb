@@ -65,7 +65,7 @@ Partial Public Class frmProd
                     If uStepL = 0 Then
                         oResult = DR("_Qnt") * (2 * (dB + dL) - DR("_Cut")) / 1000
                     Else
-                        oResult = DR("_Qnt") * Math.Ceiling((2 * (dB + dL) - DR("_Cut")) / uStepL / 1000)
+                        oResult = DR("_Qnt") * Math.Ceiling((2 * (dB + dL) - DR("_Cut")) / uStepL)
                     End If
                 Case "площади B*L"
                     oResult = dB * dL * DR("_Qnt") / 1000000
@@ -93,7 +93,13 @@ Partial Public Class frmProd
                     ' Int floors the strips per board, because plain assignment would round. With
                     ' _Bm 200, dB 45 and _PlusB 5, 200 / 50 gives 4 strips; _Qnt 10 then needs 2.5
                     ' boards.
-                    uBrdB = Int(DR("_Bm") / (dB + DR("_PlusB")))
+                    ' A part no wider than the board but too wide once the allowance is added still
+                    ' takes one strip per board, as in case 2.
+                    If dB <= DR("_Bm") And dB + DR("_PlusB") > DR("_Bm") Then
+                        uBrdB = 1
+                    Else
+                        uBrdB = Int(DR("_Bm") / (dB + DR("_PlusB")))
+                    End If
                     uBrdLA = DR("_Qnt") / uBrdB
                     oResult = uBrdLA * DR("_Bm") * dL / 1000000
                 Case 1
@@ -106,10 +112,10 @@ Partial Public Class frmProd
                     If dB > DR("_Bm") Then
                         MsgBox("Деталь шире доски!", MsgBoxStyle.Critical)
                     Else
-                        ' A part narrower than the board but too wide once the allowance is added
+                        ' A part no wider than the board but too wide once the allowance is added
                         ' still takes one strip per board. Without this, Int(150 / 153) for _Bm
                         ' 150, dB 148 and _PlusB 5 would give 0.
-                        If dB < DR("_Bm") And dB + DR("_PlusB") > DR("_Bm") Then
+                        If dB <= DR("_Bm") And dB + DR("_PlusB") > DR("_Bm") Then
                             uBrdB = 1
                         Else
                             uBrdB = Int(DR("_Bm") / (dB + DR("_PlusB")))

@@ -7,9 +7,10 @@ Partial Public Class frmProd
 
     ''' <summary>
     ''' Writes each expanded kit item to DefList under the given product and part. Coefficients and
-    ''' quantities are looked up per item in the same way as for plain articles in Recount.
+    ''' quantities are looked up per item in the same way as for plain articles in Recount. Returns
+    ''' False when an insert fails.
     ''' </summary>
-    Private Sub KitInDefList(ByRef DT_Out As DataTable, ByVal ID_Kit As String, ByVal idProd As String, ByVal idPart As String)
+    Private Function KitInDefList(ByRef DT_Out As DataTable, ByVal ID_Kit As String, ByVal idProd As String, ByVal idPart As String) As Boolean
         Dim strSql As String = ""
         ' An empty table inserts nothing.
         If (DT_Out.Rows.Count > 0) Then
@@ -143,12 +144,13 @@ Partial Public Class frmProd
                     & _QntPart & ", " _
                     & _QntProd & ")"
                 '------------------
-                If Not QueryEdit(strSql, True) Then Exit Sub
+                If Not QueryEdit(strSql, True) Then Return False
             Next
         Else
 
         End If
-    End Sub
+        Return True
+    End Function
 
     Private Sub btnCalc_Click(sender As System.Object, e As System.EventArgs) Handles btnCalc.Click
         Recount()
@@ -243,7 +245,7 @@ Partial Public Class frmProd
                 '-------------------
                 If Not IsNothing(tDL2) Then
                     'KIT INS
-                    KitInDefList(tDL2, ID_Art, ID_Prod, ID_Part)
+                    If Not KitInDefList(tDL2, ID_Art, ID_Prod, ID_Part) Then Exit Sub
                     '-----------------------
                 End If
             Else

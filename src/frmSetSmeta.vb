@@ -94,18 +94,18 @@ Public Class frmSetSmeta
     End Sub
 
     Private Sub tbKMat_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles tbKMat.Leave
-        If QueryEdit("UPDATE Customer SET [K_Mat]=" & Str(CDbl(tbKMat.Text)) & " WHERE (ID_Def=" & sDf & " and ID_Year=" & sYr & ")", True) Then
+        If IsNumeric(tbKMat.Text) AndAlso QueryEdit("UPDATE Customer SET [K_Mat]=" & Str(CDbl(tbKMat.Text)) & " WHERE (ID_Def=" & sDf & " and ID_Year=" & sYr & ")", True) Then
             QueryEdit("UPDATE DefList SET [K_Def]=" & Str(CDbl(tbKMat.Text)) & " WHERE [ID_Def]=" & sDf & " AND [ID_Year]=" & sYr & " AND [_Tip]='m'", True)
         End If
     End Sub
     Private Sub tbKWork_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles tbKWork.Leave
-        If QueryEdit("UPDATE Customer SET [K_Work]=" & Str(CDbl(tbKWork.Text)) & " WHERE (ID_Def=" & sDf & " and ID_Year=" & sYr & ")", True) Then
+        If IsNumeric(tbKWork.Text) AndAlso QueryEdit("UPDATE Customer SET [K_Work]=" & Str(CDbl(tbKWork.Text)) & " WHERE (ID_Def=" & sDf & " and ID_Year=" & sYr & ")", True) Then
             QueryEdit("UPDATE DefList SET [K_Def]=" & Str(CDbl(tbKWork.Text)) & " WHERE [ID_Def]=" & sDf & " AND [ID_Year]=" & sYr & " AND [_Tip]='w'", True)
         End If
     End Sub
 
     Private Sub tbKExp_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles tbKExp.Leave
-        If QueryEdit("UPDATE Customer SET [K_Exp]=" & Str(CDbl(tbKExp.Text)) & " WHERE (ID_Def=" & sDf & " and ID_Year=" & sYr & ")", True) Then
+        If IsNumeric(tbKExp.Text) AndAlso QueryEdit("UPDATE Customer SET [K_Exp]=" & Str(CDbl(tbKExp.Text)) & " WHERE (ID_Def=" & sDf & " and ID_Year=" & sYr & ")", True) Then
             QueryEdit("UPDATE DefList SET [K_Def]=" & Str(CDbl(tbKExp.Text)) & " WHERE [ID_Def]=" & sDf & " AND [ID_Year]=" & sYr & " AND [_Tip]='e'", True)
         End If
     End Sub
@@ -129,13 +129,13 @@ Public Class frmSetSmeta
     End Sub
 
     Private Sub tbKdfMat_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles tbKdfMat.Leave
-        QueryEdit("UPDATE Customer SET [Kdf_Mat]=" & Str(CDbl(tbKdfMat.Text)) & " WHERE (ID_Def=" & sDf & " and ID_Year=" & sYr & ")", True)
+        If IsNumeric(tbKdfMat.Text) Then QueryEdit("UPDATE Customer SET [Kdf_Mat]=" & Str(CDbl(tbKdfMat.Text)) & " WHERE (ID_Def=" & sDf & " and ID_Year=" & sYr & ")", True)
     End Sub
     Private Sub tbKdfWork_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles tbKdfWork.Leave
-        QueryEdit("UPDATE Customer SET [Kdf_Work]=" & Str(CDbl(tbKdfWork.Text)) & " WHERE (ID_Def=" & sDf & " and ID_Year=" & sYr & ")", True)
+        If IsNumeric(tbKdfWork.Text) Then QueryEdit("UPDATE Customer SET [Kdf_Work]=" & Str(CDbl(tbKdfWork.Text)) & " WHERE (ID_Def=" & sDf & " and ID_Year=" & sYr & ")", True)
     End Sub
     Private Sub tbKdfExp_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles tbKdfExp.Leave
-        QueryEdit("UPDATE Customer SET [Kdf_Exp]=" & Str(CDbl(tbKdfExp.Text)) & " WHERE (ID_Def=" & sDf & " and ID_Year=" & sYr & ")", True)
+        If IsNumeric(tbKdfExp.Text) Then QueryEdit("UPDATE Customer SET [Kdf_Exp]=" & Str(CDbl(tbKdfExp.Text)) & " WHERE (ID_Def=" & sDf & " and ID_Year=" & sYr & ")", True)
     End Sub
 
     Private Sub tbKMat_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles tbKMat.KeyPress
@@ -244,6 +244,7 @@ Public Class frmSetSmeta
     'Лимиты
     Private Sub dgvLimit_EditingControlShowing(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewEditingControlShowingEventArgs) Handles dgvLim.EditingControlShowing
         Dim tbx As DataGridViewTextBoxEditingControl = CType(e.Control, DataGridViewTextBoxEditingControl)
+        RemoveHandler tbx.KeyPress, AddressOf TextCell_KeyPress
         AddHandler tbx.KeyPress, AddressOf TextCell_KeyPress
     End Sub
     Private Sub TextCell_KeyPress(ByVal sender As Object, ByVal e As KeyPressEventArgs)

@@ -207,6 +207,8 @@ Public Class EstimateListTests
             Enter(s.tbKMat, "1,5", s.tbKWork)
             Enter(s.tbNDS, "10", s.tbKdfMat)
             Enter(s.tbKdfMat, "2,25", s.tbNote)
+            ' A coefficient box left empty keeps the saved value.
+            Enter(s.tbKMat, "", s.tbKWork) : Enter(s.tbKdfMat, "", s.tbNote)
             s.chbInWork.Focus() : s.chbInWork.Checked = False : s.chbBlok.Focus() : s.chbBlok.Checked = True : s.tbDate.Focus()
             s.tbDate.Value = #4/7/2025# : s.tbNote.Focus()
             s.cbSetNDS.SelectedIndex = 1
