@@ -127,6 +127,7 @@ Public Class frmSetArt
         ' Columns 8 and 9 are the only ones outside the overlays and text cells, and they are
         ' hidden, so the editor here is a text box.
         Dim tb As DataGridViewTextBoxEditingControl = e.Control
+        RemoveHandler tb.KeyPress, AddressOf TextCell_KeyPress
         AddHandler tb.KeyPress, AddressOf TextCell_KeyPress
     End Sub
 
@@ -567,6 +568,9 @@ end1:
         ' Mono's grid loses or doubles the rows it adds to a bound table itself, so the row for a
         ' new article is a blank row of the table, as in frmKit.
         If QueryDT(SQL_str, DT_Art, True) Then DT_Art.Rows.Add() : dgvArt.DataSource = DT_Art
+        ' The combos laid over a cell belong to the row they were opened on, which a refill may
+        ' remove or move; they are shown again when a cell is entered.
+        cbUnit.Visible = False : cbValuta.Visible = False : cbGrp.Visible = False : cbUnGrp.Visible = False
 
     End Sub
 
@@ -613,7 +617,7 @@ end1:
 
                 Dim Id As String = dgvArt.CurrentRow.Cells("ID_Art").Value.ToString
 
-                If Not (cbUnit.Text = oldVar) Then
+                If Not (cbUnit.Text = dgvArt.CurrentRow.Cells("_Unit").Value.ToString) Then
                     If QueryEdit("UPDATE Art SET [_Unit]='" & SqlText(cbUnit.Text) & "' WHERE [ID_Art]='" & SqlText(Id) & "'", True) Then dgvArt.CurrentRow.Cells("_Unit").Value = cbUnit.Text
                 End If
 
@@ -631,7 +635,7 @@ end1:
         If Flag Then
             If Not IsNothing(dgvArt.CurrentCell) Then
 
-                If Not (cbValuta.Text = oldVar) Then
+                If Not (cbValuta.Text = dgvArt.CurrentRow.Cells("_Valut").Value.ToString) Then
 
                     Dim Price As Double
                     Dim Id As String = dgvArt.CurrentRow.Cells("ID_Art").Value.ToString
@@ -641,12 +645,24 @@ end1:
                         dgvArt.CurrentRow.Cells("_Valut").Value = cbValuta.Text
 
                         If dgvArt.CurrentRow.Cells("_Valut").Value = "$" Then
+                            ' The currency is already saved, so an empty rate only skips the _Price
+                            ' update, as for a price typed in the cell.
+                            If tbDollar.Text = "" Then
+                                MsgBox("Неверный курс!", MsgBoxStyle.Critical)
+                                Exit Sub
+                            End If
+
                             Price = dgvArt.CurrentRow.Cells("_PriceV").Value * CDbl(tbDollar.Text)
 
                             If Not QueryEdit("UPDATE Art SET [_Price]=" & Str(Price) & " WHERE [ID_Art]='" & SqlText(Id) & "'", True) Then
                                 Exit Sub
                             End If
                         ElseIf dgvArt.CurrentRow.Cells("_Valut").Value = "€" Then
+                            If tbEvro.Text = "" Then
+                                MsgBox("Неверный курс!", MsgBoxStyle.Critical)
+                                Exit Sub
+                            End If
+
                             Price = dgvArt.CurrentRow.Cells("_PriceV").Value * CDbl(tbEvro.Text)
 
                             If Not QueryEdit("UPDATE Art SET [_Price]=" & Str(Price) & " WHERE [ID_Art]='" & SqlText(Id) & "'", True) Then

@@ -195,7 +195,7 @@ Public Class frmSetTpl
 
     Private Sub dgvTpl_MouseWheel(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles dgvTpl.MouseWheel
         If Not IsNothing(Me.dgvTpl.CurrentCell) AndAlso _
-               (Me.dgvTpl.CurrentCell.ColumnIndex = 7 Or Me.dgvTpl.CurrentCell.ColumnIndex = 8) Then
+               (Me.dgvTpl.CurrentCell.ColumnIndex = 2 Or Me.dgvTpl.CurrentCell.ColumnIndex = 3) Then
 
             Me.dgvTpl.CurrentCell = Me.dgvTpl.CurrentRow.Cells("_Name") : Me.dgvTpl.CurrentCell.Selected = True
             Me.cbGrp.Visible = False : Me.cbUnGrp.Visible = False

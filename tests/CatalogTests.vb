@@ -94,7 +94,7 @@ Public Class CatalogTests
 
     <Fact>
     Public Sub ArticlesAreEditedPricedAndDeleted()
-        Using p As New Program(), dlg As New Dialogs("Yes")
+        Using p As New Program(), dlg As New Dialogs("OK", "Yes")
             Materials()
             Dim f = p.Open(Of frmSetArt)(p.Main.m2Catalog_Mat)
             Assert.Equal("A-100;B-200;C-300", Shown(f.dgvArt, "ID_Art"))
@@ -103,23 +103,34 @@ Public Class CatalogTests
             Type(f.dgvArt, Row(f.dgvArt, "ID_Art", "A-100"), "_PriceV", "12,5")
             Assert.Equal("Oak board", Scalar("SELECT [_Name] FROM Art WHERE [ID_Art]='A-100'"))
             Assert.Equal(1156.25, QuerySclrVal("SELECT [_Price] FROM Art WHERE [ID_Art]='A-100'", True))
-            ' The overlay combos: unit and currency of C-300.
+            ' The overlay combos: unit and currency of C-300, each picked again as it was on entry.
             f.dgvArt.CurrentCell = f.dgvArt.Rows(Row(f.dgvArt, "ID_Art", "C-300")).Cells("_Unit")
             Application.DoEvents()
             Assert.True(f.cbUnit.Visible)
             f.cbUnit.SelectedIndex = f.cbUnit.FindStringExact("kg")
+            f.cbUnit.SelectedIndex = f.cbUnit.FindStringExact("pcs")
             f.dgvArt.CurrentCell = f.dgvArt.Rows(Row(f.dgvArt, "ID_Art", "C-300")).Cells("_Valut")
             Application.DoEvents()
             f.tbEvro.Text = "100"
             f.cbValuta.SelectedIndex = f.cbValuta.FindStringExact("€")
-            Assert.Equal("kg", Scalar("SELECT [_Unit] FROM Art WHERE [ID_Art]='C-300'"))
             Assert.Equal(200.0, QuerySclrVal("SELECT [_Price] FROM Art WHERE [ID_Art]='C-300'", True))
+            f.cbValuta.SelectedIndex = f.cbValuta.FindStringExact("₽")
+            Assert.Equal("pcs|₽", Scalar("SELECT [_Unit] || '|' || [_Valut] FROM Art WHERE [ID_Art]='C-300'"))
+            Assert.Equal(2.0, QuerySclrVal("SELECT [_Price] FROM Art WHERE [ID_Art]='C-300'", True))
+            ' With no dollar rate the currency is saved and the price is left, after a message.
+            f.tbDollar.Text = ""
+            f.cbValuta.SelectedIndex = f.cbValuta.FindStringExact("$")
+            Assert.Equal("$", Scalar("SELECT [_Valut] FROM Art WHERE [ID_Art]='C-300'"))
+            Assert.Equal(2.0, QuerySclrVal("SELECT [_Price] FROM Art WHERE [ID_Art]='C-300'", True))
+            ' A recount refills the list, and the combo over the cell goes with it.
+            f.btnEvro.PerformClick()
+            Assert.False(f.cbValuta.Visible)
             ' Delete through the context menu, after the question; its kit lines go with it.
             Assert.True(QueryEdit("INSERT INTO KitList ([ID_Kit], [ID_Art]) VALUES ('KIT-1', 'B-200')", True))
             f.dgvArt.CurrentCell = f.dgvArt.Rows(Row(f.dgvArt, "ID_Art", "B-200")).Cells("_Name")
             f.cntMenuDelArt.PerformClick()
             Application.DoEvents()
-            Assert.Equal({"Удалить строку 'Glue'"}, dlg.Messages)
+            Assert.Equal({"Неверный курс!", "Удалить строку 'Glue'"}, dlg.Messages)
             Assert.Equal("A-100;C-300;W-1", Stored("SELECT [ID_Art] FROM Art ORDER BY [ID_Art]"))
             Assert.Equal("", Stored("SELECT [ID_Art] FROM KitList"))
             Assert.Equal("A-100;C-300", Shown(f.dgvArt, "ID_Art"))
