@@ -7,7 +7,8 @@ Public Class frmSetLim
 
     Private Sub frmSetLim_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         FillDGVLim()
-        SetDGVLim()
+        ' A failed query leaves the grid without columns and the form empty.
+        If dgvLim.Columns.Count > 1 Then SetDGVLim()
     End Sub
 
     Private Sub FillDGVLim()
@@ -54,9 +55,9 @@ Public Class frmSetLim
                 dgvLim.CurrentCell.Value = oldVar
                 Exit Sub
             End If
-            ' Option Compare Text makes this comparison ignore case, so an edit that only changes
-            ' letter case counts as unchanged and is not saved.
-            If dgvLim.CurrentCell.Value = oldVar Then
+            ' Compared ordinally, not by Option Compare Text, so an edit that only changes letter
+            ' case is saved.
+            If String.Equals(dgvLim.CurrentCell.Value, oldVar) Then
                 Exit Sub
             End If
             ID = dgvLim.CurrentRow.Cells("ID_Lim").Value

@@ -22,27 +22,33 @@ Public Class frmSetParam
         ' Binding below raises CellEnter. Flag stays False until the grid is set up.
         Flag = False
         ParamFillDT()
-        SetDGVParam()
+        ' A failed query leaves the grid without columns and the form empty.
+        If dgvParam.Columns.Count > 2 Then SetDGVParam()
 
         Flag = True
         If dgvParam.RowCount > 1 Then dgvParam.Focus()
     End Sub
     Private Sub frmSetParam_Shown(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Shown
         ' Under Mono the grid enters its first cell while Flag is still off, so the values of the
-        ' current parameter are loaded here.
+        ' current parameter are loaded here, unless the parameters' query failed.
+        If dgvParam.Columns.Count = 0 Then Exit Sub
         ValParamFillDT()
-        ' Runs after Load has bound the grids, so the columns indexed here already exist.
+        ' Runs after Load has bound the grids, so the columns indexed here exist unless the
+        ' values' query failed.
         dgvParam.Columns(1).Width = My.Settings.ParamCol1
         dgvParam.Columns(2).Width = My.Settings.ParamCol2
 
-        dgvValParam.Columns(2).Width = My.Settings.ParamValCol2
+        If dgvValParam.Columns.Count > 2 Then dgvValParam.Columns(2).Width = My.Settings.ParamValCol2
     End Sub
     Private Sub frmSetParam_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
-        ' Read while closing, as frmSetUnitArt does: by FormClosed Mono has emptied the grids.
-        My.Settings.ParamCol1 = dgvParam.Columns(1).Width
-        My.Settings.ParamCol2 = dgvParam.Columns(2).Width
+        ' Read while closing, as frmSetUnitArt does: by FormClosed Mono has emptied the grids. A grid
+        ' left without columns by a failed query keeps its setting.
+        If dgvParam.Columns.Count > 2 Then
+            My.Settings.ParamCol1 = dgvParam.Columns(1).Width
+            My.Settings.ParamCol2 = dgvParam.Columns(2).Width
+        End If
 
-        My.Settings.ParamValCol2 = dgvValParam.Columns(2).Width
+        If dgvValParam.Columns.Count > 2 Then My.Settings.ParamValCol2 = dgvValParam.Columns(2).Width
     End Sub
 
     Private Sub frmSetExp_FormClosed(ByVal sender As Object, ByVal e As FormClosedEventArgs) Handles Me.FormClosed
@@ -82,13 +88,13 @@ Public Class frmSetParam
                 ' Nothing typed (Mono's grid leaves "" there): the blank row stays for the next one.
                 If Convert.ToString(dgvParam.CurrentCell.Value) <> "" Then
                     ' The INSERT writes an empty name and 'False' visibility. The UPDATE below
-                    ' then stores the typed name under the new ID.
+                    ' then stores the typed name under the new ID, 0 if no record was made.
                     AddNewParam()
                     flNewRowParam = False
                     ' Str puts a leading space before non-negative numbers, and Trim removes it:
                     ' Str(12) gives " 12". Doubling quotes keeps the SQL literal intact: it's
                     ' becomes it''s.
-                    If QueryEdit("UPDATE Param SET [_Param]='" & Replace(CStr(dgvParam.CurrentCell.Value), "'", "''") & "' WHERE [ID_Param]=" & Trim(Str(newRowParam)), True) Then
+                    If newRowParam > 0 AndAlso QueryEdit("UPDATE Param SET [_Param]='" & Replace(CStr(dgvParam.CurrentCell.Value), "'", "''") & "' WHERE [ID_Param]=" & Trim(Str(newRowParam)), True) Then
                         ' The ID is written back into the bound row, so later edits and deletes of
                         ' this row address the new record.
                         dgvParam.CurrentRow.Cells("ID_Param").Value = newRowParam
@@ -100,9 +106,9 @@ Public Class frmSetParam
                 End If
             Else
                 ' A cleared name or an empty name restores the old value. An unchanged value sends
-                ' no query.
+                ' no query; a change of letter case alone is a change.
                 If IsDBNull(dgvParam.CurrentCell.Value) Then dgvParam.CurrentCell.Value = oldVarParam : Exit Sub
-                If dgvParam.CurrentCell.Value = oldVarParam Then Exit Sub
+                If String.Equals(dgvParam.CurrentCell.Value, oldVarParam) Then Exit Sub
                 If dgvParam.CurrentCell.Value = "" Then dgvParam.CurrentCell.Value = oldVarParam : Exit Sub
                 If Not QueryEdit("UPDATE Param SET [_Param]='" & Replace(CStr(dgvParam.CurrentCell.Value), "'", "''") & "' WHERE [ID_Param]=" & dgvParam.CurrentRow.Cells("ID_Param").Value.ToString, True) Then _
                      dgvParam.CurrentCell.Value = oldVarParam
@@ -160,10 +166,11 @@ Public Class frmSetParam
     End Sub
     Private Sub AddNewParam()
         Dim DT As New DataTable
+        ' Stays 0 unless the record is made.
+        newRowParam = 0
         If QueryDT("SELECT [ID_Param] FROM Param", DT, False) Then
             Dim idrow As UInteger = NewID(DT, "ID_Param")
-            newRowParam = idrow
-            If Not QueryEdit("INSERT INTO Param VALUES (" & idrow & ", '','False')", True) Then Exit Sub
+            If QueryEdit("INSERT INTO Param VALUES (" & idrow & ", '','False')", True) Then newRowParam = idrow
         End If
     End Sub
 #End Region
@@ -188,17 +195,18 @@ Public Class frmSetParam
                 ' The new value is bound to the parameter selected in the upper grid.
                 Dim sIdParam = dgvParam.CurrentRow.Cells("ID_Param").Value
                 Dim sText As String = dgvValParam.CurrentCell.Value.ToString
-                If QueryEdit("UPDATE ParamVal SET [_Value]='" & Replace(sText, "'", "''") & "' WHERE [ID_Param]=" & sIdParam & " AND [ID_Val]=" & Trim(Str(newRowVal)), True) Then
+                If newRowVal > 0 AndAlso QueryEdit("UPDATE ParamVal SET [_Value]='" & Replace(sText, "'", "''") & "' WHERE [ID_Param]=" & sIdParam & " AND [ID_Val]=" & Trim(Str(newRowVal)), True) Then
                     dgvValParam.CurrentRow.Cells("ID_Val").Value = newRowVal
                     dgvValParam.CurrentRow.Cells("ID_Param").Value = sIdParam
                     ' A new blank row takes the next value.
                     DT_ValParam.Rows.Add()
+                Else : dgvValParam.CurrentCell.Value = oldVarVal
                 End If
             End If
         Else
             ' A cleared value (DBNull, or "" under Mono) gets its old text back.
             If Convert.ToString(dgvValParam.CurrentCell.Value) = "" Then dgvValParam.CurrentCell.Value = oldVarVal : Exit Sub
-            If dgvValParam.CurrentCell.Value = oldVarVal Then Exit Sub
+            If String.Equals(dgvValParam.CurrentCell.Value, oldVarVal) Then Exit Sub
             Dim sIdParam As String = dgvValParam.CurrentRow.Cells("ID_Param").Value.ToString
             Dim sIdVal As String = dgvValParam.CurrentRow.Cells("ID_Val").Value.ToString
             Dim sText As String = dgvValParam.CurrentCell.Value
@@ -230,11 +238,12 @@ Public Class frmSetParam
     Private Sub AddNewValParam()
         Dim DT As New DataTable
         Dim sIdParam As String = dgvParam.CurrentRow.Cells("ID_Param").Value.ToString
+        ' Stays 0 unless the record is made, e.g. for a parameter not saved yet.
+        newRowVal = 0
         ' NewID receives every ParamVal row, not only those of this parameter.
         If QueryDT("SELECT * FROM ParamVal", DT, False) Then
             Dim idrow As UInteger = NewID(DT, "ID_Val")
-            newRowVal = idrow
-            QueryEdit("INSERT INTO ParamVal VALUES (" & sIdParam & ", " & idrow & ", '')", True)
+            If QueryEdit("INSERT INTO ParamVal VALUES (" & sIdParam & ", " & idrow & ", '')", True) Then newRowVal = idrow
         End If
     End Sub
     Public Sub ValParamFillDT()

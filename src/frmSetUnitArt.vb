@@ -26,8 +26,9 @@ Public Class frmSetUnitArt
     End Sub
 
     Private Sub frmSetUnitMat_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
-        ' FillDGVUnit applies this width on the next opening.
-        My.Settings.SetUnitCol2 = CUInt(dgvUnit.Columns(2).Width)
+        ' FillDGVUnit applies this width on the next opening. The grid has no columns if its query
+        ' failed.
+        If dgvUnit.Columns.Count > 2 Then My.Settings.SetUnitCol2 = CUInt(dgvUnit.Columns(2).Width)
     End Sub
 
     Private Sub FillDGVUnit()
@@ -88,9 +89,8 @@ Public Class frmSetUnitArt
                 Exit Sub
             End If
 
-            ' Option Compare Text makes this test ignore case, so changing only letter case is not
-            ' saved.
-            If dgvUnit.CurrentCell.Value = oldVar Then Exit Sub
+            ' Compared ordinally, not by Option Compare Text, so changing only letter case is saved.
+            If String.Equals(dgvUnit.CurrentCell.Value, oldVar) Then Exit Sub
             Dim ID_Unit_Str As String = dgvUnit.CurrentRow.Cells("ID_Unit").Value.ToString
             QueryEdit("UPDATE ArtUnit SET [_Unit]='" & Replace(Convert.ToString(dgvUnit.CurrentCell.Value), "'", "''") & "' WHERE [ID_Unit]=" & ID_Unit_Str, True)
         End If

@@ -442,6 +442,24 @@ Public Class CatalogTests
     End Sub
 
     <Fact>
+    Public Sub AChangeOfLetterCaseAloneIsSaved()
+        Using p As New Program()
+            Materials()
+            Assert.True(QueryEdit("INSERT INTO Lim VALUES (1, 'Transport')", True))
+            Assert.True(QueryEdit("INSERT INTO Param VALUES (1, 'Color', 'False')", True))
+            Assert.True(QueryEdit("INSERT INTO ParamVal VALUES (1, 1, 'Red')", True))
+            Dim u = p.Open(Of frmSetUnitArt)(p.Main.m2Catalog_UnitMat)
+            Type(u.dgvUnit, Row(u.dgvUnit, "_Unit", "kg"), "_Unit", "KG")
+            Dim l = p.Open(Of frmSetLim)(p.Main.m2Catalog_Limit)
+            Type(l.dgvLim, 0, "_Lim", "TRANSPORT")
+            Dim f = p.Open(Of frmSetParam)(p.Main.m2Catalog_Param)
+            Type(f.dgvParam, 0, "_Param", "COLOR")
+            Type(f.dgvValParam, 0, "_Value", "RED")
+            Assert.Equal("KG;TRANSPORT;COLOR;RED", Stored("SELECT [_Unit] FROM ArtUnit WHERE [ID_Unit]=2 UNION ALL SELECT [_Lim] FROM Lim UNION ALL SELECT [_Param] FROM Param UNION ALL SELECT [_Value] FROM ParamVal"))
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub TemplatesAreRenamedGroupedFilteredAndDeleted()
         Using p As New Program(), dlg As New Dialogs("Doors", "Inner", "Hall", "Yes")
             ' Two templates as Изделие → Сохранить как шаблон leaves them, the first with its parts.
