@@ -685,7 +685,7 @@ Module ModuleExcel
         Dim sL As UShort
         Dim flNF As Boolean
 
-        LoadFDlg.InitialDirectory = "%USERPROFILE%\desktop\"
+        LoadFDlg.InitialDirectory = Environment.GetFolderPath(Environment.SpecialFolder.DesktopDirectory)
         LoadFDlg.Filter = "Файлы Excel (*.xls; *.xlsx; *.xlsm) |*.xls; *.xlsx; *.xlsm"
         LoadFDlg.RestoreDirectory = True
 
@@ -694,6 +694,7 @@ Module ModuleExcel
             Try
                 LoadWb = LoadApp.Workbooks.Open(sFLoad)
             Catch exp As Exception
+                LoadApp.Quit()
                 MsgBox("Не удалось открыть Excel!" & Chr(10) & exp.Message, MsgBoxStyle.Critical)
                 Exit Sub
             End Try
@@ -705,7 +706,7 @@ Module ModuleExcel
             If Not QueryDT("SELECT [ID_Part],[_Name] FROM Part WHERE [ID_Def]=" & sDf & " AND [ID_Year]=" & sYr & " AND [ID_Prod]=" & CStr(sI), dtTemp, False) Then Exit Sub
 
             lnFstRow = 2
-            Do
+            Do Until LoadSheet.Cells(lnFstRow, 1).text = ""
                 For i = 0 To dtTemp.Rows.Count - 1
                     flNF = False
                     If dtTemp.Rows(i).Item("_Name") = LoadSheet.Cells(lnFstRow, 1).Text Then
@@ -730,7 +731,7 @@ Module ModuleExcel
                     dtTemp.Rows.Add(nID, sName)
                 End If
                 lnFstRow += 1
-            Loop Until LoadSheet.Cells(lnFstRow, 1).text = ""
+            Loop
 
             LoadWb.Close()
             LoadApp.DisplayAlerts = True
@@ -771,7 +772,7 @@ Module ModuleExcel
 
         Dim FolderBrowser As New OpenFileDialog
 
-        FolderBrowser.InitialDirectory = "%USERPROFILE%\desktop\"
+        FolderBrowser.InitialDirectory = Environment.GetFolderPath(Environment.SpecialFolder.DesktopDirectory)
         FolderBrowser.Filter = "Файлы Excel (*.xls; *.xlsx) |*.xls; *.xlsx"
         FolderBrowser.RestoreDirectory = True
 
@@ -782,6 +783,7 @@ Module ModuleExcel
             Try
                 xlWb = xlApp.Workbooks.Open(sFn)
             Catch exp As Exception
+                xlApp.Quit()
                 MsgBox("Не удалось открыть Excel!" & Chr(10) & exp.Message, MsgBoxStyle.Critical)
                 Exit Sub
             End Try
@@ -870,7 +872,7 @@ Module ModuleExcel
 
         Dim FolderBrowser As New OpenFileDialog
 
-        FolderBrowser.InitialDirectory = "%USERPROFILE%\desktop\"
+        FolderBrowser.InitialDirectory = Environment.GetFolderPath(Environment.SpecialFolder.DesktopDirectory)
         FolderBrowser.Filter = "Файлы Excel (*.xls; *.xlsx) |*.xls; *.xlsx"
         FolderBrowser.RestoreDirectory = True
 
@@ -881,6 +883,7 @@ Module ModuleExcel
             Try
                 xlWb = xlApp.Workbooks.Open(sFn)
             Catch exp As Exception
+                xlApp.Quit()
                 MsgBox("Не удалось открыть Excel!" & Chr(10) & exp.Message, MsgBoxStyle.Critical)
                 Exit Sub
             End Try
@@ -956,7 +959,7 @@ Module ModuleExcel
 
         Dim FolderBrowser As New OpenFileDialog
 
-        FolderBrowser.InitialDirectory = "%USERPROFILE%\desktop\"
+        FolderBrowser.InitialDirectory = Environment.GetFolderPath(Environment.SpecialFolder.DesktopDirectory)
         FolderBrowser.Filter = "Файлы Excel (*.xls; *.xlsx) |*.xls; *.xlsx"
         FolderBrowser.RestoreDirectory = True
 
@@ -967,6 +970,7 @@ Module ModuleExcel
             Try
                 xlWb = xlApp.Workbooks.Open(sFn)
             Catch exp As Exception
+                xlApp.Quit()
                 MsgBox("Не удалось открыть Excel!" & Chr(10) & exp.Message, MsgBoxStyle.Critical)
                 Exit Sub
             End Try

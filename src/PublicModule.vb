@@ -140,8 +140,9 @@ Module PublicModule
             If ClosedCN = True Then CN.Close()
             QueryDT = QueryDT
         End Try
-        ' The table is cleared and refilled after the Finally block, so this also runs when the
-        ' command failed.
+        ' The table is cleared and refilled after the Finally block, only when the command ran;
+        ' after a failure it keeps its rows.
+        If Not QueryDT Then Exit Function
         DT.Clear()
         DA = New System.Data.SqlServerCe.SqlCeDataAdapter(sqlcmd)
         DA.Fill(DT)

@@ -144,11 +144,11 @@ Public Class frmListSmet
 
     Private Sub m2SmetaDelAll_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles m2SmetaDelAll.Click
         DelAllSmeta()
-        QueryDT("SELECT * FROM Customer ORDER BY [ID_Year] ASC, [ID_Def] ASC", DT_Cust, True)
+        FillDGVDef()
     End Sub
 
     Private Sub m2PrintKP_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles m2Print_KP.Click
-        If DT_Cust.Rows.Count = 0 Then Exit Sub
+        If IsNothing(dgvListSmet.CurrentCell) Then Exit Sub
         ' Without Dim these assign the outer sDf and sYr; the export takes no arguments, so they
         ' must be set before the call.
         sDf = dgvListSmet.CurrentRow.Cells("ID_Def").Value
@@ -157,7 +157,7 @@ Public Class frmListSmet
     End Sub
 
     Private Sub m2Print_Spec_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles m2Print_Spec.Click
-        If DT_Cust.Rows.Count = 0 Then Exit Sub
+        If IsNothing(dgvListSmet.CurrentCell) Then Exit Sub
         sDf = dgvListSmet.CurrentRow.Cells("ID_Def").Value
         sYr = dgvListSmet.CurrentRow.Cells("ID_Year").Value
         SpecInExcel()
@@ -213,18 +213,18 @@ Public Class frmListSmet
 
     Private Sub cntDelAllSmeta_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cntDelAllSmeta.Click
         DelAllSmeta()
-        QueryDT("SELECT * FROM Customer ORDER BY [ID_Year] ASC, [ID_Def] ASC", DT_Cust, True)
+        FillDGVDef()
     End Sub
 
     Private Sub cntKPInExcel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cntmKPInExcel.Click
-        If DT_Cust.Rows.Count = 0 Then Exit Sub
+        If IsNothing(dgvListSmet.CurrentCell) Then Exit Sub
         sDf = dgvListSmet.CurrentRow.Cells("ID_Def").Value
         sYr = dgvListSmet.CurrentRow.Cells("ID_Year").Value
         KPInExcel()
     End Sub
 
     Private Sub cntmPrint_Spec_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cntmPrint_Spec.Click
-        If DT_Cust.Rows.Count = 0 Then Exit Sub
+        If IsNothing(dgvListSmet.CurrentCell) Then Exit Sub
         sDf = dgvListSmet.CurrentRow.Cells("ID_Def").Value
         sYr = dgvListSmet.CurrentRow.Cells("ID_Year").Value
         SpecInExcel()
@@ -545,6 +545,7 @@ Public Class frmListSmet
 
     'Создание копии выделенного расчета
     Public Sub CopyDef()
+        If IsNothing(dgvListSmet.CurrentCell) Then Exit Sub
         sDf = dgvListSmet.CurrentRow.Cells("ID_Def").Value
         sYr = dgvListSmet.CurrentRow.Cells("ID_Year").Value
         Dim sNewDef As String

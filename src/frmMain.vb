@@ -226,6 +226,11 @@ Public Class frmMain
             m2Catalog_UnitComp.Enabled = True
 
             LoadSet()
+        Else
+            MsgBox("Ошибка подключения!", MsgBoxStyle.Critical)
+            strConnect = tmpStrConnect
+            CN.ConnectionString = strConnect
+            BaseName = tmpBaseName
         End If
 
     End Sub

@@ -93,6 +93,17 @@ Public Class CatalogTests
     End Sub
 
     <Fact>
+    Public Sub AFailedQueryIsReportedAndLeavesTheTableAsItWas()
+        Using dlg As New Dialogs()
+            UseNewBase()
+            Dim dt = Rows("SELECT * FROM Company")
+            Assert.False(QueryDT("SELECT * FROM NoTable", dt, True))
+            Assert.Equal(12, dt.Rows.Count)
+            Assert.Single(dlg.Messages)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub ArticlesAreEditedPricedAndDeleted()
         Using p As New Program(), dlg As New Dialogs("Yes")
             Materials()

@@ -167,8 +167,13 @@ Public Class EstimateListTests
 
     <Fact>
     Public Sub DeleteAllEmptiesTheBaseAndNumberingRestarts()
-        Using dlg As New Dialogs("Yes")
+        Using dlg As New Dialogs("No", "Yes")
             Dim l = OpenList(Main())
+            ' Answered No, the list stays as its filters show it.
+            l.chbInWork.Checked = True
+            l.cntDelAllSmeta.PerformClick()
+            Assert.Equal("3/25", Shown(l))
+            l.chbInWork.Checked = False
             l.m2SmetaDelAll.PerformClick()
             For Each t In {"Customer", "Prod", "Part", "ProdPrm", "DefKit", "DefList", "DefLim"}
                 Assert.Equal(0, CInt(Scalar("SELECT COUNT(*) FROM " & t)))
@@ -176,6 +181,20 @@ Public Class EstimateListTests
             Assert.Equal("", Shown(l))
             l.m2SmetaCreate.PerformClick()
             Assert.Equal(1, Count("Customer", "1", YY))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub CopyAndPrintDoNothingWhenTheFiltersHideEveryEstimate()
+        Using dlg As New Dialogs()
+            Dim l = OpenList(Main())
+            l.tbNumSmeta.Text = "none"
+            Assert.Equal("", Shown(l))
+            For Each item In {l.m2SmetaCopy, l.cntSmetaCopy, l.m2Print_KP, l.cntmKPInExcel, l.m2Print_Spec, l.cntmPrint_Spec}
+                item.PerformClick()
+            Next
+            Assert.Equal(3, CInt(Scalar("SELECT COUNT(*) FROM Customer")))
+            Assert.Empty(dlg.Messages)
         End Using
     End Sub
 
