@@ -12,7 +12,7 @@ Module PublicModule
     Public Function SelectBase() As Boolean
         Dim DB As New OpenFileDialog()
         SelectBase = True
-        DB.InitialDirectory = "\desktop"
+        DB.InitialDirectory = Environment.GetFolderPath(Environment.SpecialFolder.DesktopDirectory)
         DB.Filter = "база SQL compact |*.sdf"
         DB.RestoreDirectory = True
         If DB.ShowDialog() = Windows.Forms.DialogResult.OK Then
