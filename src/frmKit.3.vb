@@ -499,6 +499,8 @@ Partial Public Class frmKit
                    "UNION SELECT k.ID_Kit,k.ID_Art,k.ID_Item,k._Tip,a._Name,'',k._Qnt,k._Kf,k._CalcAs,k._CalcBy,k._Step,k._Cut,k._Bm,k._minH,k._maxH,k._minB,k._maxB," & _
                    "k._minL,k._maxL,k._Glu,k._StepH,k._StepB,k._StepL,k._PlusB,k._LKM,k._Curve,k._P,k._S FROM KitList as k INNER JOIN Kit as a ON a.ID_Kit=k.ID_Art WHERE k.ID_Kit='" & ID_Kit & "'", DT_KitItem, True) Then
             dgvKitItem.DataSource = DT_KitItem
+            ' The tabs set the current item, so they are off while the kit has none.
+            TabControl.Enabled = DT_KitItem.Rows.Count > 0
         End If
     End Sub
 

@@ -187,6 +187,8 @@ Partial Public Class frmKit
     Private Sub cntMenuDelKitItem_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles cntMenuDelKitItem.Click
         If Not IsNothing(dgvKitItem.CurrentRow) Then
             If MsgBox("Удалить строку '" & dgvKitItem.CurrentRow.Cells("_Name").Value.ToString() & "'", MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
+                ' A box on the tabs is left before its item goes, so its Leave still has the item.
+                dgvKitItem.Focus()
                 Dim ID_Kit As String = dgvKitItem.CurrentRow.Cells("ID_Kit").Value
                 Dim ID_Art As String = dgvKitItem.CurrentRow.Cells("ID_Art").Value
                 Dim ID_Item As String = dgvKitItem.CurrentRow.Cells("ID_Item").Value.ToString

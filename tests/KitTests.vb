@@ -280,6 +280,16 @@ Public Class KitTests
         Assert.Equal("300|0|300|0", String.Join("|", f.tbStep.Text, f.tbCut.Text, f.dgvKitItem.CurrentRow.Cells("_Step").Value, f.dgvKitItem.CurrentRow.Cells("_Cut").Value))
     End Sub
 
+    ' The tabs set the current item: a kit calculated by parameters has them off until its first item.
+    <Fact>
+    Public Sub SettingsTabsWaitForTheKitsFirstItem()
+        Dim f = Kits(Catalogue)
+        Enter(f.dgvKit, Idx(f.dgvKit, "KA"), 1)
+        Assert.False(f.TabControl.Enabled)
+        AddFromList(f, f.btnMat, "M1")
+        Assert.True(f.TabControl.Enabled)
+    End Sub
+
     <Fact>
     Public Sub CalculationSettingsAndConditionComeBackAfterReopening()
         Dim f = Kits(Catalogue, {Item("KA", "M1", 1, "m"), "INSERT INTO Param VALUES (1,'Цвет','True')",
