@@ -230,6 +230,15 @@ Public Class CatalogTests
         delete.PerformClick()
     End Sub
 
+    ''' <summary>The context menu's delete on each entry, then Delete on the blank row left.</summary>
+    Private Shared Sub DeleteEachThenOnTheBlankRow(g As DataGridView, column As String, delete As ToolStripMenuItem, ParamArray entries() As String)
+        For Each x In entries
+            g.CurrentCell = g.Rows(Row(g, column, x)).Cells(column)
+            delete.PerformClick()
+        Next
+        Press(g, Keys.Delete)
+    End Sub
+
     ''' <summary>
     ''' The context menu's delete on a row whose cell is in edit: under Mono a click into the current
     ''' cell begins an edit, as before a right-click.
@@ -356,11 +365,7 @@ Public Class CatalogTests
             Assert.Equal("m2;l;kg", Stored("SELECT [_Unit] FROM ArtUnit WHERE [_Tip]='m' ORDER BY [ID_Unit]"))
             Assert.Equal("m2;l;kg", Shown(f.dgvUnit, "_Unit"))
             ' With the last unit deleted only the blank row is left, where Delete does nothing.
-            For Each u In {"m2", "l", "kg"}
-                f.dgvUnit.CurrentCell = f.dgvUnit.Rows(Row(f.dgvUnit, "_Unit", u)).Cells("_Unit")
-                f.cntmDel.PerformClick()
-            Next
-            Press(f.dgvUnit, Keys.Delete)
+            DeleteEachThenOnTheBlankRow(f.dgvUnit, "_Unit", f.cntmDel, "m2", "l", "kg")
             Assert.Equal({"Удалить строку 'pcs'"}, dlg.Messages)
             Assert.Equal("", Stored("SELECT [_Unit] FROM ArtUnit WHERE [_Tip]='m'"))
         End Using
@@ -390,11 +395,7 @@ Public Class CatalogTests
             Assert.Equal("1|Packing;2|Tax;3|Fees", Stored("SELECT [ID_Lim] || '|' || [_Lim] FROM Lim ORDER BY [ID_Lim]"))
             Assert.Equal("Packing;Fees;Tax", Shown(f.dgvLim, "_Lim"))
             ' With the last limit deleted only the blank row is left, where Delete does nothing.
-            For Each l In {"Packing", "Fees", "Tax"}
-                f.dgvLim.CurrentCell = f.dgvLim.Rows(Row(f.dgvLim, "_Lim", l)).Cells("_Lim")
-                f.cntMenuLimDel.PerformClick()
-            Next
-            Press(f.dgvLim, Keys.Delete)
+            DeleteEachThenOnTheBlankRow(f.dgvLim, "_Lim", f.cntMenuLimDel, "Packing", "Fees", "Tax")
             Assert.Equal({"Удалить строку 'Transport'"}, dlg.Messages)
             Assert.Equal("", Stored("SELECT [_Lim] FROM Lim"))
         End Using
