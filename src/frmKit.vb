@@ -1,6 +1,13 @@
+Option Explicit On
+Imports System.Data.SqlServerCe
+
 <Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
 Partial Public Class frmKit
     Inherits System.Windows.Forms.Form
+
+#Region " Код декомпозиции, созданный конструктором форм Windows "
+
+#End Region
 
     'Является обязательной для конструктора форм Windows Forms
     Private components As System.ComponentModel.IContainer

@@ -488,7 +488,7 @@ Partial Public Class frmKit
 #Region "dgvKitItem"
 
     ''' <summary>
-    ''' The items of the current kit, in the column order CalcKit reads (frmProd.4.vb): articles
+    ''' The items of the current kit, in the column order CalcKit reads (frmProd.ParametersAndKits.vb): articles
     ''' take name and unit from Art, sub-kits their name from Kit and an empty unit.
     ''' </summary>
     Private Sub FillDTKitItem()
@@ -535,7 +535,7 @@ Partial Public Class frmKit
         cbParam.Visible = False
         cbPrmVal.Visible = False
         oldVarItem = dgvKitItem.CurrentCell.Value.ToString
-        ' The item's settings are put on the tabs with Flag off, so the savers in frmKit.5.vb do not
+        ' The item's settings are put on the tabs with Flag off, so the savers in frmKit.ItemSettings.vb do not
         ' write them back; Flag then returns to what it was.
         Dim r As DataGridViewRow = dgvKitItem.CurrentRow, f As Boolean = Flag
         Dim rbGlu() As RadioButton = {rbGlu0, rbGlu1, rbGlu2, rbGlu3, rbGlu4}

@@ -45,7 +45,7 @@ Partial Public Class frmKit
         End If
     End Sub
     ''' <summary>
-    ''' The chosen texts are the ones CalcItem (frmProd.5.vb) tests.
+    ''' The chosen texts are the ones CalcItem (frmProd.CalcItem.vb) tests.
     ''' </summary>
     Private Sub cbCalcAs_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles cbCalcAs.SelectedIndexChanged
         If Flag Then
