@@ -138,7 +138,6 @@ Module PublicModule
             MsgBox(Err.Number & ex.Message, 16)
         Finally
             If ClosedCN = True Then CN.Close()
-            QueryDT = QueryDT
         End Try
         ' The table is cleared and refilled after the Finally block, only when the command ran;
         ' after a failure it keeps its rows.
@@ -167,7 +166,6 @@ Module PublicModule
             CN.Close()
         Finally
             If ClosedCN = True Then CN.Close()
-            QueryEdit = QueryEdit
         End Try
     End Function
 
@@ -188,7 +186,6 @@ Module PublicModule
             ' A missing result becomes "", so callers can compare the return value without a
             ' Nothing check.
             If IsNothing(QuerySclrStr) Then QuerySclrStr = ""
-            QuerySclrStr = QuerySclrStr
         End Try
     End Function
 
