@@ -135,7 +135,7 @@ Module PublicModule
         Catch ex As Exception
             QueryDT = False
             CN.Close()
-            MsgBox(Err.Number & ex.Message, 16)
+            MsgBox(Err.Number & ex.Message, MsgBoxStyle.Critical)
         Finally
             If ClosedCN = True Then CN.Close()
         End Try
@@ -162,7 +162,7 @@ Module PublicModule
             sqlcmd.ExecuteNonQuery()
         Catch ex As Exception
             QueryEdit = False
-            MsgBox(ex.Message, 16)
+            MsgBox(ex.Message, MsgBoxStyle.Critical)
             CN.Close()
         Finally
             If ClosedCN = True Then CN.Close()
@@ -179,7 +179,7 @@ Module PublicModule
             End If
             QuerySclrStr = sqlcmd.ExecuteScalar()
         Catch ex As Exception
-            MsgBox(ex.Message, 16)
+            MsgBox(ex.Message, MsgBoxStyle.Critical)
             CN.Close()
         Finally
             If ClosedCN = True Then CN.Close()
@@ -199,7 +199,7 @@ Module PublicModule
             End If
             QuerySclrStr = sqlcmd.ExecuteScalar()
         Catch ex As Exception
-            MsgBox(ex.Message, 16)
+            MsgBox(ex.Message, MsgBoxStyle.Critical)
             CN.Close()
         Finally
             If ClosedCN = True Then CN.Close()
