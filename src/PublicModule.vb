@@ -191,22 +191,22 @@ Module PublicModule
 
     Public Function QuerySclrVal(ByVal strQuery As String, ByVal ClosedCN As Boolean) As Double
         Dim sqlcmd As System.Data.SqlServerCe.SqlCeCommand
-        Dim QuerySclrStr As Object = Nothing
+        Dim objResult As Object = Nothing
         sqlcmd = New System.Data.SqlServerCe.SqlCeCommand(strQuery, CN)
         Try
             If CN.State = ConnectionState.Closed Then
                 CN.Open()
             End If
-            QuerySclrStr = sqlcmd.ExecuteScalar()
+            objResult = sqlcmd.ExecuteScalar()
         Catch ex As Exception
             MsgBox(ex.Message, MsgBoxStyle.Critical)
             CN.Close()
         Finally
             If ClosedCN = True Then CN.Close()
-            If IsDBNull(QuerySclrStr) Then QuerySclrStr = 0
-            ' After a failed query QuerySclrStr is still Nothing, and CDbl turns it into 0, as it
+            If IsDBNull(objResult) Then objResult = 0
+            ' After a failed query objResult is still Nothing, and CDbl turns it into 0, as it
             ' does for a DBNull result.
-            QuerySclrVal = CDbl(QuerySclrStr)
+            QuerySclrVal = CDbl(objResult)
         End Try
     End Function
 
