@@ -41,7 +41,7 @@ Module ModuleExcel
 
         Dim sPrName, sName As String
         Dim shQnt As UShort
-        Dim dC, dM, dL, Visota As Double
+        Dim dC, dM, dL, dTotal As Double
         Dim objXl As New Excel.Application
         Dim wbXl As Excel.Workbook = objXl.Workbooks.Add()
         Dim shXl As Excel.Worksheet = wbXl.ActiveSheet()
@@ -280,7 +280,7 @@ Module ModuleExcel
             shXl.Cells(lnRow, 4).Style = "Currency"
             shXl.Range(shXl.Cells(lnRow, 4), shXl.Cells(lnRow, 5)).Merge()
             lnRow += 1
-            Visota = dL
+            dTotal = dL
 
             stQuery = "SELECT * FROM DefLim WHERE [ID_Def]=" & sDf & " AND [ID_Year]=" & sYr
             If Not QueryDT(stQuery, dtDefLim, False) Then Exit Sub
@@ -297,12 +297,12 @@ Module ModuleExcel
                         shXl.Cells(lnRow, 4).Formula = Math.Abs((dtDefLim.Rows(lnPrid)("_Qnt") / 100) * dL)
                         shXl.Cells(lnRow, 4).Font.Bold = True
                         shXl.Cells(lnRow, 4).Style = "Currency"
-                        Visota += (dtDefLim.Rows(lnPrid)("_Qnt") / 100) * dL
+                        dTotal += (dtDefLim.Rows(lnPrid)("_Qnt") / 100) * dL
                     Else
                         shXl.Cells(lnRow, 4).Formula = Math.Abs(dtDefLim.Rows(lnPrid)("_Qnt"))
                         shXl.Cells(lnRow, 4).Font.Bold = True
                         shXl.Cells(lnRow, 4).Style = "Currency"
-                        Visota += dtDefLim.Rows(lnPrid)("_Qnt")
+                        dTotal += dtDefLim.Rows(lnPrid)("_Qnt")
                     End If
                     shXl.Range(shXl.Cells(lnRow, 4), shXl.Cells(lnRow, 5)).Merge()
                     lnRow += 1
@@ -320,11 +320,11 @@ Module ModuleExcel
                 shXl.Cells(lnRow, 3).Font.Bold = True
                 shXl.Cells(lnRow, 3).Style = "Percent"
                 shXl.Cells(lnRow, 3).HorizontalAlignment = Excel.Constants.xlRight
-                shXl.Cells(lnRow, 4).Formula = (Visota * dC / 100)
+                shXl.Cells(lnRow, 4).Formula = (dTotal * dC / 100)
                 shXl.Cells(lnRow, 4).Font.Bold = True
                 shXl.Cells(lnRow, 4).Style = "Currency"
                 shXl.Range(shXl.Cells(lnRow, 4), shXl.Cells(lnRow, 5)).Merge()
-                Visota += (Visota * dC / 100)
+                dTotal += (dTotal * dC / 100)
                 lnRow += 1
             End If
 
@@ -333,7 +333,7 @@ Module ModuleExcel
             shXl.Cells(lnRow, 3).Font.Bold = True
             shXl.Cells(lnRow, 3).HorizontalAlignment = Excel.Constants.xlRight
             shXl.Cells(lnRow, 3).Font.Size = 16
-            shXl.Cells(lnRow, 4).FormulaLocal = Visota
+            shXl.Cells(lnRow, 4).FormulaLocal = dTotal
             shXl.Cells(lnRow, 4).Font.Bold = True
             shXl.Cells(lnRow, 4).Style = "Currency"
             shXl.Range(shXl.Cells(lnRow, 4), shXl.Cells(lnRow, 5)).Merge()
