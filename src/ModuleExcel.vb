@@ -770,16 +770,16 @@ Module ModuleExcel
 
         If MsgBox("Текущие данные таблицы материалов будут удалены?", MsgBoxStyle.YesNo) = MsgBoxResult.No Then Exit Sub
 
-        Dim FolderBrowser As New OpenFileDialog
+        Dim FileDlg As New OpenFileDialog
 
-        FolderBrowser.InitialDirectory = Environment.GetFolderPath(Environment.SpecialFolder.DesktopDirectory)
-        FolderBrowser.Filter = "Файлы Excel (*.xls; *.xlsx) |*.xls; *.xlsx"
-        FolderBrowser.RestoreDirectory = True
+        FileDlg.InitialDirectory = Environment.GetFolderPath(Environment.SpecialFolder.DesktopDirectory)
+        FileDlg.Filter = "Файлы Excel (*.xls; *.xlsx) |*.xls; *.xlsx"
+        FileDlg.RestoreDirectory = True
 
-        If FolderBrowser.ShowDialog() = DialogResult.OK Then
+        If FileDlg.ShowDialog() = DialogResult.OK Then
             Dim sFn As String
             Dim i As Integer
-            sFn = FolderBrowser.FileName
+            sFn = FileDlg.FileName
             Try
                 xlWb = xlApp.Workbooks.Open(sFn)
             Catch exp As Exception
@@ -870,16 +870,16 @@ Module ModuleExcel
         Dim stCurr As String
         Dim stPrice As String
 
-        Dim FolderBrowser As New OpenFileDialog
+        Dim FileDlg As New OpenFileDialog
 
-        FolderBrowser.InitialDirectory = Environment.GetFolderPath(Environment.SpecialFolder.DesktopDirectory)
-        FolderBrowser.Filter = "Файлы Excel (*.xls; *.xlsx) |*.xls; *.xlsx"
-        FolderBrowser.RestoreDirectory = True
+        FileDlg.InitialDirectory = Environment.GetFolderPath(Environment.SpecialFolder.DesktopDirectory)
+        FileDlg.Filter = "Файлы Excel (*.xls; *.xlsx) |*.xls; *.xlsx"
+        FileDlg.RestoreDirectory = True
 
-        If FolderBrowser.ShowDialog() = DialogResult.OK Then
+        If FileDlg.ShowDialog() = DialogResult.OK Then
             Dim sFn As String
             Dim i As Integer
-            sFn = FolderBrowser.FileName
+            sFn = FileDlg.FileName
             Try
                 xlWb = xlApp.Workbooks.Open(sFn)
             Catch exp As Exception
@@ -957,16 +957,16 @@ Module ModuleExcel
             Form.Close()
         Next
 
-        Dim FolderBrowser As New OpenFileDialog
+        Dim FileDlg As New OpenFileDialog
 
-        FolderBrowser.InitialDirectory = Environment.GetFolderPath(Environment.SpecialFolder.DesktopDirectory)
-        FolderBrowser.Filter = "Файлы Excel (*.xls; *.xlsx) |*.xls; *.xlsx"
-        FolderBrowser.RestoreDirectory = True
+        FileDlg.InitialDirectory = Environment.GetFolderPath(Environment.SpecialFolder.DesktopDirectory)
+        FileDlg.Filter = "Файлы Excel (*.xls; *.xlsx) |*.xls; *.xlsx"
+        FileDlg.RestoreDirectory = True
 
-        If FolderBrowser.ShowDialog() = DialogResult.OK Then
+        If FileDlg.ShowDialog() = DialogResult.OK Then
             Dim sFn As String
             Dim i As Integer
-            sFn = FolderBrowser.FileName
+            sFn = FileDlg.FileName
             Try
                 xlWb = xlApp.Workbooks.Open(sFn)
             Catch exp As Exception
