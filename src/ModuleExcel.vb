@@ -369,7 +369,7 @@ Module ModuleExcel
         Dim dtDefList As New DataTable
         Dim dtSpec As New DataTable
         Dim lnRow As UInteger = 0
-        Dim nColumn As UShort = 0
+        Dim nRow As UShort = 0
         Dim sName As String = ""
         Dim sUnit As String = ""
 
@@ -430,12 +430,12 @@ Module ModuleExcel
                     fHead(shXl, lnRow, 5, "Цена")
                     fHead(shXl, lnRow, 6, "Стоимость")
                     lnRow += 1
-                    For nColumn = 0 To dtSpec.Rows.Count - 1
-                        sName = dtSpec.Rows(nColumn)("_Name")
-                        dQnt = dtSpec.Rows(nColumn)("Qnt")
-                        sUnit = dtSpec.Rows(nColumn)("_Unit")
-                        nPrice = dtSpec.Rows(nColumn)("_Price")
-                        fDC(shXl, lnRow, 1, Str(nColumn + 1))
+                    For nRow = 0 To dtSpec.Rows.Count - 1
+                        sName = dtSpec.Rows(nRow)("_Name")
+                        dQnt = dtSpec.Rows(nRow)("Qnt")
+                        sUnit = dtSpec.Rows(nRow)("_Unit")
+                        nPrice = dtSpec.Rows(nRow)("_Price")
+                        fDC(shXl, lnRow, 1, Str(nRow + 1))
                         fDL(shXl, lnRow, 2, sName)
                         fDC(shXl, lnRow, 3, Str(Math.Round(dQnt, 3)))
                         fDC(shXl, lnRow, 4, sUnit)
@@ -472,12 +472,12 @@ Module ModuleExcel
                         fHead(shXl, lnRow, 5, "Цена")
                         fHead(shXl, lnRow, 6, "Стоимость")
                         lnRow += 1
-                        For nColumn = 0 To dtSpec.Rows.Count - 1
-                            sName = dtSpec.Rows(nColumn)("_Name")
-                            dQnt = dtSpec.Rows(nColumn)("Qnt")
-                            sUnit = dtSpec.Rows(nColumn)("_Unit")
-                            nPrice = dtSpec.Rows(nColumn)("_Price")
-                            fDC(shXl, lnRow, 1, Str(nColumn + 1))
+                        For nRow = 0 To dtSpec.Rows.Count - 1
+                            sName = dtSpec.Rows(nRow)("_Name")
+                            dQnt = dtSpec.Rows(nRow)("Qnt")
+                            sUnit = dtSpec.Rows(nRow)("_Unit")
+                            nPrice = dtSpec.Rows(nRow)("_Price")
+                            fDC(shXl, lnRow, 1, Str(nRow + 1))
                             fDL(shXl, lnRow, 2, sName)
                             fDC(shXl, lnRow, 3, Str(Math.Round(dQnt, 3)))
                             fDC(shXl, lnRow, 4, sUnit)
@@ -513,12 +513,12 @@ Module ModuleExcel
                             fHead(shXl, lnRow, 5, "Цена")
                             fHead(shXl, lnRow, 6, "Стоимость")
                             lnRow += 1
-                            For nColumn = 0 To dtSpec.Rows.Count - 1
-                                sName = dtSpec.Rows(nColumn)("_Name")
-                                dQnt = dtSpec.Rows(nColumn)("Qnt")
-                                sUnit = dtSpec.Rows(nColumn)("_Unit")
-                                nPrice = dtSpec.Rows(nColumn)("_Price")
-                                fDC(shXl, lnRow, 1, Str(nColumn + 1))
+                            For nRow = 0 To dtSpec.Rows.Count - 1
+                                sName = dtSpec.Rows(nRow)("_Name")
+                                dQnt = dtSpec.Rows(nRow)("Qnt")
+                                sUnit = dtSpec.Rows(nRow)("_Unit")
+                                nPrice = dtSpec.Rows(nRow)("_Price")
+                                fDC(shXl, lnRow, 1, Str(nRow + 1))
                                 fDL(shXl, lnRow, 2, sName)
                                 fDC(shXl, lnRow, 3, Str(Math.Round(dQnt, 3)))
                                 fDC(shXl, lnRow, 4, sUnit)
