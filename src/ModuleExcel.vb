@@ -629,13 +629,13 @@ Module ModuleExcel
 
         Dim dtTable As New DataTable
         Dim xlApp As New Excel.Application
-        Dim xlJL As Excel.Worksheet
+        Dim xlSheet As Excel.Worksheet
         Dim nI As Integer = 0
         Dim nJ As Integer = 0
 
         Try
-            xlJL = xlApp.Workbooks.Add().ActiveSheet()
-            xlJL.Activate()
+            xlSheet = xlApp.Workbooks.Add().ActiveSheet()
+            xlSheet.Activate()
         Catch exp As Exception
             MsgBox("Не удалось открыть Excel!" & Chr(10) & exp.Message, MsgBoxStyle.Critical)
             Exit Sub
@@ -651,8 +651,8 @@ Module ModuleExcel
         End If
         For nI = 0 To dtTable.Rows.Count - 1
             For nJ = 0 To dtTable.Columns.Count - 1
-                xlJL.Cells(nI + 1, nJ + 1).NumberFormat = "@"
-                xlJL.Cells(nI + 1, nJ + 1).Formula = Trim(dtTable.Rows(nI).Item(nJ).ToString)
+                xlSheet.Cells(nI + 1, nJ + 1).NumberFormat = "@"
+                xlSheet.Cells(nI + 1, nJ + 1).Formula = Trim(dtTable.Rows(nI).Item(nJ).ToString)
             Next
         Next
 
@@ -661,9 +661,9 @@ Module ModuleExcel
         xlApp.DisplayAlerts = True
         xlApp.ScreenUpdating = True
 
-        xlJL.Cells.Columns.AutoFit()
+        xlSheet.Cells.Columns.AutoFit()
         xlApp = Nothing
-        xlJL = Nothing
+        xlSheet = Nothing
 
     End Sub
 
