@@ -65,7 +65,7 @@ Public Class frmSetLim
         End If
     End Sub
 
-    Private Sub dgvLimitExp_CellEnter(sender As Object, e As DataGridViewCellEventArgs) Handles dgvLim.CellEnter
+    Private Sub dgvLim_CellEnter(sender As Object, e As DataGridViewCellEventArgs) Handles dgvLim.CellEnter
         ' CellEndEdit relies on this flag and on oldVar to choose between INSERT and UPDATE.
         ' The new row is the row without a key, the blank row FillDGVLim adds.
         FlagNewRow = Convert.ToString(dgvLim.CurrentRow.Cells("ID_Lim").Value) = ""
@@ -93,7 +93,7 @@ Public Class frmSetLim
         End If
     End Sub
 
-    Private Sub cntmDel_Click(sender As Object, e As EventArgs) Handles cntMenuLimDel.Click
+    Private Sub cntMenuLimDel_Click(sender As Object, e As EventArgs) Handles cntMenuLimDel.Click
         Dim ID As String
         If FlagNewRow OrElse IsNothing(dgvLim.CurrentRow) Then Exit Sub
         dgvLim.EndEdit()    ' as in frmSetUnitArt's cntmDel_Click
