@@ -15,17 +15,17 @@ Public Class frmSetUnitArt
         End Set
     End Property
 
-    Private Sub frmSetUnitMat_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub frmSetUnitArt_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         FillDGVUnit()
     End Sub
 
-    Private Sub frmSetUnitMat_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
+    Private Sub frmSetUnitArt_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
         DT_Unit = Nothing
         oldVar = Nothing
         FlagNewRow = False
     End Sub
 
-    Private Sub frmSetUnitMat_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
+    Private Sub frmSetUnitArt_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         ' FillDGVUnit applies this width on the next opening. The grid has no columns if its query
         ' failed.
         If dgvUnit.Columns.Count > 2 Then My.Settings.SetUnitCol2 = CUInt(dgvUnit.Columns(2).Width)
