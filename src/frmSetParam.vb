@@ -51,7 +51,7 @@ Public Class frmSetParam
         If dgvValParam.Columns.Count > 2 Then My.Settings.ParamValCol2 = dgvValParam.Columns(2).Width
     End Sub
 
-    Private Sub frmSetExp_FormClosed(ByVal sender As Object, ByVal e As FormClosedEventArgs) Handles Me.FormClosed
+    Private Sub frmSetParam_FormClosed(ByVal sender As Object, ByVal e As FormClosedEventArgs) Handles Me.FormClosed
         Flag = Nothing : flNewRowParam = Nothing : flNewRowVal = Nothing
         oldVarParam = Nothing : oldVarVal = Nothing : newRowParam = Nothing : newRowVal = Nothing
         DT_Param = Nothing
@@ -175,10 +175,10 @@ Public Class frmSetParam
     End Sub
 #End Region
 #Region "Значения параметров"
-    Private Sub dgvParamVal_KeyDown(ByVal sender As Object, ByVal e As KeyEventArgs) Handles dgvValParam.KeyDown
+    Private Sub dgvValParam_KeyDown(ByVal sender As Object, ByVal e As KeyEventArgs) Handles dgvValParam.KeyDown
         If e.KeyCode = Keys.Enter Then e.Handled = True
     End Sub
-    Private Sub dgvParamVal_CellEnter(ByVal sender As Object, ByVal e As DataGridViewCellEventArgs) Handles dgvValParam.CellEnter
+    Private Sub dgvValParam_CellEnter(ByVal sender As Object, ByVal e As DataGridViewCellEventArgs) Handles dgvValParam.CellEnter
         If Flag Then
             flNewRowVal = Convert.ToString(dgvValParam.CurrentRow.Cells("ID_Val").Value) = ""
             ' A new row has no stored value to restore.
@@ -186,7 +186,7 @@ Public Class frmSetParam
             oldVarVal = sender.CurrentCell.Value        'Запоминаем начальное значение
         End If
     End Sub
-    Private Sub dgvParamVal_CellEndEdit(ByVal sender As Object, ByVal e As DataGridViewCellEventArgs) Handles dgvValParam.CellEndEdit
+    Private Sub dgvValParam_CellEndEdit(ByVal sender As Object, ByVal e As DataGridViewCellEventArgs) Handles dgvValParam.CellEndEdit
         If flNewRowVal Then 'NewElement
             ' Nothing typed (Mono's grid leaves "" there): the blank row stays for the next value.
             If Convert.ToString(dgvValParam.CurrentCell.Value) <> "" Then
@@ -213,7 +213,7 @@ Public Class frmSetParam
             If Not QueryEdit("UPDATE ParamVal SET [_Value]='" & Replace(sText, "'", "''") & "' WHERE [ID_Param]=" & sIdParam & " AND [ID_Val]=" & sIdVal, True) Then dgvValParam.CurrentCell.Value = oldVarVal
         End If
     End Sub
-    Private Sub dgvParamVal_KeyUp(ByVal sender As Object, ByVal e As KeyEventArgs) Handles dgvValParam.KeyUp
+    Private Sub dgvValParam_KeyUp(ByVal sender As Object, ByVal e As KeyEventArgs) Handles dgvValParam.KeyUp
         If e.KeyCode = Keys.Delete Then
             If flNewRowVal OrElse IsNothing(dgvValParam.CurrentRow) Then Exit Sub
             If MsgBox("Удалить значение '" & dgvValParam.CurrentRow.Cells("_Value").Value.ToString & "'", MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
