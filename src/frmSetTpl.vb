@@ -413,7 +413,7 @@ Public Class frmSetTpl
 
     End Sub
 
-    Private Sub cbGrpFilter_SelectedValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cbGrpFlt.SelectedValueChanged
+    Private Sub cbGrpFlt_SelectedValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cbGrpFlt.SelectedValueChanged
 
         If Flag Then
 
@@ -428,7 +428,7 @@ Public Class frmSetTpl
 
     End Sub
 
-    Private Sub cbUnGrpFilter_SelectedValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cbUnGrpFlt.SelectedValueChanged
+    Private Sub cbUnGrpFlt_SelectedValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cbUnGrpFlt.SelectedValueChanged
         If Flag Then
 
             TplFillDT()
@@ -437,7 +437,7 @@ Public Class frmSetTpl
         End If
     End Sub
 
-    Private Sub btnAddGrp_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnAddGrpT.Click
+    Private Sub btnAddGrpT_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnAddGrpT.Click
 
         Dim NewGrp As String = InputBox("Введите название:", "Группа шаблонов", "")
         If Not NewGrp = "" Then
@@ -462,7 +462,7 @@ Public Class frmSetTpl
 
     End Sub
 
-    Private Sub btnAddUnGrp_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnAddUnGrpT.Click
+    Private Sub btnAddUnGrpT_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnAddUnGrpT.Click
 
         Dim DT As New DataTable
         ' A subgroup needs a specific group, because the insert takes cbGrpFlt's ID.
@@ -492,7 +492,7 @@ Public Class frmSetTpl
 
     End Sub
 
-    Private Sub btnDelGrp_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnDelGrpT.Click
+    Private Sub btnDelGrpT_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnDelGrpT.Click
 
         If Not cbGrpFlt.SelectedValue = 0 Then
 
@@ -520,7 +520,7 @@ Public Class frmSetTpl
 
     End Sub
 
-    Private Sub btnDelUnGrp_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnDelUnGrpT.Click
+    Private Sub btnDelUnGrpT_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnDelUnGrpT.Click
 
         If Not cbGrpFlt.SelectedValue = 0 AndAlso Not cbUnGrpFlt.SelectedValue = 0 Then
 
@@ -547,7 +547,7 @@ Public Class frmSetTpl
         End If
     End Sub
 
-    Private Sub btnRenGrpM_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnRenGrpT.Click
+    Private Sub btnRenGrpT_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnRenGrpT.Click
 
         ' Value 0 is "Все" and can't be renamed.
         If Not cbGrpFlt.SelectedValue = 0 Then
@@ -572,7 +572,7 @@ Public Class frmSetTpl
 
     End Sub
 
-    Private Sub btnRenUnGrpM_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnRenUnGrpT.Click
+    Private Sub btnRenUnGrpT_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnRenUnGrpT.Click
 
         ' Subgroup 0 is the shared '-' row and can't be renamed.
         If Not cbUnGrpFlt.SelectedValue = 0 Then
