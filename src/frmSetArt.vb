@@ -45,7 +45,7 @@ Public Class frmSetArt
     ''' Order matters. FillUnGrpFlt reads cbGrpFlt, and FillDTArt reads both filters. Flag is set
     ''' only afterwards, so the binding events raised by filling write nothing.
     ''' </summary>
-    Private Sub frmSetMat_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub frmSetArt_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
         FillUnit()
 
@@ -109,7 +109,7 @@ Public Class frmSetArt
         DTf_UnGrp = Nothing
     End Sub
 
-    Private Sub frmSetMat_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Resize
+    Private Sub frmSetArt_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Resize
         ' The grid is docked at the bottom, and 140 leaves room above it for the group boxes.
         dgvArt.Height = Me.Height - 140
     End Sub
@@ -473,7 +473,7 @@ end1:
         End If
     End Sub
 
-    Private Sub cntMenuDelMat_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cntMenuDelArt.Click
+    Private Sub cntMenuDelArt_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cntMenuDelArt.Click
 
         If Not FlagNewRow Then
 
@@ -793,7 +793,7 @@ end1:
     ''' <summary>
     ''' Flag is off so rebinding the subgroup filter does not reload the articles a second time.
     ''' </summary>
-    Private Sub cbGrpFilter_SelectedValueChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles cbGrpFlt.SelectedValueChanged
+    Private Sub cbGrpFlt_SelectedValueChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles cbGrpFlt.SelectedValueChanged
         If Flag Then
             Flag = False
 
@@ -812,7 +812,7 @@ end1:
 
     End Sub
 
-    Private Sub cbUnGrpFilter_SelectedValueChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles cbUnGrpFlt.SelectedValueChanged
+    Private Sub cbUnGrpFlt_SelectedValueChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles cbUnGrpFlt.SelectedValueChanged
         If Flag Then
             FillDTArt()
             cbUnit.Visible = False
@@ -944,7 +944,7 @@ end1:
         End If
     End Sub
 
-    Private Sub btnRenGrpM_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnRenGrp.Click
+    Private Sub btnRenGrp_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnRenGrp.Click
 
         If Not cbGrpFlt.SelectedValue = 0 Then
 
@@ -971,7 +971,7 @@ end1:
         End If
     End Sub
 
-    Private Sub btnRenUnGrpM_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnRenUnGrp.Click
+    Private Sub btnRenUnGrp_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnRenUnGrp.Click
         If Not cbUnGrpFlt.SelectedValue = 0 Then
 
             Dim newName As String
