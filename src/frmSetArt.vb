@@ -536,7 +536,7 @@ end1:
         Else
             ' Str puts a leading space before positive numbers, which Trim removes. Example:
             ' Str(5) is " 5".
-            Dim Id As String = Trim(Str(cbGrpFlt.SelectedValue))
+            Dim GrpId As String = Trim(Str(cbGrpFlt.SelectedValue))
 
             If cbUnGrpFlt.Text = "-" Or cbUnGrpFlt.Text = "Все" Then
 
@@ -545,19 +545,19 @@ end1:
                       "INNER JOIN Grp AS g ON g.ID_Grp=a.ID_Grp " & _
                       "INNER JOIN UnGrp AS ug ON ug.ID_UnGrp=a.ID_UnGrp " & _
                       "WHERE a._Tip='" & SqlText(Tip) & "' " & _
-                      "AND a.ID_Grp=" & Id & " " & _
+                      "AND a.ID_Grp=" & GrpId & " " & _
                       "GROUP BY a.ID_Art,a._Name,a._Unit,a._PriceV,a._Valut,a._Price,g._Grp,ug._UnGrp,a._Ctrl,a._Round " & _
                       "ORDER BY a.ID_Art ASC"
             Else
-                Dim UnId As String = Trim(Str(cbUnGrpFlt.SelectedValue))
+                Dim UnGrpId As String = Trim(Str(cbUnGrpFlt.SelectedValue))
 
                 SQL_str = "SELECT a.ID_Art, a._Name, a._Unit, a._PriceV, a._Valut, a._Price, g._Grp, ug._UnGrp, a._Ctrl, a._Round " & _
                       "FROM Art AS a " & _
                       "INNER JOIN Grp AS g ON g.ID_Grp=a.ID_Grp " & _
                       "INNER JOIN UnGrp AS ug ON ug.ID_UnGrp=a.ID_UnGrp " & _
                       "WHERE a._Tip='" & SqlText(Tip) & "' " & _
-                      "AND a.ID_Grp=" & Id & " " & _
-                      "AND a.ID_UnGrp=" & UnId & " " & _
+                      "AND a.ID_Grp=" & GrpId & " " & _
+                      "AND a.ID_UnGrp=" & UnGrpId & " " & _
                       "GROUP BY a.ID_Art,a._Name,a._Unit,a._PriceV,a._Valut,a._Price,g._Grp,ug._UnGrp,a._Ctrl,a._Round " & _
                       "ORDER BY a.ID_Art ASC"
             End If
@@ -716,13 +716,13 @@ end1:
 
         If Flag Then
 
-            Dim NewVal As String = CStr(cbGrp.SelectedValue)
+            Dim GrpId As String = CStr(cbGrp.SelectedValue)
 
             Flag = False
 
             ' Rebinding cbUnGrp raises its selection events, and Flag stays off so they write
             ' nothing.
-            If Not QueryDT("SELECT * FROM UnGrp WHERE [ID_Grp]=" & NewVal & " ORDER BY [_UnGrp] ASC", DT_UnGrp, True) Then Exit Sub
+            If Not QueryDT("SELECT * FROM UnGrp WHERE [ID_Grp]=" & GrpId & " ORDER BY [_UnGrp] ASC", DT_UnGrp, True) Then Exit Sub
 
             cbUnGrp.DataSource = DT_UnGrp
             cbUnGrp.DisplayMember = "_UnGrp"
@@ -739,9 +739,9 @@ end1:
         If Flag Then
             If Not (cbUnGrp.Text = dgvArt.CurrentRow.Cells("_UnGrp").Value) Then
                 Dim Id As String = dgvArt.CurrentRow.Cells("ID_Art").Value
-                Dim UnIdGet As String = cbUnGrp.SelectedValue.ToString
+                Dim UnGrpId As String = cbUnGrp.SelectedValue.ToString
 
-                If Not QueryEdit("UPDATE Art SET [ID_UnGrp]=" & UnIdGet & " WHERE [ID_Art]='" & SqlText(Id) & "'", True) Then
+                If Not QueryEdit("UPDATE Art SET [ID_UnGrp]=" & UnGrpId & " WHERE [ID_Art]='" & SqlText(Id) & "'", True) Then
                     Exit Sub
                 End If
 
@@ -775,11 +775,11 @@ end1:
     Private Sub FillUnGrp()
         If Flag Then
 
-            Dim NewVal As String = CStr(cbGrp.SelectedValue)
+            Dim GrpId As String = CStr(cbGrp.SelectedValue)
 
             Flag = False
 
-            If Not QueryDT("SELECT * FROM UnGrp WHERE [ID_Grp]=" & NewVal & " ORDER BY [_UnGrp] ASC", DT_UnGrp, True) Then Exit Sub
+            If Not QueryDT("SELECT * FROM UnGrp WHERE [ID_Grp]=" & GrpId & " ORDER BY [_UnGrp] ASC", DT_UnGrp, True) Then Exit Sub
 
             cbUnGrp.DataSource = DT_UnGrp
             cbUnGrp.DisplayMember = "_UnGrp"
