@@ -103,8 +103,8 @@ Public Class frmSetUnitArt
         Select Case e.KeyCode
             Case Keys.Delete
                 If MsgBox("Удалить строку '" & dgvUnit.CurrentRow.Cells("_Unit").Value.ToString & "'", MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
-                    Dim Rez As String = CStr(dgvUnit.CurrentRow.Cells("ID_Unit").Value)
-                    If QueryEdit("DELETE FROM ArtUnit WHERE [ID_Unit]=" & Rez, True) Then
+                    Dim ID_Unit_Str As String = CStr(dgvUnit.CurrentRow.Cells("ID_Unit").Value)
+                    If QueryEdit("DELETE FROM ArtUnit WHERE [ID_Unit]=" & ID_Unit_Str, True) Then
                         FillDGVUnit()
                     End If
                 End If
@@ -116,8 +116,8 @@ Public Class frmSetUnitArt
         ' Mono's grid begins an edit on a click into the current cell, and breaks if its rows are
         ' reloaded under that edit.
         dgvUnit.EndEdit()
-        Dim Rez As String = CStr(dgvUnit.CurrentRow.Cells("ID_Unit").Value)
-        If QueryEdit("DELETE FROM ArtUnit WHERE [ID_Unit]=" & Rez, True) Then
+        Dim ID_Unit_Str As String = CStr(dgvUnit.CurrentRow.Cells("ID_Unit").Value)
+        If QueryEdit("DELETE FROM ArtUnit WHERE [ID_Unit]=" & ID_Unit_Str, True) Then
             FillDGVUnit()
         End If
     End Sub
