@@ -116,8 +116,8 @@ Public Class frmSetParam
         Else
             If flNewRowParam Then dgvParam.ReadOnly = True : Exit Sub
             dgvParam.ReadOnly = False
-            Dim sVal As String = dgvParam.CurrentRow.Cells("ID_Param").Value
-            Dim res As Boolean = QueryEdit("UPDATE Param SET [_Visible]='" & Str(dgvParam.CurrentCell.Value) & "' WHERE [ID_Param]=" & sVal, True)
+            Dim sIdParam As String = dgvParam.CurrentRow.Cells("ID_Param").Value
+            Dim res As Boolean = QueryEdit("UPDATE Param SET [_Visible]='" & Str(dgvParam.CurrentCell.Value) & "' WHERE [ID_Param]=" & sIdParam, True)
         End If
 
     End Sub
@@ -126,11 +126,11 @@ Public Class frmSetParam
             If flNewRowParam Then Exit Sub
             If IsNothing(dgvParam.CurrentRow) Then Exit Sub
             If MsgBox("Удалить параметр '" & dgvParam.CurrentRow.Cells(1).Value.ToString & "'?", MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
-                Dim sVal As String = dgvParam.CurrentRow.Cells("ID_Param").Value.ToString
+                Dim sIdParam As String = dgvParam.CurrentRow.Cells("ID_Param").Value.ToString
                 ' Values are deleted before their parameter. If that step fails, the parameter
                 ' stays.
-                If Not QueryEdit("DELETE FROM ParamVal WHERE [ID_Param]=" & sVal, False) Then Exit Sub
-                If Not QueryEdit("DELETE FROM Param WHERE [ID_Param]=" & sVal, True) Then Exit Sub
+                If Not QueryEdit("DELETE FROM ParamVal WHERE [ID_Param]=" & sIdParam, False) Then Exit Sub
+                If Not QueryEdit("DELETE FROM Param WHERE [ID_Param]=" & sIdParam, True) Then Exit Sub
             End If
             ParamFillDT()
             SetDGVParam()
@@ -144,9 +144,9 @@ Public Class frmSetParam
         dgvParam.EndEdit()
         If MsgBox("Удалить параметр '" & dgvParam.CurrentRow.Cells("_Param").Value & "'?", MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
             ' Column 0 holds ID_Param, as the INSERT column order in AddNewParam shows.
-            Dim sVal As String = dgvParam.CurrentRow.Cells(0).Value.ToString
-            If Not QueryEdit("DELETE FROM ParamVal WHERE [ID_Param]=" & sVal, False) Then Exit Sub
-            If Not QueryEdit("DELETE FROM Param WHERE [ID_Param]=" & sVal, True) Then Exit Sub
+            Dim sIdParam As String = dgvParam.CurrentRow.Cells(0).Value.ToString
+            If Not QueryEdit("DELETE FROM ParamVal WHERE [ID_Param]=" & sIdParam, False) Then Exit Sub
+            If Not QueryEdit("DELETE FROM Param WHERE [ID_Param]=" & sIdParam, True) Then Exit Sub
         End If
         ParamFillDT()
         SetDGVParam()
