@@ -117,7 +117,7 @@ Public Class frmSetParam
             If flNewRowParam Then dgvParam.ReadOnly = True : Exit Sub
             dgvParam.ReadOnly = False
             Dim sIdParam As String = dgvParam.CurrentRow.Cells("ID_Param").Value
-            Dim res As Boolean = QueryEdit("UPDATE Param SET [_Visible]='" & Str(dgvParam.CurrentCell.Value) & "' WHERE [ID_Param]=" & sIdParam, True)
+            QueryEdit("UPDATE Param SET [_Visible]='" & Str(dgvParam.CurrentCell.Value) & "' WHERE [ID_Param]=" & sIdParam, True)
         End If
 
     End Sub
@@ -217,7 +217,6 @@ Public Class frmSetParam
         If e.KeyCode = Keys.Delete Then
             If flNewRowVal OrElse IsNothing(dgvValParam.CurrentRow) Then Exit Sub
             If MsgBox("Удалить значение '" & dgvValParam.CurrentRow.Cells("_Value").Value.ToString & "'", MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
-                Dim cmdDel As New SqlServerCe.SqlCeCommand
                 Dim sIdVal As String = dgvValParam.CurrentRow.Cells("ID_Val").Value.ToString
                 ' Deletes by ID_Val alone.
                 If QueryEdit("DELETE FROM ParamVal WHERE [ID_Val]=" & sIdVal, True) Then ValParamFillDT()
@@ -228,8 +227,6 @@ Public Class frmSetParam
         If flNewRowVal OrElse IsNothing(dgvValParam.CurrentRow) Then Exit Sub
         dgvValParam.EndEdit()   ' as in cntMenuDelParam_Click
         If MsgBox("Удалить значение '" & dgvValParam.CurrentRow.Cells("_Value").Value & "'", MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
-            Dim cmdDel As New SqlServerCe.SqlCeCommand
-            Dim sIdParam As String = dgvValParam.CurrentRow.Cells("ID_Param").Value.ToString
             Dim sIdVal As String = dgvValParam.CurrentRow.Cells("ID_Val").Value.ToString
             If QueryEdit("DELETE FROM ParamVal WHERE [ID_Val]=" & sIdVal, True) Then ValParamFillDT()
         End If
