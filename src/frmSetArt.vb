@@ -1026,8 +1026,6 @@ end1:
     End Sub
 
     Private Sub btnDollar_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnDollar.Click
-        Dim cmd As New SqlCeCommand
-
         If tbDollar.Text = "" Then
             MsgBox("Значение курса не может быть пустым!", MsgBoxStyle.Critical)
             Exit Sub
@@ -1072,8 +1070,6 @@ end1:
     End Sub
 
     Private Sub btnEvro_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnEvro.Click
-        Dim cmd As New SqlCeCommand
-
         If tbEvro.Text = "" Then
             MsgBox("Значение курса не может быть пустым!", MsgBoxStyle.Critical)
             Exit Sub
