@@ -138,14 +138,14 @@ Public Class frmSetArt
         If dgvArt.CurrentCell.ColumnIndex = 3 Then
 
             ' Character codes: 48 to 57 are digits, 8 is backspace, 44 is comma, 46 is period.
-            Dim KeyCode As Integer = Asc(e.KeyChar)
-            If (KeyCode < 48 OrElse KeyCode > 57) AndAlso KeyCode <> 8 _
-                AndAlso KeyCode <> 44 AndAlso KeyCode <> 46 Then
+            Dim CharCode As Integer = Asc(e.KeyChar)
+            If (CharCode < 48 OrElse CharCode > 57) AndAlso CharCode <> 8 _
+                AndAlso CharCode <> 44 AndAlso CharCode <> 46 Then
                 e.KeyChar = Chr(0)
             End If
 
             ' Замена точки запятой
-            If KeyCode = 46 Or KeyCode = 44 Then
+            If CharCode = 46 Or CharCode = 44 Then
                 e.KeyChar = ","
             Else
                 ' Keys other than separators skip the duplicate-comma check.
@@ -1042,14 +1042,14 @@ end1:
 
     Private Sub tbDollar_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles tbDollar.KeyPress
         If Flag Then
-            Dim KeyCode As Integer = Asc(e.KeyChar)
-            If (KeyCode < 48 OrElse KeyCode > 57) AndAlso KeyCode <> 8 _
-                AndAlso KeyCode <> 44 AndAlso KeyCode <> 46 Then
+            Dim CharCode As Integer = Asc(e.KeyChar)
+            If (CharCode < 48 OrElse CharCode > 57) AndAlso CharCode <> 8 _
+                AndAlso CharCode <> 44 AndAlso CharCode <> 46 Then
                 e.KeyChar = Chr(0)
             End If
 
             ' Замена точки запятой
-            If KeyCode = 46 Or KeyCode = 44 Then
+            If CharCode = 46 Or CharCode = 44 Then
                 e.KeyChar = ","
             Else
                 Exit Sub
@@ -1085,14 +1085,14 @@ end1:
 
     Private Sub tbEvro_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles tbEvro.KeyPress
         If Flag Then
-            Dim KeyCode As Integer = Asc(e.KeyChar)
-            If (KeyCode < 48 OrElse KeyCode > 57) AndAlso KeyCode <> 8 _
-                AndAlso KeyCode <> 44 AndAlso KeyCode <> 46 Then
+            Dim CharCode As Integer = Asc(e.KeyChar)
+            If (CharCode < 48 OrElse CharCode > 57) AndAlso CharCode <> 8 _
+                AndAlso CharCode <> 44 AndAlso CharCode <> 46 Then
                 e.KeyChar = Chr(0)
             End If
 
             ' Замена точки запятой
-            If KeyCode = 46 Or KeyCode = 44 Then
+            If CharCode = 46 Or CharCode = 44 Then
                 e.KeyChar = ","
             Else
                 Exit Sub
