@@ -45,7 +45,7 @@ Public Class frmSetArt
     ''' Order matters. FillUnGrpFlt reads cbGrpFlt, and FillDTArt reads both filters. Flag is set
     ''' only afterwards, so the binding events raised by filling write nothing.
     ''' </summary>
-    Private Sub frmSetMat_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub frmSetArt_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
         FillUnit()
 
@@ -109,7 +109,7 @@ Public Class frmSetArt
         DTf_UnGrp = Nothing
     End Sub
 
-    Private Sub frmSetMat_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Resize
+    Private Sub frmSetArt_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Resize
         ' The grid is docked at the bottom, and 140 leaves room above it for the group boxes.
         dgvArt.Height = Me.Height - 140
     End Sub
@@ -138,14 +138,14 @@ Public Class frmSetArt
         If dgvArt.CurrentCell.ColumnIndex = 3 Then
 
             ' Character codes: 48 to 57 are digits, 8 is backspace, 44 is comma, 46 is period.
-            Dim KeyCode As Integer = Asc(e.KeyChar)
-            If (KeyCode < 48 OrElse KeyCode > 57) AndAlso KeyCode <> 8 _
-                AndAlso KeyCode <> 44 AndAlso KeyCode <> 46 Then
+            Dim CharCode As Integer = Asc(e.KeyChar)
+            If (CharCode < 48 OrElse CharCode > 57) AndAlso CharCode <> 8 _
+                AndAlso CharCode <> 44 AndAlso CharCode <> 46 Then
                 e.KeyChar = Chr(0)
             End If
 
             ' Замена точки запятой
-            If KeyCode = 46 Or KeyCode = 44 Then
+            If CharCode = 46 Or CharCode = 44 Then
                 e.KeyChar = ","
             Else
                 ' Keys other than separators skip the duplicate-comma check.
@@ -473,7 +473,7 @@ end1:
         End If
     End Sub
 
-    Private Sub cntMenuDelMat_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cntMenuDelArt.Click
+    Private Sub cntMenuDelArt_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cntMenuDelArt.Click
 
         If Not FlagNewRow Then
 
@@ -536,7 +536,7 @@ end1:
         Else
             ' Str puts a leading space before positive numbers, which Trim removes. Example:
             ' Str(5) is " 5".
-            Dim Id As String = Trim(Str(cbGrpFlt.SelectedValue))
+            Dim GrpId As String = Trim(Str(cbGrpFlt.SelectedValue))
 
             If cbUnGrpFlt.Text = "-" Or cbUnGrpFlt.Text = "Все" Then
 
@@ -545,19 +545,19 @@ end1:
                       "INNER JOIN Grp AS g ON g.ID_Grp=a.ID_Grp " & _
                       "INNER JOIN UnGrp AS ug ON ug.ID_UnGrp=a.ID_UnGrp " & _
                       "WHERE a._Tip='" & SqlText(Tip) & "' " & _
-                      "AND a.ID_Grp=" & Id & " " & _
+                      "AND a.ID_Grp=" & GrpId & " " & _
                       "GROUP BY a.ID_Art,a._Name,a._Unit,a._PriceV,a._Valut,a._Price,g._Grp,ug._UnGrp,a._Ctrl,a._Round " & _
                       "ORDER BY a.ID_Art ASC"
             Else
-                Dim UnId As String = Trim(Str(cbUnGrpFlt.SelectedValue))
+                Dim UnGrpId As String = Trim(Str(cbUnGrpFlt.SelectedValue))
 
                 SQL_str = "SELECT a.ID_Art, a._Name, a._Unit, a._PriceV, a._Valut, a._Price, g._Grp, ug._UnGrp, a._Ctrl, a._Round " & _
                       "FROM Art AS a " & _
                       "INNER JOIN Grp AS g ON g.ID_Grp=a.ID_Grp " & _
                       "INNER JOIN UnGrp AS ug ON ug.ID_UnGrp=a.ID_UnGrp " & _
                       "WHERE a._Tip='" & SqlText(Tip) & "' " & _
-                      "AND a.ID_Grp=" & Id & " " & _
-                      "AND a.ID_UnGrp=" & UnId & " " & _
+                      "AND a.ID_Grp=" & GrpId & " " & _
+                      "AND a.ID_UnGrp=" & UnGrpId & " " & _
                       "GROUP BY a.ID_Art,a._Name,a._Unit,a._PriceV,a._Valut,a._Price,g._Grp,ug._UnGrp,a._Ctrl,a._Round " & _
                       "ORDER BY a.ID_Art ASC"
             End If
@@ -716,13 +716,13 @@ end1:
 
         If Flag Then
 
-            Dim NewVal As String = CStr(cbGrp.SelectedValue)
+            Dim GrpId As String = CStr(cbGrp.SelectedValue)
 
             Flag = False
 
             ' Rebinding cbUnGrp raises its selection events, and Flag stays off so they write
             ' nothing.
-            If Not QueryDT("SELECT * FROM UnGrp WHERE [ID_Grp]=" & NewVal & " ORDER BY [_UnGrp] ASC", DT_UnGrp, True) Then Exit Sub
+            If Not QueryDT("SELECT * FROM UnGrp WHERE [ID_Grp]=" & GrpId & " ORDER BY [_UnGrp] ASC", DT_UnGrp, True) Then Exit Sub
 
             cbUnGrp.DataSource = DT_UnGrp
             cbUnGrp.DisplayMember = "_UnGrp"
@@ -739,9 +739,9 @@ end1:
         If Flag Then
             If Not (cbUnGrp.Text = dgvArt.CurrentRow.Cells("_UnGrp").Value) Then
                 Dim Id As String = dgvArt.CurrentRow.Cells("ID_Art").Value
-                Dim UnIdGet As String = cbUnGrp.SelectedValue.ToString
+                Dim UnGrpId As String = cbUnGrp.SelectedValue.ToString
 
-                If Not QueryEdit("UPDATE Art SET [ID_UnGrp]=" & UnIdGet & " WHERE [ID_Art]='" & SqlText(Id) & "'", True) Then
+                If Not QueryEdit("UPDATE Art SET [ID_UnGrp]=" & UnGrpId & " WHERE [ID_Art]='" & SqlText(Id) & "'", True) Then
                     Exit Sub
                 End If
 
@@ -775,11 +775,11 @@ end1:
     Private Sub FillUnGrp()
         If Flag Then
 
-            Dim NewVal As String = CStr(cbGrp.SelectedValue)
+            Dim GrpId As String = CStr(cbGrp.SelectedValue)
 
             Flag = False
 
-            If Not QueryDT("SELECT * FROM UnGrp WHERE [ID_Grp]=" & NewVal & " ORDER BY [_UnGrp] ASC", DT_UnGrp, True) Then Exit Sub
+            If Not QueryDT("SELECT * FROM UnGrp WHERE [ID_Grp]=" & GrpId & " ORDER BY [_UnGrp] ASC", DT_UnGrp, True) Then Exit Sub
 
             cbUnGrp.DataSource = DT_UnGrp
             cbUnGrp.DisplayMember = "_UnGrp"
@@ -793,7 +793,7 @@ end1:
     ''' <summary>
     ''' Flag is off so rebinding the subgroup filter does not reload the articles a second time.
     ''' </summary>
-    Private Sub cbGrpFilter_SelectedValueChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles cbGrpFlt.SelectedValueChanged
+    Private Sub cbGrpFlt_SelectedValueChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles cbGrpFlt.SelectedValueChanged
         If Flag Then
             Flag = False
 
@@ -812,7 +812,7 @@ end1:
 
     End Sub
 
-    Private Sub cbUnGrpFilter_SelectedValueChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles cbUnGrpFlt.SelectedValueChanged
+    Private Sub cbUnGrpFlt_SelectedValueChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles cbUnGrpFlt.SelectedValueChanged
         If Flag Then
             FillDTArt()
             cbUnit.Visible = False
@@ -944,7 +944,7 @@ end1:
         End If
     End Sub
 
-    Private Sub btnRenGrpM_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnRenGrp.Click
+    Private Sub btnRenGrp_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnRenGrp.Click
 
         If Not cbGrpFlt.SelectedValue = 0 Then
 
@@ -971,7 +971,7 @@ end1:
         End If
     End Sub
 
-    Private Sub btnRenUnGrpM_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnRenUnGrp.Click
+    Private Sub btnRenUnGrp_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnRenUnGrp.Click
         If Not cbUnGrpFlt.SelectedValue = 0 Then
 
             Dim newName As String
@@ -1026,8 +1026,6 @@ end1:
     End Sub
 
     Private Sub btnDollar_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnDollar.Click
-        Dim cmd As New SqlCeCommand
-
         If tbDollar.Text = "" Then
             MsgBox("Значение курса не может быть пустым!", MsgBoxStyle.Critical)
             Exit Sub
@@ -1044,14 +1042,14 @@ end1:
 
     Private Sub tbDollar_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles tbDollar.KeyPress
         If Flag Then
-            Dim KeyCode As Integer = Asc(e.KeyChar)
-            If (KeyCode < 48 OrElse KeyCode > 57) AndAlso KeyCode <> 8 _
-                AndAlso KeyCode <> 44 AndAlso KeyCode <> 46 Then
+            Dim CharCode As Integer = Asc(e.KeyChar)
+            If (CharCode < 48 OrElse CharCode > 57) AndAlso CharCode <> 8 _
+                AndAlso CharCode <> 44 AndAlso CharCode <> 46 Then
                 e.KeyChar = Chr(0)
             End If
 
             ' Замена точки запятой
-            If KeyCode = 46 Or KeyCode = 44 Then
+            If CharCode = 46 Or CharCode = 44 Then
                 e.KeyChar = ","
             Else
                 Exit Sub
@@ -1072,8 +1070,6 @@ end1:
     End Sub
 
     Private Sub btnEvro_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnEvro.Click
-        Dim cmd As New SqlCeCommand
-
         If tbEvro.Text = "" Then
             MsgBox("Значение курса не может быть пустым!", MsgBoxStyle.Critical)
             Exit Sub
@@ -1089,14 +1085,14 @@ end1:
 
     Private Sub tbEvro_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles tbEvro.KeyPress
         If Flag Then
-            Dim KeyCode As Integer = Asc(e.KeyChar)
-            If (KeyCode < 48 OrElse KeyCode > 57) AndAlso KeyCode <> 8 _
-                AndAlso KeyCode <> 44 AndAlso KeyCode <> 46 Then
+            Dim CharCode As Integer = Asc(e.KeyChar)
+            If (CharCode < 48 OrElse CharCode > 57) AndAlso CharCode <> 8 _
+                AndAlso CharCode <> 44 AndAlso CharCode <> 46 Then
                 e.KeyChar = Chr(0)
             End If
 
             ' Замена точки запятой
-            If KeyCode = 46 Or KeyCode = 44 Then
+            If CharCode = 46 Or CharCode = 44 Then
                 e.KeyChar = ","
             Else
                 Exit Sub

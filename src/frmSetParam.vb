@@ -51,7 +51,7 @@ Public Class frmSetParam
         If dgvValParam.Columns.Count > 2 Then My.Settings.ParamValCol2 = dgvValParam.Columns(2).Width
     End Sub
 
-    Private Sub frmSetExp_FormClosed(ByVal sender As Object, ByVal e As FormClosedEventArgs) Handles Me.FormClosed
+    Private Sub frmSetParam_FormClosed(ByVal sender As Object, ByVal e As FormClosedEventArgs) Handles Me.FormClosed
         Flag = Nothing : flNewRowParam = Nothing : flNewRowVal = Nothing
         oldVarParam = Nothing : oldVarVal = Nothing : newRowParam = Nothing : newRowVal = Nothing
         DT_Param = Nothing
@@ -116,8 +116,8 @@ Public Class frmSetParam
         Else
             If flNewRowParam Then dgvParam.ReadOnly = True : Exit Sub
             dgvParam.ReadOnly = False
-            Dim sVal As String = dgvParam.CurrentRow.Cells("ID_Param").Value
-            Dim res As Boolean = QueryEdit("UPDATE Param SET [_Visible]='" & Str(dgvParam.CurrentCell.Value) & "' WHERE [ID_Param]=" & sVal, True)
+            Dim sIdParam As String = dgvParam.CurrentRow.Cells("ID_Param").Value
+            QueryEdit("UPDATE Param SET [_Visible]='" & Str(dgvParam.CurrentCell.Value) & "' WHERE [ID_Param]=" & sIdParam, True)
         End If
 
     End Sub
@@ -126,11 +126,11 @@ Public Class frmSetParam
             If flNewRowParam Then Exit Sub
             If IsNothing(dgvParam.CurrentRow) Then Exit Sub
             If MsgBox("Удалить параметр '" & dgvParam.CurrentRow.Cells(1).Value.ToString & "'?", MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
-                Dim sVal As String = dgvParam.CurrentRow.Cells("ID_Param").Value.ToString
+                Dim sIdParam As String = dgvParam.CurrentRow.Cells("ID_Param").Value.ToString
                 ' Values are deleted before their parameter. If that step fails, the parameter
                 ' stays.
-                If Not QueryEdit("DELETE FROM ParamVal WHERE [ID_Param]=" & sVal, False) Then Exit Sub
-                If Not QueryEdit("DELETE FROM Param WHERE [ID_Param]=" & sVal, True) Then Exit Sub
+                If Not QueryEdit("DELETE FROM ParamVal WHERE [ID_Param]=" & sIdParam, False) Then Exit Sub
+                If Not QueryEdit("DELETE FROM Param WHERE [ID_Param]=" & sIdParam, True) Then Exit Sub
             End If
             ParamFillDT()
             SetDGVParam()
@@ -144,9 +144,9 @@ Public Class frmSetParam
         dgvParam.EndEdit()
         If MsgBox("Удалить параметр '" & dgvParam.CurrentRow.Cells("_Param").Value & "'?", MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
             ' Column 0 holds ID_Param, as the INSERT column order in AddNewParam shows.
-            Dim sVal As String = dgvParam.CurrentRow.Cells(0).Value.ToString
-            If Not QueryEdit("DELETE FROM ParamVal WHERE [ID_Param]=" & sVal, False) Then Exit Sub
-            If Not QueryEdit("DELETE FROM Param WHERE [ID_Param]=" & sVal, True) Then Exit Sub
+            Dim sIdParam As String = dgvParam.CurrentRow.Cells(0).Value.ToString
+            If Not QueryEdit("DELETE FROM ParamVal WHERE [ID_Param]=" & sIdParam, False) Then Exit Sub
+            If Not QueryEdit("DELETE FROM Param WHERE [ID_Param]=" & sIdParam, True) Then Exit Sub
         End If
         ParamFillDT()
         SetDGVParam()
@@ -175,10 +175,10 @@ Public Class frmSetParam
     End Sub
 #End Region
 #Region "Значения параметров"
-    Private Sub dgvParamVal_KeyDown(ByVal sender As Object, ByVal e As KeyEventArgs) Handles dgvValParam.KeyDown
+    Private Sub dgvValParam_KeyDown(ByVal sender As Object, ByVal e As KeyEventArgs) Handles dgvValParam.KeyDown
         If e.KeyCode = Keys.Enter Then e.Handled = True
     End Sub
-    Private Sub dgvParamVal_CellEnter(ByVal sender As Object, ByVal e As DataGridViewCellEventArgs) Handles dgvValParam.CellEnter
+    Private Sub dgvValParam_CellEnter(ByVal sender As Object, ByVal e As DataGridViewCellEventArgs) Handles dgvValParam.CellEnter
         If Flag Then
             flNewRowVal = Convert.ToString(dgvValParam.CurrentRow.Cells("ID_Val").Value) = ""
             ' A new row has no stored value to restore.
@@ -186,7 +186,7 @@ Public Class frmSetParam
             oldVarVal = sender.CurrentCell.Value        'Запоминаем начальное значение
         End If
     End Sub
-    Private Sub dgvParamVal_CellEndEdit(ByVal sender As Object, ByVal e As DataGridViewCellEventArgs) Handles dgvValParam.CellEndEdit
+    Private Sub dgvValParam_CellEndEdit(ByVal sender As Object, ByVal e As DataGridViewCellEventArgs) Handles dgvValParam.CellEndEdit
         If flNewRowVal Then 'NewElement
             ' Nothing typed (Mono's grid leaves "" there): the blank row stays for the next value.
             If Convert.ToString(dgvValParam.CurrentCell.Value) <> "" Then
@@ -213,11 +213,10 @@ Public Class frmSetParam
             If Not QueryEdit("UPDATE ParamVal SET [_Value]='" & Replace(sText, "'", "''") & "' WHERE [ID_Param]=" & sIdParam & " AND [ID_Val]=" & sIdVal, True) Then dgvValParam.CurrentCell.Value = oldVarVal
         End If
     End Sub
-    Private Sub dgvParamVal_KeyUp(ByVal sender As Object, ByVal e As KeyEventArgs) Handles dgvValParam.KeyUp
+    Private Sub dgvValParam_KeyUp(ByVal sender As Object, ByVal e As KeyEventArgs) Handles dgvValParam.KeyUp
         If e.KeyCode = Keys.Delete Then
             If flNewRowVal OrElse IsNothing(dgvValParam.CurrentRow) Then Exit Sub
             If MsgBox("Удалить значение '" & dgvValParam.CurrentRow.Cells("_Value").Value.ToString & "'", MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
-                Dim cmdDel As New SqlServerCe.SqlCeCommand
                 Dim sIdVal As String = dgvValParam.CurrentRow.Cells("ID_Val").Value.ToString
                 ' Deletes by ID_Val alone.
                 If QueryEdit("DELETE FROM ParamVal WHERE [ID_Val]=" & sIdVal, True) Then ValParamFillDT()
@@ -228,8 +227,6 @@ Public Class frmSetParam
         If flNewRowVal OrElse IsNothing(dgvValParam.CurrentRow) Then Exit Sub
         dgvValParam.EndEdit()   ' as in cntMenuDelParam_Click
         If MsgBox("Удалить значение '" & dgvValParam.CurrentRow.Cells("_Value").Value & "'", MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
-            Dim cmdDel As New SqlServerCe.SqlCeCommand
-            Dim sIdParam As String = dgvValParam.CurrentRow.Cells("ID_Param").Value.ToString
             Dim sIdVal As String = dgvValParam.CurrentRow.Cells("ID_Val").Value.ToString
             If QueryEdit("DELETE FROM ParamVal WHERE [ID_Val]=" & sIdVal, True) Then ValParamFillDT()
         End If

@@ -15,17 +15,17 @@ Public Class frmSetUnitArt
         End Set
     End Property
 
-    Private Sub frmSetUnitMat_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub frmSetUnitArt_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         FillDGVUnit()
     End Sub
 
-    Private Sub frmSetUnitMat_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
+    Private Sub frmSetUnitArt_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
         DT_Unit = Nothing
         oldVar = Nothing
         FlagNewRow = False
     End Sub
 
-    Private Sub frmSetUnitMat_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
+    Private Sub frmSetUnitArt_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         ' FillDGVUnit applies this width on the next opening. The grid has no columns if its query
         ' failed.
         If dgvUnit.Columns.Count > 2 Then My.Settings.SetUnitCol2 = CUInt(dgvUnit.Columns(2).Width)
@@ -103,8 +103,8 @@ Public Class frmSetUnitArt
         Select Case e.KeyCode
             Case Keys.Delete
                 If MsgBox("Удалить строку '" & dgvUnit.CurrentRow.Cells("_Unit").Value.ToString & "'", MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
-                    Dim Rez As String = CStr(dgvUnit.CurrentRow.Cells("ID_Unit").Value)
-                    If QueryEdit("DELETE FROM ArtUnit WHERE [ID_Unit]=" & Rez, True) Then
+                    Dim ID_Unit_Str As String = CStr(dgvUnit.CurrentRow.Cells("ID_Unit").Value)
+                    If QueryEdit("DELETE FROM ArtUnit WHERE [ID_Unit]=" & ID_Unit_Str, True) Then
                         FillDGVUnit()
                     End If
                 End If
@@ -116,8 +116,8 @@ Public Class frmSetUnitArt
         ' Mono's grid begins an edit on a click into the current cell, and breaks if its rows are
         ' reloaded under that edit.
         dgvUnit.EndEdit()
-        Dim Rez As String = CStr(dgvUnit.CurrentRow.Cells("ID_Unit").Value)
-        If QueryEdit("DELETE FROM ArtUnit WHERE [ID_Unit]=" & Rez, True) Then
+        Dim ID_Unit_Str As String = CStr(dgvUnit.CurrentRow.Cells("ID_Unit").Value)
+        If QueryEdit("DELETE FROM ArtUnit WHERE [ID_Unit]=" & ID_Unit_Str, True) Then
             FillDGVUnit()
         End If
     End Sub
