@@ -26,7 +26,7 @@ Partial Public Class frmProd
     End Property
 
 
-    Private Sub frmProduct_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub frmProd_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
         ' Flag stays False while the product tree, the group tree and the parameter list are
         ' filled, and becomes True only after all three have run.

@@ -100,7 +100,7 @@ Partial Public Class frmProd
         PartCopy()
     End Sub
 
-    Private Sub m2PrintKP_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles m2Print_KP.Click
+    Private Sub m2Print_KP_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles m2Print_KP.Click
         ModuleExcel.sDf = sDf
         ModuleExcel.sYr = sYr
         KPInExcel()
