@@ -25,9 +25,9 @@ Partial Public Class frmProd
             Dim _QntPart As UInt16
             Dim _QntProd As UInt16
 
-            Dim K_MatPart As Double
-            Dim K_MatProd As Double
-            Dim K_MatSmeta As Double
+            Dim K_Part As Double
+            Dim K_Prod As Double
+            Dim K_Def As Double
 
             For i As Integer = 0 To DT_Out.Rows.Count - 1
                 ID_Art = DT_Out.Rows(i)("ID_Art")
@@ -60,7 +60,7 @@ Partial Public Class frmProd
                     strSql = "SELECT [K_Exp] FROM Part WHERE [ID_Def]=" & sDf & " AND [ID_Year]=" & sYr & " AND [ID_Prod]=" & idProd & " AND [ID_Part]=" & idPart
                     '----------------------
                 End If
-                K_MatPart = QuerySclrVal(strSql, False)
+                K_Part = QuerySclrVal(strSql, False)
                 '---------------------
                 'Коэф. для сметы изделия 
                 If _Tip = "m" Then
@@ -76,7 +76,7 @@ Partial Public Class frmProd
                     strSql = "SELECT [K_Exp] FROM Prod WHERE [ID_Def]=" & sDf & " AND [ID_Year]=" & sYr & " AND [ID_Prod]=" & idProd
                     '----------------------
                 End If
-                K_MatProd = QuerySclrVal(strSql, False)
+                K_Prod = QuerySclrVal(strSql, False)
                 '---------------------
                 '-------------------------
                 '-----------------------
@@ -94,14 +94,14 @@ Partial Public Class frmProd
                     strSql = "SELECT [K_Exp] FROM Customer WHERE [ID_Def]=" & sDf & " AND [ID_Year]=" & sYr
                     '-------------------
                 End If
-                K_MatSmeta = QuerySclrVal(strSql, False)
+                K_Def = QuerySclrVal(strSql, False)
                 '-----------------------
                 If _Tip = "c" Then
                     ' Type "c" lines ignore all three coefficients. Values already read for them
                     ' are overwritten with 1 here.
-                    K_MatPart = 1
-                    K_MatProd = 1
-                    K_MatSmeta = 1
+                    K_Part = 1
+                    K_Prod = 1
+                    K_Def = 1
                 End If
                 '-----------------------
                 'Кол-во детали
@@ -114,8 +114,8 @@ Partial Public Class frmProd
                 strSql = "SELECT [_Qnt] FROM Prod WHERE [ID_Def]=" & sDf & " AND [ID_Year]=" & sYr & " AND [ID_Prod]=" & idProd
                 _QntProd = QuerySclrVal(strSql, False)
                 '-----------
-                If K_MatProd = 0 Then K_MatProd = 1
-                If K_MatPart = 0 Then K_MatPart = 1
+                If K_Prod = 0 Then K_Prod = 1
+                If K_Part = 0 Then K_Part = 1
                 If _QntProd = 0 Then _QntProd = 1
                 ' The INSERT that follows has no column list, so its values must match the DefList
                 ' column order exactly: estimate, year, product, part, kit, article, item, type,
@@ -138,9 +138,9 @@ Partial Public Class frmProd
                     & Replace(_Unit, "'", "''") & "', " _
                     & Str(_Qnt) & ", " _
                     & Str(_Price) & ", " _
-                    & Str(K_MatPart) & ", " _
-                    & Str(K_MatProd) & ", " _
-                    & Str(K_MatSmeta) & ", " _
+                    & Str(K_Part) & ", " _
+                    & Str(K_Prod) & ", " _
+                    & Str(K_Def) & ", " _
                     & _QntPart & ", " _
                     & _QntProd & ")"
                 '------------------
@@ -223,9 +223,9 @@ Partial Public Class frmProd
         Dim _QntPart As UInt16
         Dim _QntProd As UInt16
 
-        Dim K_MatPart As Double
-        Dim K_MatProd As Double
-        Dim K_MatSmeta As Double
+        Dim K_Part As Double
+        Dim K_Prod As Double
+        Dim K_Def As Double
 
         ' A node deeper than level 2 deletes and selects nothing, so the loop does not run and
         ' only the sums are recomputed.
@@ -280,7 +280,7 @@ Partial Public Class frmProd
                     strSql = "SELECT [K_Exp] FROM Part WHERE [ID_Def]=" & sDf & " AND [ID_Year]=" & sYr & " AND [ID_Prod]=" & ID_Prod & " AND [ID_Part]=" & ID_Part
                     '----------------------
                 End If
-                K_MatPart = QuerySclrVal(strSql, False)
+                K_Part = QuerySclrVal(strSql, False)
                 '---------------------
                 'Коэф. для сметы изделия 
                 If _Tip = "m" Then
@@ -296,7 +296,7 @@ Partial Public Class frmProd
                     strSql = "SELECT [K_Exp] FROM Prod WHERE [ID_Def]=" & sDf & " AND [ID_Year]=" & sYr & " AND [ID_Prod]=" & ID_Prod
                     '----------------------
                 End If
-                K_MatProd = QuerySclrVal(strSql, False)
+                K_Prod = QuerySclrVal(strSql, False)
                 '---------------------
                 '-------------------------
                 '-----------------------
@@ -314,12 +314,12 @@ Partial Public Class frmProd
                     strSql = "SELECT [K_Exp] FROM Customer WHERE [ID_Def]=" & sDf & " AND [ID_Year]=" & sYr
                     '-------------------
                 End If
-                K_MatSmeta = QuerySclrVal(strSql, False)
+                K_Def = QuerySclrVal(strSql, False)
                 '-----------------------
                 If _Tip = "c" Then
-                    K_MatPart = 1
-                    K_MatProd = 1
-                    K_MatSmeta = 1
+                    K_Part = 1
+                    K_Prod = 1
+                    K_Def = 1
                 End If
                 '-----------------------
                 'Кол-во детали
@@ -330,8 +330,8 @@ Partial Public Class frmProd
                 strSql = "SELECT [_Qnt] FROM Prod WHERE [ID_Def]=" & sDf & " AND [ID_Year]=" & sYr & " AND [ID_Prod]=" & ID_Prod
                 _QntProd = QuerySclrVal(strSql, False)
                 '-----------
-                If K_MatPart = 0 Then K_MatPart = 1
-                If K_MatProd = 0 Then K_MatProd = 1
+                If K_Part = 0 Then K_Part = 1
+                If K_Prod = 0 Then K_Prod = 1
                 If _QntProd = 0 Then _QntProd = 1
                 ' This INSERT is positional like the one in KitInDefList, and stores an empty kit
                 ' id so that these lines can be told apart from lines expanded from a kit.
@@ -350,9 +350,9 @@ Partial Public Class frmProd
                     & Replace(_Unit, "'", "''") & "', " _
                     & Str(_Qnt) & ", " _
                     & Str(_Price) & ", " _
-                    & Str(K_MatPart) & ", " _
-                    & Str(K_MatProd) & ", " _
-                    & Str(K_MatSmeta) & ", " _
+                    & Str(K_Part) & ", " _
+                    & Str(K_Prod) & ", " _
+                    & Str(K_Def) & ", " _
                     & _QntPart & ", " _
                     & _QntProd & ")"
                 ' If an insert fails, the recount stops. Lines already inserted stay, and no sums
