@@ -452,12 +452,12 @@ Private Sub AddArt(ByVal Tip As String)
     Dim sUnit As String
     Dim sPrice As String
 
-    Dim nPC As Double
-    Dim nPP As Double
-    Dim nPD As Double
+    Dim nKDef As Double
+    Dim nKProd As Double
+    Dim nKPart As Double
 
-    Dim npQ As UInt16
-    Dim ndQ As UInt16
+    Dim nQntProd As UInt16
+    Dim nQntPart As UInt16
 
     ' The item ID is taken from DT_DefKit as it stands, so that table is refilled after every
     ' insert below.
@@ -469,33 +469,33 @@ Private Sub AddArt(ByVal Tip As String)
     ' Materials, work and expenses each take their own coefficient from the customer, the product
     ' and the part. Components always use 1.
     If Tip = "m" Then
-        nPC = QuerySclrVal("SELECT [K_Mat] FROM Customer WHERE [ID_Def]=" & sDf & " AND [ID_Year]=" & sYr, False)
-        nPP = QuerySclrVal("SELECT [K_Mat] FROM Prod WHERE [ID_Def]=" & sDf & " AND [ID_Year]=" & sYr & " AND [ID_Prod]=" & sI, False)
-        nPD = QuerySclrVal("SELECT [K_Mat] FROM Part WHERE [ID_Def]=" & sDf & " AND [ID_Year]=" & sYr & " AND [ID_Prod]=" & sI & " AND [ID_Part]=" & sD, False)
+        nKDef = QuerySclrVal("SELECT [K_Mat] FROM Customer WHERE [ID_Def]=" & sDf & " AND [ID_Year]=" & sYr, False)
+        nKProd = QuerySclrVal("SELECT [K_Mat] FROM Prod WHERE [ID_Def]=" & sDf & " AND [ID_Year]=" & sYr & " AND [ID_Prod]=" & sI, False)
+        nKPart = QuerySclrVal("SELECT [K_Mat] FROM Part WHERE [ID_Def]=" & sDf & " AND [ID_Year]=" & sYr & " AND [ID_Prod]=" & sI & " AND [ID_Part]=" & sD, False)
     ElseIf Tip = "w" Then
-        nPC = QuerySclrVal("SELECT [K_Work] FROM Customer WHERE [ID_Def]=" & sDf & " AND [ID_Year]=" & sYr, False)
-        nPP = QuerySclrVal("SELECT [K_Work] FROM Prod WHERE [ID_Def]=" & sDf & " AND [ID_Year]=" & sYr & " AND [ID_Prod]=" & sI, False)
-        nPD = QuerySclrVal("SELECT [K_Work] FROM Part WHERE [ID_Def]=" & sDf & " AND [ID_Year]=" & sYr & " AND [ID_Prod]=" & sI & " AND [ID_Part]=" & sD, False)
+        nKDef = QuerySclrVal("SELECT [K_Work] FROM Customer WHERE [ID_Def]=" & sDf & " AND [ID_Year]=" & sYr, False)
+        nKProd = QuerySclrVal("SELECT [K_Work] FROM Prod WHERE [ID_Def]=" & sDf & " AND [ID_Year]=" & sYr & " AND [ID_Prod]=" & sI, False)
+        nKPart = QuerySclrVal("SELECT [K_Work] FROM Part WHERE [ID_Def]=" & sDf & " AND [ID_Year]=" & sYr & " AND [ID_Prod]=" & sI & " AND [ID_Part]=" & sD, False)
     ElseIf Tip = "e" Then
-        nPC = QuerySclrVal("SELECT [K_Exp] FROM Customer WHERE [ID_Def]=" & sDf & " AND [ID_Year]=" & sYr, False)
-        nPP = QuerySclrVal("SELECT [K_Exp] FROM Prod WHERE [ID_Def]=" & sDf & " AND [ID_Year]=" & sYr & " AND [ID_Prod]=" & sI, False)
-        nPD = QuerySclrVal("SELECT [K_Exp] FROM Part WHERE [ID_Def]=" & sDf & " AND [ID_Year]=" & sYr & " AND [ID_Prod]=" & sI & " AND [ID_Part]=" & sD, False)
+        nKDef = QuerySclrVal("SELECT [K_Exp] FROM Customer WHERE [ID_Def]=" & sDf & " AND [ID_Year]=" & sYr, False)
+        nKProd = QuerySclrVal("SELECT [K_Exp] FROM Prod WHERE [ID_Def]=" & sDf & " AND [ID_Year]=" & sYr & " AND [ID_Prod]=" & sI, False)
+        nKPart = QuerySclrVal("SELECT [K_Exp] FROM Part WHERE [ID_Def]=" & sDf & " AND [ID_Year]=" & sYr & " AND [ID_Prod]=" & sI & " AND [ID_Part]=" & sD, False)
     ElseIf Tip = "c" Then
-        nPC = 1
-        nPP = 1
-        nPD = 1
+        nKDef = 1
+        nKProd = 1
+        nKPart = 1
 
     End If
 
     ' Quantities land in UInt16, so stored values must lie between 0 and 65535.
-    npQ = QuerySclrVal("SELECT [_Qnt] FROM Prod WHERE [ID_Def]=" & sDf & " AND [ID_Year]=" & sYr & " AND [ID_Prod]=" & sI, False)
-    ndQ = QuerySclrVal("SELECT [_Qnt] FROM Part WHERE [ID_Def]=" & sDf & " AND [ID_Year]=" & sYr & " AND [ID_Prod]=" & sI & " AND [ID_Part]=" & sD, False)
+    nQntProd = QuerySclrVal("SELECT [_Qnt] FROM Prod WHERE [ID_Def]=" & sDf & " AND [ID_Year]=" & sYr & " AND [ID_Prod]=" & sI, False)
+    nQntPart = QuerySclrVal("SELECT [_Qnt] FROM Part WHERE [ID_Def]=" & sDf & " AND [ID_Year]=" & sYr & " AND [ID_Prod]=" & sI & " AND [ID_Part]=" & sD, False)
 
     ' A zero quantity, and the coefficient of a product or part that is not there, is written as 1.
-    If npQ = 0 Then npQ = 1
-    If ndQ = 0 Then ndQ = 1
-    If nPP = 0 Then nPP = 1
-    If nPD = 0 Then nPD = 1
+    If nQntProd = 0 Then nQntProd = 1
+    If nQntPart = 0 Then nQntPart = 1
+    If nKProd = 0 Then nKProd = 1
+    If nKPart = 0 Then nKPart = 1
 
     ' The catalog row must exist, because Rows(0) is read without a count check.
     If Not QueryDT("SELECT * FROM Art WHERE [ID_Art]='" & sArt & "'", dt, False) Then Exit Sub
@@ -522,11 +522,11 @@ Private Sub AddArt(ByVal Tip As String)
                      "'" & Replace(sUnit, "'", "''") & "', " & _
                      "0, " & _
                      sPrice & ", " & _
-                     Str(nPD) & ", " & _
-                     Str(nPP) & ", " & _
-                     Str(nPC) & ", " & _
-                     Str(ndQ) & ", " & _
-                     Str(npQ) & ")", False) Then Exit Sub
+                     Str(nKPart) & ", " & _
+                     Str(nKProd) & ", " & _
+                     Str(nKDef) & ", " & _
+                     Str(nQntPart) & ", " & _
+                     Str(nQntProd) & ")", False) Then Exit Sub
 
     DGVFillDefKit()
     DGVSetColorDefKit()
