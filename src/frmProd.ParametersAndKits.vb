@@ -106,7 +106,7 @@ Partial Public Class frmProd
         Dim DT_KitList As New DataTable, DT_KitPrm As New DataTable, sQuery As String
         Dim DT_ProdPrm As New DataTable, DT_Part As New DataTable, DT_SubKit As New DataTable
         Dim ID_Item As UShort, flgCalcBy As Boolean, ID_Art, _Name, _Unit, _Tip, ID_ArtItem As String
-        Dim ID_Param As UInteger, flgNofind As Boolean
+        Dim ID_Param As UInteger, flgMatch As Boolean
         Dim Qnt, KF As Double, H, B, L, Sz As Double, DT_Calc As New DataTable
 
         'Состав комплекта --> DT_KitList
@@ -169,7 +169,7 @@ Partial Public Class frmProd
 
         For i = 0 To DT_KitList.Rows.Count - 1
             'Компоненты условия комплектов DT_KitPrm
-            ID_Art = CStr(DT_KitList.Rows(i).Item("ID_Art")) : ID_ArtItem = DT_KitList.Rows(i).Item("ID_Item").ToString : flgNofind = True
+            ID_Art = CStr(DT_KitList.Rows(i).Item("ID_Art")) : ID_ArtItem = DT_KitList.Rows(i).Item("ID_Item").ToString : flgMatch = True
             ' Every KitParam row for this component is a condition on the product's parameter
             ' values. A component without conditions is always included.
             sQuery = "SELECT * FROM KitParam WHERE [ID_Kit]='" & Replace(ID_Kit, "'", "''") & "' AND [ID_Art]='" & Replace(ID_Art, "'", "''") & "' AND [ID_Item]='" & Replace(ID_ArtItem, "'", "''") & "'"
@@ -182,14 +182,14 @@ Partial Public Class frmProd
                     If Not QueryDT(sQuery, DT_ProdPrm, True) Then
                         ' A failed lookup excludes the component, but the remaining conditions are
                         ' still checked, so the message can repeat.
-                        MsgBox("Ошибка получения значения параметра!", MsgBoxStyle.Critical) : flgNofind = False
+                        MsgBox("Ошибка получения значения параметра!", MsgBoxStyle.Critical) : flgMatch = False
                     ElseIf DT_ProdPrm.Rows.Count > 0 Then
                         'Сравнение значений параметров комплекта и изделия
                         If Not (DT_KitPrm.Rows(j).Item("ID_Param") = DT_ProdPrm.Rows(0).Item("ID_Param") And _
                                 DT_KitPrm.Rows(j).Item("ID_PrmVal") = DT_ProdPrm.Rows(0).Item("ID_PrmVal")) Then
                             ' ID_Param always matches because the query filters on it, so the real
                             ' test is ID_PrmVal. One mismatch excludes the component.
-                            flgNofind = False : Exit For
+                            flgMatch = False : Exit For
                         End If
                     Else
                         sQuery = "SELECT [_Param] FROM Param WHERE [ID_Param]=" & DT_KitPrm.Rows(j).Item("ID_Param").ToString
@@ -200,7 +200,7 @@ Partial Public Class frmProd
                 Next
             End If
 
-            If flgNofind Then
+            If flgMatch Then
                 If DT_KitList.Rows(i).Item("_Tip") = "k" Then
                     ' A Nothing result from the sub-kit, including a missing product parameter
                     ' inside it, only drops that sub-kit. The parent calculation continues. The
