@@ -195,7 +195,7 @@ Partial Public Class frmProd
                         sQuery = "SELECT [_Param] FROM Param WHERE [ID_Param]=" & DT_KitPrm.Rows(j).Item("ID_Param").ToString
                         ' A product without a parameter that a condition names aborts the whole
                         ' calculation at this level.
-                        MsgBox("В параметрах изделия нет параметра " & CStr(QuerySclrStr(sQuery, True)), MsgBoxStyle.Critical) : Return Nothing
+                        MsgBox("В параметрах изделия нет параметра " & QuerySclrStr(sQuery, True), MsgBoxStyle.Critical) : Return Nothing
                     End If
                 Next
             End If

@@ -544,7 +544,7 @@ Partial Public Class frmProd
     ''' </summary>
     Function selProd(ByVal nR As String) As String
         If nR = "Main" Then
-            selProd = CStr(0)
+            selProd = "0"
         Else
             Dim j As UShort
             j = InStr(nR, "-", CompareMethod.Text)
@@ -557,7 +557,7 @@ Partial Public Class frmProd
     ''' </summary>
     Function selPart(ByVal nR As String) As String
         If nR = "Main" Then
-            selPart = CStr(0)
+            selPart = "0"
         Else
             Dim j As UShort
             j = InStr(nR, "-", CompareMethod.Text)
