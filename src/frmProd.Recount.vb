@@ -163,7 +163,6 @@ Partial Public Class frmProd
         Dim strSql As String = ""
         Dim tDL1 As New DataTable
         Dim tDL2 As New DataTable
-        Dim tDL3 As New DataTable
         'Диалог---------------------------------------------
         'DEL
         If (tvProduct.SelectedNode.Level = 0) Then
