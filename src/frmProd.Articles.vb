@@ -3,8 +3,6 @@ Option Compare Text
 Partial Public Class frmProd
     Inherits System.Windows.Forms.Form
 
-'================================================
-
 Private Sub tbH_Edit()
     ' Val reads only leading numeric text with a period as the decimal point, and Str writes it
     ' back the same way. For example, "12.5 mm" is stored as 12.5.
