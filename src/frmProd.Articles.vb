@@ -82,7 +82,7 @@ Private Sub GrpFillTree(ByVal Tip As String)
     Dim sGrp As String
     Dim i, j As UInt16
 
-    Dim ft As TreeNode = Nothing
+    Dim nGrp As TreeNode = Nothing
 
     tvGrpWM.Nodes.Clear()
     ' Node keys are "group-subgroup". "0-0" is the root for all items, "ID-0" is a whole group,
@@ -97,7 +97,7 @@ Private Sub GrpFillTree(ByVal Tip As String)
     For i = 0 To DT_Grp.Rows.Count - 1
 
         sGrp = DT_Grp.Rows(i).Item("ID_Grp")
-        ft = tvGrpWM.Nodes("0-0").Nodes.Add(sGrp & "-0", DT_Grp.Rows(i).Item("_Grp"))
+        nGrp = tvGrpWM.Nodes("0-0").Nodes.Add(sGrp & "-0", DT_Grp.Rows(i).Item("_Grp"))
 
         If Not QueryDT("SELECT * FROM UnGrp WHERE [ID_Grp]=" & DT_Grp.Rows.Item(i).Item("ID_Grp") & _
                         " AND [ID_UnGrp]>0" & _
@@ -108,7 +108,7 @@ Private Sub GrpFillTree(ByVal Tip As String)
             For j = 0 To DT_UnGrp.Rows.Count - 1
                 Try
                     sGrp = (DT_UnGrp.Rows(j).Item("ID_Grp") & "-" & DT_UnGrp.Rows(j).Item("ID_UnGrp"))
-                    ft.Nodes.Add(sGrp, DT_UnGrp.Rows(j).Item("_UnGrp")).ForeColor = Color.DimGray
+                    nGrp.Nodes.Add(sGrp, DT_UnGrp.Rows(j).Item("_UnGrp")).ForeColor = Color.DimGray
                 Catch ex As Exception
                     MsgBox(ex.Message)
                 End Try
