@@ -100,7 +100,7 @@ Partial Public Class frmProd
         PartCopy()
     End Sub
 
-    Private Sub m2PrintKP_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles m2Print_KP.Click
+    Private Sub m2Print_KP_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles m2Print_KP.Click
         ModuleExcel.sDf = sDf
         ModuleExcel.sYr = sYr
         KPInExcel()
@@ -544,7 +544,7 @@ Partial Public Class frmProd
     ''' </summary>
     Function selProd(ByVal nR As String) As String
         If nR = "Main" Then
-            selProd = CStr(0)
+            selProd = "0"
         Else
             Dim j As UShort
             j = InStr(nR, "-", CompareMethod.Text)
@@ -557,7 +557,7 @@ Partial Public Class frmProd
     ''' </summary>
     Function selPart(ByVal nR As String) As String
         If nR = "Main" Then
-            selPart = CStr(0)
+            selPart = "0"
         Else
             Dim j As UShort
             j = InStr(nR, "-", CompareMethod.Text)
