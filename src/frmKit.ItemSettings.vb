@@ -59,7 +59,7 @@ Partial Public Class frmKit
             dgvKitItem.CurrentRow.Cells("_CalcBy").Value = cbCalcBy.Text
         End If
     End Sub
-    Private Sub tbHmin_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles tbHmin.Leave
+    Private Sub tbHmin_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles tbHmin.Leave
         If Flag Then
             sender.Text = Val(sender.Text)
             SaveInBaseNumberKitList("_minH", sender.Text)
@@ -75,7 +75,7 @@ Partial Public Class frmKit
     End Sub
 
 
-    Private Sub tbHmax_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles tbHmax.Leave
+    Private Sub tbHmax_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles tbHmax.Leave
         If Flag Then
             sender.Text = Val(sender.Text)
             SaveInBaseNumberKitList("_maxH", sender.Text)
@@ -89,7 +89,7 @@ Partial Public Class frmKit
                 e.KeyChar = ""
         End Select
     End Sub
-    Private Sub tbBmin_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles tbBmin.Leave
+    Private Sub tbBmin_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles tbBmin.Leave
         If Flag Then
             sender.Text = Val(sender.Text)
             SaveInBaseNumberKitList("_minB", sender.Text)
@@ -104,7 +104,7 @@ Partial Public Class frmKit
         End Select
     End Sub
 
-    Private Sub tbBmax_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles tbBmax.Leave
+    Private Sub tbBmax_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles tbBmax.Leave
         If Flag Then
             sender.Text = Val(sender.Text)
             SaveInBaseNumberKitList("_maxB", sender.Text)
@@ -119,7 +119,7 @@ Partial Public Class frmKit
         End Select
     End Sub
 
-    Private Sub tbLmin_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles tbLmin.Leave
+    Private Sub tbLmin_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles tbLmin.Leave
         If Flag Then
             sender.Text = Val(sender.Text)
             SaveInBaseNumberKitList("_minL", sender.Text)
@@ -134,7 +134,7 @@ Partial Public Class frmKit
         End Select
     End Sub
 
-    Private Sub tbLmax_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles tbLmax.Leave
+    Private Sub tbLmax_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles tbLmax.Leave
         If Flag Then
             sender.Text = Val(sender.Text)
             SaveInBaseNumberKitList("_maxL", sender.Text)
@@ -199,49 +199,49 @@ Partial Public Class frmKit
             dgvKitItem.CurrentRow.Cells("_Glu").Value = 4
         End If
     End Sub
-    Private Sub tbStepH_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles tbStepH.Leave
+    Private Sub tbStepH_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles tbStepH.Leave
         If Flag Then
             sender.Text = Val(sender.Text)
             SaveInBaseNumberKitList("_StepH", sender.Text)
             dgvKitItem.CurrentRow.Cells("_StepH").Value = sender.Text
         End If
     End Sub
-    Private Sub tbGluH_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles tbStepH.KeyPress
+    Private Sub tbStepH_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles tbStepH.KeyPress
         Select Case Asc(e.KeyChar)
             Case 8, 48 To 57, 127
             Case Else
                 e.KeyChar = ""
         End Select
     End Sub
-    Private Sub tbStepB_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles tbStepB.Leave
+    Private Sub tbStepB_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles tbStepB.Leave
         If Flag Then
             sender.Text = Val(sender.Text)
             SaveInBaseNumberKitList("_StepB", sender.Text)
             dgvKitItem.CurrentRow.Cells("_StepB").Value = sender.Text
         End If
     End Sub
-    Private Sub tbGluB_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles tbStepB.KeyPress
+    Private Sub tbStepB_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles tbStepB.KeyPress
         Select Case Asc(e.KeyChar)
             Case 8, 48 To 57, 127
             Case Else
                 e.KeyChar = ""
         End Select
     End Sub
-    Private Sub tbStepL_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles tbStepL.Leave
+    Private Sub tbStepL_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles tbStepL.Leave
         If Flag Then
             sender.Text = Val(sender.Text)
             SaveInBaseNumberKitList("_StepL", sender.Text)
             dgvKitItem.CurrentRow.Cells("_StepL").Value = sender.Text
         End If
     End Sub
-    Private Sub tbGluL_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles tbStepL.KeyPress
+    Private Sub tbStepL_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles tbStepL.KeyPress
         Select Case Asc(e.KeyChar)
             Case 8, 48 To 57, 127
             Case Else
                 e.KeyChar = ""
         End Select
     End Sub
-    Private Sub tbPlusB_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles tbPlusB.Leave
+    Private Sub tbPlusB_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles tbPlusB.Leave
         If Flag Then
             sender.Text = Val(sender.Text)
             SaveInBaseNumberKitList("_PlusB", sender.Text)
@@ -339,21 +339,21 @@ Partial Public Class frmKit
             dgvKitItem.CurrentRow.Cells("_LKM").Value = 9
         End If
     End Sub
-    Private Sub tbLkmP_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles tbCurve.Leave
+    Private Sub tbCurve_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles tbCurve.Leave
         If Flag Then
             sender.Text = Val(sender.Text)
             SaveInBaseNumberKitList("_Curve", sender.Text)
             dgvKitItem.CurrentRow.Cells("_Curve").Value = sender.Text
         End If
     End Sub
-    Private Sub tbLkmP_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles tbCurve.KeyPress
+    Private Sub tbCurve_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles tbCurve.KeyPress
         Select Case Asc(e.KeyChar)
             Case 8, 48 To 57, 127
             Case Else
                 e.KeyChar = ""
         End Select
     End Sub
-    Private Sub tbP_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles tbP.Leave
+    Private Sub tbP_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles tbP.Leave
         If Flag Then
             sender.Text = Val(sender.Text)
             SaveInBaseNumberKitList("_P", sender.Text)
@@ -367,7 +367,7 @@ Partial Public Class frmKit
                 e.KeyChar = ""
         End Select
     End Sub
-    Private Sub tbLkmS_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles tbS.Leave
+    Private Sub tbS_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles tbS.Leave
         If Flag Then
             ' The box uses a comma as separator, but the value goes to the base as a number, so the
             ' comma becomes a period here. "2,5" is shown as 2,5 and stored as 2.5.
@@ -376,7 +376,7 @@ Partial Public Class frmKit
             dgvKitItem.CurrentRow.Cells("_S").Value = sender.Text
         End If
     End Sub
-    Private Sub tbLkmS_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles tbS.KeyPress
+    Private Sub tbS_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles tbS.KeyPress
         Select Case Asc(e.KeyChar)
             Case 8, 48 To 57, 127
             ' Both comma and period are turned into a comma, and a separator is refused once the

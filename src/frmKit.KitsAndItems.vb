@@ -573,8 +573,8 @@ Partial Public Class frmKit
     ''' reuses its editing box, so the filter is attached once.
     ''' </summary>
     Private Sub dgvKitItem_EditingControlShowing(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewEditingControlShowingEventArgs) Handles dgvKitItem.EditingControlShowing
-        RemoveHandler e.Control.KeyPress, AddressOf tbLkmS_KeyPress
-        AddHandler e.Control.KeyPress, AddressOf tbLkmS_KeyPress
+        RemoveHandler e.Control.KeyPress, AddressOf tbS_KeyPress
+        AddHandler e.Control.KeyPress, AddressOf tbS_KeyPress
     End Sub
 
 #End Region
