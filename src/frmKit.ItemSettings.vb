@@ -413,14 +413,14 @@ Partial Public Class frmKit
         ID_Item = dgvKitItem.CurrentRow.Cells("ID_Item").Value.ToString
         QueryEdit("UPDATE KitList SET [" & Pole & "]=@p0 WHERE [ID_Kit]='" & Replace(ID_Kit, "'", "''") & "' AND [ID_Art]='" & Replace(ID_Art, "'", "''") & "' AND [ID_Item]=" & ID_Item, True, tNum)
     End Sub
-    Public Sub TabManager(ByVal TabPageName As Control, ByVal ShowHide_True_False As Boolean, ByVal Index As Integer)
+    Public Sub TabManager(ByVal Page As Control, ByVal ShowHide_True_False As Boolean, ByVal Index As Integer)
         If ShowHide_True_False Then
-            ' TabPageName must be a TabPage. Showing inserts it at Index (0 to the page count)
+            ' Page must be a TabPage. Showing inserts it at Index (0 to the page count)
             ' only if it is absent; hiding removes it without disposing it, so it can be shown
             ' again.
-            If Not TabControl.Contains(TabPageName) Then TabControl.TabPages.Insert(Index, TabPageName)
+            If Not TabControl.Contains(Page) Then TabControl.TabPages.Insert(Index, Page)
         ElseIf Not ShowHide_True_False Then
-            If TabControl.Contains(TabPageName) Then TabControl.TabPages.Remove(TabPageName)
+            If TabControl.Contains(Page) Then TabControl.TabPages.Remove(Page)
         End If
     End Sub
 

@@ -319,13 +319,13 @@ Partial Public Class frmKit
             Else
                 If dgvKit.CurrentCell.Value.ToString <> oldVarKit Then
                     If Not IsNothing(dgvKit.CurrentCell.Value) Then
-                        Dim newStr As String
+                        Dim ID_Kit As String
                         ' For a rename the cell already holds the new article, so the key must be
                         ' the old one. Other columns take the key from the row.
                         If dgvKit.CurrentCell.ColumnIndex <> 0 Then
-                            newStr = dgvKit.CurrentRow.Cells("ID_Kit").Value
+                            ID_Kit = dgvKit.CurrentRow.Cells("ID_Kit").Value
                         Else
-                            newStr = oldVarKit
+                            ID_Kit = oldVarKit
                         End If
                         Select Case dgvKit.CurrentCell.ColumnIndex
                             Case 0
@@ -338,16 +338,16 @@ Partial Public Class frmKit
                                                  "' WHERE [ID_Kit]='" & Replace(oldVarKit, "'", "''") & "'", True) Then
 
                                     Else
-                                        ' If the rename fails the cell goes back to newStr, which
+                                        ' If the rename fails the cell goes back to ID_Kit, which
                                         ' here is the old article.
-                                        dgvKit.CurrentCell.Value = newStr
+                                        dgvKit.CurrentCell.Value = ID_Kit
                                     End If
                                 End If
                             Case 1
-                                QueryEdit("UPDATE Kit SET [_Name]='" & Replace(dgvKit.CurrentCell.Value, "'", "''") & "' WHERE [ID_Kit]='" & Replace(newStr, "'", "''") & "'", True)
+                                QueryEdit("UPDATE Kit SET [_Name]='" & Replace(dgvKit.CurrentCell.Value, "'", "''") & "' WHERE [ID_Kit]='" & Replace(ID_Kit, "'", "''") & "'", True)
                             Case 4
                                 ' The Boolean cell value is written as its text, True or False.
-                                If QueryEdit("UPDATE Kit SET [_CalcBy]='" & dgvKit.CurrentCell.Value & "' WHERE [ID_Kit]='" & Replace(newStr, "'", "''") & "'", True) Then
+                                If QueryEdit("UPDATE Kit SET [_CalcBy]='" & dgvKit.CurrentCell.Value & "' WHERE [ID_Kit]='" & Replace(ID_Kit, "'", "''") & "'", True) Then
                                     If dgvKit.CurrentRow.Cells("_CalcBy").Value Then
                                         TabControl.Visible = True
                                     Else
@@ -537,7 +537,7 @@ Partial Public Class frmKit
         oldVarItem = dgvKitItem.CurrentCell.Value.ToString
         ' The item's settings are put on the tabs with Flag off, so the savers in frmKit.ItemSettings.vb do not
         ' write them back; Flag then returns to what it was.
-        Dim r As DataGridViewRow = dgvKitItem.CurrentRow, f As Boolean = Flag
+        Dim r As DataGridViewRow = dgvKitItem.CurrentRow, oldFlag As Boolean = Flag
         Dim rbGlu() As RadioButton = {rbGlu0, rbGlu1, rbGlu2, rbGlu3, rbGlu4}
         Dim rbLkm() As RadioButton = {rbLkmNo, rbLkm1, rbLkm2, rbLkm3, rbLkm4, rbLkm5, rbLkm6, rbLkmС, rbLkmP, rbLkmS}
         Flag = False
@@ -551,7 +551,7 @@ Partial Public Class frmKit
         tbStepH.Text = r.Cells("_StepH").Value.ToString : tbStepB.Text = r.Cells("_StepB").Value.ToString : tbStepL.Text = r.Cells("_StepL").Value.ToString
         tbPlusB.Text = r.Cells("_PlusB").Value.ToString : tbCurve.Text = r.Cells("_Curve").Value.ToString
         tbP.Text = r.Cells("_P").Value.ToString : tbS.Text = r.Cells("_S").Value.ToString
-        Flag = f
+        Flag = oldFlag
         fillDTPrm()
         SetDGVParam()
     End Sub
