@@ -61,7 +61,7 @@ Partial Public Class frmKit
                 ID_Kit = dgvKitItem.CurrentRow.Cells("ID_Kit").Value
                 ID_Art = dgvKitItem.CurrentRow.Cells("ID_Art").Value
                 ID_Item = dgvKitItem.CurrentRow.Cells("ID_Item").Value.ToString
-                ID_PrmNEW = cbParam.SelectedValue.ToString : _Prm = cbParam.Text
+                ID_PrmNEW = cbParam.SelectedValue.ToString
 
                 ' New rows start with ID_PrmVal 0, meaning no value yet. The VALUES list is
                 ' positional, so it follows the column order of KitParam.
@@ -114,7 +114,6 @@ Partial Public Class frmKit
                 Dim ID_Item As String = dgvKitItem.CurrentRow.Cells("ID_Item").Value.ToString
                 Dim ID_Prm As String = dgvPrm.CurrentRow.Cells("ID_Param").Value.ToString
                 Dim ID_Val As String = cbPrmVal.SelectedValue
-                Dim _Val As String = cbPrmVal.Text
 
                 If QueryEdit("UPDATE KitParam SET [ID_PrmVal]=" & ID_Val & " WHERE [ID_Kit]='" & Replace(ID_Kit, "'", "''") & "' AND [ID_Art]='" & Replace(ID_Art, "'", "''") & "' AND [ID_Item]=" & ID_Item & " AND [ID_Param]=" & ID_Prm, True) Then
                     dgvPrm.CurrentRow.Cells("ID_PrmVal").Value = cbPrmVal.SelectedValue
