@@ -3,6 +3,8 @@ Option Compare Text
 Partial Public Class frmKit
     Inherits System.Windows.Forms.Form
 
+    'Таблицы DataTable
+
 #Region "Форма"
 
     Private Sub frmKit_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load

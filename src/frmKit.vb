@@ -5,6 +5,10 @@ Imports System.Data.SqlServerCe
 Partial Public Class frmKit
     Inherits System.Windows.Forms.Form
 
+#Region " Код декомпозиции, созданный конструктором форм Windows "
+
+#End Region
+
     'Является обязательной для конструктора форм Windows Forms
     Private components As System.ComponentModel.IContainer
 
