@@ -24,7 +24,7 @@ Public Class frmMain
     Private Rez As String
     Private strQuery As String = ""
 
-    Private Sub MainForm_Load(ByVal sender As Object, ByVal e As EventArgs) Handles Me.Load
+    Private Sub frmMain_Load(ByVal sender As Object, ByVal e As EventArgs) Handles Me.Load
         Dim sver As String
         Dim tab_ver() As String
         Dim i As Integer
@@ -162,7 +162,7 @@ Public Class frmMain
     ''' fails to open. Child windows are closed first so none of them keeps working against the old
     ''' base.
     ''' </summary>
-    Private Sub m2MenuSelectBase_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mFile_SelectBase.Click
+    Private Sub mFile_SelectBase_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mFile_SelectBase.Click
 
         Dim tmpStrConnect As String = strConnect
         Dim tmpBaseName As String = BaseName
@@ -235,15 +235,15 @@ Public Class frmMain
 
     End Sub
 
-    Private Sub m2MenuExportArtExcel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles m2File_ExportArtExcel.Click
+    Private Sub m2File_ExportArtExcel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles m2File_ExportArtExcel.Click
         ExportArtExcel()
     End Sub
 
-    Private Sub m3MenuImportMatNew_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles m3File_ImpArtNew.Click
+    Private Sub m3File_ImpArtNew_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles m3File_ImpArtNew.Click
         ImportArtExcelNew()
     End Sub
 
-    Private Sub m3MenuImportMatOld_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles m3File_ImportMatAdd.Click
+    Private Sub m3File_ImportMatAdd_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles m3File_ImportMatAdd.Click
         ImportArtExcelAdd()
     End Sub
 
@@ -251,7 +251,7 @@ Public Class frmMain
         ImportArtExcelRepl()
     End Sub
 
-    Private Sub ExitToolsStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles m2File_Exit.Click
+    Private Sub m2File_Exit_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles m2File_Exit.Click
         Me.Close()
     End Sub
 
@@ -259,7 +259,7 @@ Public Class frmMain
     ''' Only one estimate list is allowed. It is found by its exact caption, which frmListSmet must
     ''' set itself because no caption is assigned here.
     ''' </summary>
-    Private Sub m2MenuListSmet_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles m2Smeta_List.Click
+    Private Sub m2Smeta_List_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles m2Smeta_List.Click
         Dim flgOpen As Boolean = True
         For Each ChildForm As Form In Me.MdiChildren
             If ChildForm.Text = "Список смет" Then
@@ -280,7 +280,7 @@ Public Class frmMain
     ''' Only one catalogue window is open at a time. Any child whose caption begins with
     ''' "Справочник" (10 characters) is closed before the new one opens.
     ''' </summary>
-    Private Sub m2CatalogMat_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles m2Catalog_Mat.Click
+    Private Sub m2Catalog_Mat_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles m2Catalog_Mat.Click
 
         For Each ChildForm As Form In Me.MdiChildren
             ' Because of Option Compare Text, this caption comparison ignores case.
@@ -299,7 +299,7 @@ Public Class frmMain
 
     End Sub
 
-    Private Sub m2CatalogExps_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles m2Catalog_Exp.Click
+    Private Sub m2Catalog_Exp_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles m2Catalog_Exp.Click
 
         For Each ChildForm As Form In Me.MdiChildren
             If Microsoft.VisualBasic.Left(ChildForm.Text, 10) = "Справочник" Then ChildForm.Close()
@@ -314,7 +314,7 @@ Public Class frmMain
 
     End Sub
 
-    Private Sub m2CatalogWork_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles m2Catalog_Work.Click
+    Private Sub m2Catalog_Work_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles m2Catalog_Work.Click
 
         For Each ChildForm As Form In Me.MdiChildren
             If Microsoft.VisualBasic.Left(ChildForm.Text, 10) = "Справочник" Then ChildForm.Close()
@@ -329,7 +329,7 @@ Public Class frmMain
 
     End Sub
 
-    Private Sub m2CatalogComp_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles m2Catalog_Comp.Click
+    Private Sub m2Catalog_Comp_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles m2Catalog_Comp.Click
 
         For Each ChildForm As Form In Me.MdiChildren
             If Microsoft.VisualBasic.Left(ChildForm.Text, 10) = "Справочник" Then ChildForm.Close()
@@ -412,7 +412,7 @@ Public Class frmMain
 
     End Sub
 
-    Private Sub m2Catalog_UnitWork_Click_1(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles m2Catalog_UnitWork.Click
+    Private Sub m2Catalog_UnitWork_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles m2Catalog_UnitWork.Click
 
         Dim flgOpen As Boolean = True
         For Each ChildForm As Form In Me.MdiChildren
@@ -473,7 +473,7 @@ Public Class frmMain
     ''' Matches any child whose caption starts with "Лимит" (5 characters), so frmSetLim's caption
     ''' must keep that prefix.
     ''' </summary>
-    Private Sub m2Set_Limit_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles m2Catalog_Limit.Click
+    Private Sub m2Catalog_Limit_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles m2Catalog_Limit.Click
 
         Dim flgOpen As Boolean = True
         For Each ChildForm As Form In Me.MdiChildren
@@ -517,38 +517,38 @@ Public Class frmMain
     ''' <summary>
     ''' CheckOnClick flips Checked before Click fires, so Visible follows the new check state.
     ''' </summary>
-    Private Sub ToolBarToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles m2View_ToolBar.Click
+    Private Sub m2View_ToolBar_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles m2View_ToolBar.Click
         Me.ToolStrip.Visible = Me.m2View_ToolBar.Checked
     End Sub
 
-    Private Sub StatusBarToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles m2View_StatusBar.Click
+    Private Sub m2View_StatusBar_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles m2View_StatusBar.Click
         Me.StatusStrip.Visible = Me.m2View_StatusBar.Checked
     End Sub
 
-    Private Sub CascadeToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles m2Win_Cascade.Click
+    Private Sub m2Win_Cascade_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles m2Win_Cascade.Click
         Me.LayoutMdi(MdiLayout.Cascade)
     End Sub
 
-    Private Sub TileVerticalToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles m2Win_TileVertical.Click
+    Private Sub m2Win_TileVertical_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles m2Win_TileVertical.Click
         Me.LayoutMdi(MdiLayout.TileVertical)
     End Sub
 
-    Private Sub TileHorizontalToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles m2Win_TileHorizontal.Click
+    Private Sub m2Win_TileHorizontal_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles m2Win_TileHorizontal.Click
         Me.LayoutMdi(MdiLayout.TileHorizontal)
     End Sub
 
-    Private Sub CloseAllToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles m2Win_CloseAll.Click
+    Private Sub m2Win_CloseAll_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles m2Win_CloseAll.Click
         ' Close all child forms of the parent.
         For Each ChildForm As Form In Me.MdiChildren
             ChildForm.Close()
         Next
     End Sub
 
-    Private Sub ContentsToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles m2Help_Contents.Click
+    Private Sub m2Help_Contents_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles m2Help_Contents.Click
         System.Diagnostics.Process.Start("http://help.example/programmy/almelia")
     End Sub
 
-    Private Sub AboutToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles m2Help_About.Click
+    Private Sub m2Help_About_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles m2Help_About.Click
         ' The About box is modeless, and each click opens a new instance.
         Dim AboutBox As New AboutBox
         AboutBox.Show()
