@@ -81,7 +81,7 @@ Public Class frmListSmet
         RemoveHandler Application.Idle, AddressOf ReloadWhenActive
     End Sub
 
-    Private Sub m2MenuEditSmeta_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles m2SmetaOpen.Click
+    Private Sub m2SmetaOpen_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles m2SmetaOpen.Click
         If IsNothing(dgvListSmet.CurrentCell) Then Exit Sub
         ' Locked estimates cannot be opened or deleted, but they can still be viewed, copied,
         ' edited for input data and exported.
@@ -104,7 +104,7 @@ Public Class frmListSmet
         AddNewSmeta()
     End Sub
 
-    Private Sub m2MenuDelSmeta_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles m2SmetaDel.Click
+    Private Sub m2SmetaDel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles m2SmetaDel.Click
         If IsNothing(dgvListSmet.CurrentCell) Then Exit Sub
         If dgvListSmet.CurrentRow.Cells("_Lock").Value Then
             MsgBox("Смета заблокирована!", MsgBoxStyle.Critical)
@@ -113,7 +113,7 @@ Public Class frmListSmet
         DelSmeta()
     End Sub
 
-    Private Sub cntMenuCopySmeta_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cntSmetaCopy.Click
+    Private Sub cntSmetaCopy_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cntSmetaCopy.Click
         CopyDef()
         FillDGVDef()
     End Sub
@@ -147,7 +147,7 @@ Public Class frmListSmet
         FillDGVDef()
     End Sub
 
-    Private Sub m2PrintKP_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles m2Print_KP.Click
+    Private Sub m2Print_KP_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles m2Print_KP.Click
         If IsNothing(dgvListSmet.CurrentCell) Then Exit Sub
         ' Without Dim these assign the outer sDf and sYr; the export takes no arguments, so they
         ' must be set before the call.
@@ -164,7 +164,7 @@ Public Class frmListSmet
     End Sub
 
     'Events from cmn.menu
-    Private Sub ОткрытьToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cntSmetaOpen.Click
+    Private Sub cntSmetaOpen_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cntSmetaOpen.Click
         If IsNothing(dgvListSmet.CurrentCell) Then Exit Sub
         If dgvListSmet.CurrentRow.Cells("_Lock").Value Then
             MsgBox("Смета заблокирована!", MsgBoxStyle.Critical)
@@ -180,7 +180,7 @@ Public Class frmListSmet
         DocNew.Show()
     End Sub
 
-    Private Sub СоздатьСметуToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cntSmetaCreate.Click
+    Private Sub cntSmetaCreate_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cntSmetaCreate.Click
         AddNewSmeta()
     End Sub
 
@@ -189,7 +189,7 @@ Public Class frmListSmet
         FillDGVDef()
     End Sub
 
-    Private Sub УдалитьToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cntSmetaDel.Click
+    Private Sub cntSmetaDel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cntSmetaDel.Click
         If IsNothing(dgvListSmet.CurrentCell) Then Exit Sub
         ' Column 4 is the lock column by position (see SetDGVDef), while the other handlers look
         ' it up by the name "_Lock".
@@ -200,7 +200,7 @@ Public Class frmListSmet
         DelSmeta()
     End Sub
 
-    Private Sub cntMenuViewSmeta_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cntViewSmeta.Click
+    Private Sub cntViewSmeta_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cntViewSmeta.Click
         If IsNothing(dgvListSmet.CurrentCell) Then Exit Sub
         Dim sDf As String = dgvListSmet.CurrentRow.Cells("ID_Def").Value
         Dim sYr As String = dgvListSmet.CurrentRow.Cells("ID_Year").Value
@@ -216,7 +216,7 @@ Public Class frmListSmet
         FillDGVDef()
     End Sub
 
-    Private Sub cntKPInExcel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cntmKPInExcel.Click
+    Private Sub cntmKPInExcel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cntmKPInExcel.Click
         If IsNothing(dgvListSmet.CurrentCell) Then Exit Sub
         sDf = dgvListSmet.CurrentRow.Cells("ID_Def").Value
         sYr = dgvListSmet.CurrentRow.Cells("ID_Year").Value
@@ -230,7 +230,7 @@ Public Class frmListSmet
         SpecInExcel()
     End Sub
 
-    Private Sub cntSmeta_Set_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cntSmetaSet.Click
+    Private Sub cntSmetaSet_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cntSmetaSet.Click
         If IsNothing(dgvListSmet.CurrentCell) Then Exit Sub
         Dim sDf As String = dgvListSmet.CurrentRow.Cells("ID_Def").Value
         Dim sYr As String = dgvListSmet.CurrentRow.Cells("ID_Year").Value
