@@ -27,11 +27,11 @@ Public Class frmSetSmeta
         SplitContainer1.SplitterDistance = Math.Max(SplitContainer1.SplitterDistance, SplitContainer1.Panel1.Controls.Cast(Of Control)().Max(Function(c) c.Right) + 12)
     End Sub
 
-    Private Sub frmKit_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
+    Private Sub frmSetSmeta_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
 
     End Sub
 
-    Private Sub frmKit_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles MyBase.FormClosed
+    Private Sub frmSetSmeta_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles MyBase.FormClosed
         Flag = False
         flgNewRow = False
         DT_DefLim = Nothing
@@ -242,7 +242,7 @@ Public Class frmSetSmeta
     End Sub
 
     'Лимиты
-    Private Sub dgvLimit_EditingControlShowing(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewEditingControlShowingEventArgs) Handles dgvLim.EditingControlShowing
+    Private Sub dgvLim_EditingControlShowing(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewEditingControlShowingEventArgs) Handles dgvLim.EditingControlShowing
         Dim tbx As DataGridViewTextBoxEditingControl = CType(e.Control, DataGridViewTextBoxEditingControl)
         RemoveHandler tbx.KeyPress, AddressOf TextCell_KeyPress
         AddHandler tbx.KeyPress, AddressOf TextCell_KeyPress
@@ -265,12 +265,12 @@ Public Class frmSetSmeta
             End Select
         End If
     End Sub
-    Private Sub dgvLimit_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles dgvLim.KeyDown
+    Private Sub dgvLim_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles dgvLim.KeyDown
         If e.KeyCode = Keys.Enter Then
             e.Handled = True
         End If
     End Sub
-    Private Sub dgvLimit_CellEnter(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles dgvLim.CellEnter
+    Private Sub dgvLim_CellEnter(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles dgvLim.CellEnter
         If Not sender.CurrentRow.IsNewRow AndAlso Not IsDBNull(sender.CurrentCell.Value) Then
             oldVar = sender.CurrentCell.Value
         Else : oldVar = ""
@@ -317,7 +317,7 @@ Public Class frmSetSmeta
             End If
         End If
     End Sub
-    Private Sub dgvLimit_CellEndEdit(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles dgvLim.CellEndEdit
+    Private Sub dgvLim_CellEndEdit(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles dgvLim.CellEndEdit
         If dgvLim.CurrentCell.ColumnIndex = 3 Or dgvLim.CurrentCell.ColumnIndex = 5 Then Exit Sub
         If dgvLim.CurrentCell.Value = oldVar Then Exit Sub
 
@@ -328,11 +328,11 @@ Public Class frmSetSmeta
             QueryEdit("UPDATE DefLim SET [_Qnt]=" & Str(val) & " WHERE [ID_Def]=" & sDf & " AND [ID_Year]=" & sYr & " AND [ID_Lim]=" & str_lim, True)
         End If
     End Sub
-    Private Sub dgvLimit_MouseWheel(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles dgvLim.MouseWheel
+    Private Sub dgvLim_MouseWheel(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles dgvLim.MouseWheel
         cbNameL.Visible = False
         cbUnitL.Visible = False
     End Sub
-    Private Sub dgvLimit_KeyUp(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles dgvLim.KeyUp
+    Private Sub dgvLim_KeyUp(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles dgvLim.KeyUp
         If IsNothing(dgvLim.CurrentRow) Then Exit Sub
 
         If e.KeyCode = Keys.Delete Then
