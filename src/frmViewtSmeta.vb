@@ -12,7 +12,7 @@ Public Class frmViewtSmeta
     Private DT_Ctrl As New DataTable
     Private Flag As Boolean = True
 
-    Private Sub frmAdaptSmeta_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+    Private Sub frmViewtSmeta_Load(sender As Object, e As EventArgs) Handles MyBase.Load
 
         ' Switching the flag off keeps AfterSelect from running queries while nodes are added. The
         ' root is then loaded by hand just below.
@@ -76,7 +76,7 @@ Public Class frmViewtSmeta
     ''' <summary>
     ''' Keeps the green mark on the selected node while the tree is unfocused.
     ''' </summary>
-    Private Sub tvProduct_LostFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles tvProd.LostFocus
+    Private Sub tvProd_LostFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles tvProd.LostFocus
         tvProd.SelectedNode.BackColor = Color.LightGreen
     End Sub
 
