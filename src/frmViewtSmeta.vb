@@ -87,7 +87,7 @@ Public Class frmViewtSmeta
 
         Dim NodeProd As TreeNode
 
-        Dim Name As String
+        Dim sKey As String
         Dim iP As UInt16
         Dim iD As UInt16
 
@@ -104,8 +104,8 @@ Public Class frmViewtSmeta
 
                 For iP = 0 To DT_Prod.Rows.Count - 1
 
-                    Name = DT_Prod.Rows(iP)("ID_Prod") & "- 0"
-                    NodeProd = tvProd.Nodes("Main").Nodes.Add(key:=Name, text:=CStr(DT_Prod.Rows(iP)("_Name")))
+                    sKey = DT_Prod.Rows(iP)("ID_Prod") & "- 0"
+                    NodeProd = tvProd.Nodes("Main").Nodes.Add(key:=sKey, text:=CStr(DT_Prod.Rows(iP)("_Name")))
                     If (QueryDT("SELECT * FROM Part WHERE [ID_Def]=" + sDf + " AND [ID_Year]=" + sYr + " AND [ID_Prod]=" & DT_Prod.Rows(iP)("ID_Prod"), DT_Part, True) = False) Then
                         ' A failed part query ends the fill early. Products already added stay,
                         ' and the tree is not expanded.
@@ -119,8 +119,8 @@ Public Class frmViewtSmeta
 
                                     ' Key format "ID_Prod-ID_Part" is what selProd and selPart
                                     ' split on the first dash.
-                                    Name = DT_Part.Rows(iD)("ID_Prod") & "-" & DT_Part.Rows(iD)("ID_Part")
-                                    NodeProd.Nodes.Add(key:=Name, Text:=CStr(DT_Part.Rows(iD)("_Name"))).ForeColor = Color.DimGray
+                                    sKey = DT_Part.Rows(iD)("ID_Prod") & "-" & DT_Part.Rows(iD)("ID_Part")
+                                    NodeProd.Nodes.Add(key:=sKey, Text:=CStr(DT_Part.Rows(iD)("_Name"))).ForeColor = Color.DimGray
 
                                 Catch ex As Exception
                                     MsgBox(ex.Message)
