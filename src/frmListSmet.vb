@@ -3,7 +3,7 @@ Option Compare Text
 Public Class frmListSmet
 
     Dim DT_Cust As New DataTable
-    Dim Flag As Boolean = False
+    Dim flgLoaded As Boolean = False
 
     Private Sub frmListSmet_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         ' Setting Checked raises CheckedChanged when the value changes, which writes the setting
@@ -16,7 +16,7 @@ Public Class frmListSmet
         SetDGVDef()
         ' Until this point RowEnter and the date-from picker are ignored, so the initial binding
         ' does not set InWork or refill the grid again.
-        Flag = True 'событие rowEnter для заполнения переменной GlobalVariables.InWork
+        flgLoaded = True 'событие rowEnter для заполнения переменной GlobalVariables.InWork
         m2Print_KP.Enabled = True
         If Not IsNothing(Type.GetType("Mono.Runtime")) Then RemoveHandler Activated, AddressOf frmListSmet_Activated : AddHandler Application.Idle, AddressOf ReloadWhenActive
     End Sub
@@ -77,7 +77,7 @@ Public Class frmListSmet
 
     Private Sub frmListSmet_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles MyBase.FormClosed
         ' After closing, RowEnter no longer updates InWork.
-        Flag = False
+        flgLoaded = False
         RemoveHandler Application.Idle, AddressOf ReloadWhenActive
     End Sub
 
@@ -244,7 +244,7 @@ Public Class frmListSmet
     End Sub
 
     Private Sub dgvListSmet_RowEnter(ByVal sender As Object, ByVal e As DataGridViewCellEventArgs) Handles dgvListSmet.RowEnter
-        If Flag = False Then Exit Sub
+        If flgLoaded = False Then Exit Sub
         InWork = dgvListSmet.Rows(e.RowIndex).Cells("_InWork").Value
     End Sub
 
@@ -281,7 +281,7 @@ Public Class frmListSmet
     End Sub
 
     Private Sub tbDateOt_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tbDateOt.ValueChanged
-        If Flag = False Then Exit Sub
+        If flgLoaded = False Then Exit Sub
         FillDGVDef()
     End Sub
 
