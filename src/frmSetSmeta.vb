@@ -288,21 +288,21 @@ Public Class frmSetSmeta
                 End If
                 Flag = True
 
-                Dim p1, p2 As UInteger
+                Dim yTop, xLeft As UInteger
                 If dgvLim.CurrentCell.ColumnIndex = 3 Or flgNewRow Then
                     cbNameL.Width = dgvLim.Columns("_Lim").Width - 1
-                    p2 = dgvLim.Left + dgvLim.RowHeadersWidth + 1
-                    p1 = (dgvLim.CurrentCellAddress.Y - dgvLim.FirstDisplayedScrollingRowIndex) * dgvLim.CurrentRow.Height + dgvLim.ColumnHeadersHeight + dgvLim.Top + 1
-                    cbNameL.Top = p1
-                    cbNameL.Left = p2
+                    xLeft = dgvLim.Left + dgvLim.RowHeadersWidth + 1
+                    yTop = (dgvLim.CurrentCellAddress.Y - dgvLim.FirstDisplayedScrollingRowIndex) * dgvLim.CurrentRow.Height + dgvLim.ColumnHeadersHeight + dgvLim.Top + 1
+                    cbNameL.Top = yTop
+                    cbNameL.Left = xLeft
                     cbNameL.Visible = True
                     cbUnitL.Visible = False
                 ElseIf dgvLim.CurrentCell.ColumnIndex = 5 And Not flgNewRow Then
                     cbUnitL.Width = dgvLim.Columns("_Tip").Width - 1
-                    p2 = dgvLim.Left + dgvLim.Columns(3).Width + dgvLim.Columns(4).Width + dgvLim.RowHeadersWidth + 1
-                    p1 = (dgvLim.CurrentCellAddress.Y - dgvLim.FirstDisplayedScrollingRowIndex) * dgvLim.CurrentRow.Height + dgvLim.ColumnHeadersHeight + dgvLim.Top + 1
-                    cbUnitL.Top = p1
-                    cbUnitL.Left = p2
+                    xLeft = dgvLim.Left + dgvLim.Columns(3).Width + dgvLim.Columns(4).Width + dgvLim.RowHeadersWidth + 1
+                    yTop = (dgvLim.CurrentCellAddress.Y - dgvLim.FirstDisplayedScrollingRowIndex) * dgvLim.CurrentRow.Height + dgvLim.ColumnHeadersHeight + dgvLim.Top + 1
+                    cbUnitL.Top = yTop
+                    cbUnitL.Left = xLeft
                     cbNameL.Visible = False
                     cbUnitL.Visible = True
                     cbUnitL.Text = dgvLim.CurrentRow.Cells("_Tip").Value
