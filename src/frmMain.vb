@@ -54,8 +54,7 @@ Public Class frmMain
             ' If the user cancels, loading stops here. Base.ini is not written and every menu
             ' stays disabled.
             If Not SelectBase() Then Exit Sub
-            Dim path As String = sPath
-            Dim sw As StreamWriter = File.CreateText(path)
+            Dim sw As StreamWriter = File.CreateText(sPath)
             sw.WriteLine(BaseName)
             sw.Close()
         End If
@@ -63,8 +62,7 @@ Public Class frmMain
         If IsNothing(BaseName) Then
             MsgBox("Не подключена база данных!", MsgBoxStyle.Exclamation Or MsgBoxStyle.MsgBoxSetForeground)
             If Not SelectBase() Then Exit Sub
-            Dim path As String = sPath
-            Dim sw As StreamWriter = File.CreateText(path)
+            Dim sw As StreamWriter = File.CreateText(sPath)
             sw.WriteLine(BaseName)
             sw.Close()
         End If
@@ -74,8 +72,7 @@ Public Class frmMain
         If Not File.Exists(BaseName) Then
             MsgBox("База данных не найдена!", MsgBoxStyle.Exclamation Or MsgBoxStyle.MsgBoxSetForeground)
             If Not SelectBase() Then Exit Sub
-            Dim path As String = sPath
-            Dim sw As StreamWriter = File.CreateText(path)
+            Dim sw As StreamWriter = File.CreateText(sPath)
             sw.WriteLine(BaseName)
             sw.Close()
         End If
