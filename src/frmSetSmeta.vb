@@ -408,8 +408,8 @@ Public Class frmSetSmeta
                     dgvLim.CurrentCell.Selected = True
                 End If
             ElseIf cbNameL.Text <> dgvLim.CurrentRow.Cells("_Lim").Value.ToString Then
-                Dim id_l As String = CType(cbNameL.SelectedValue, String)
-                Dim str_lim As String = CType(dgvLim.CurrentRow.Cells("ID_Lim").Value, String)
+                Dim id_l As String = cbNameL.SelectedValue
+                Dim str_lim As String = dgvLim.CurrentRow.Cells("ID_Lim").Value
                 Dim lim As String = cbNameL.Text
                 If QueryEdit("UPDATE DefLim SET [ID_Lim]=" & id_l & ", [_Name]='" & lim.Replace("'", "''") & "', [_Qnt]=0, [_Tip]='' WHERE [ID_Def]=" & sDf & " AND [ID_Year]=" & sYr & " AND [ID_Lim]=" & str_lim, True) Then
                     dgvLim.CurrentRow.Cells("ID_Lim").Value = id_l
@@ -426,7 +426,7 @@ Public Class frmSetSmeta
     Private Sub cbUnitL_SelectedValueChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles cbUnitL.SelectedValueChanged
         If Flag Then
             If cbUnitL.Text <> dgvLim.CurrentRow.Cells("_Tip").Value Then
-                Dim str_lim As String = CType(dgvLim.CurrentRow.Cells("ID_Lim").Value, String)
+                Dim str_lim As String = dgvLim.CurrentRow.Cells("ID_Lim").Value
                 Dim u As String = cbUnitL.Text
                 If QueryEdit("UPDATE DefLim SET [_Tip]='" & u & "' WHERE [ID_Def]=" & sDf & " AND [ID_Year]=" & sYr & " AND [ID_Lim]=" & str_lim, True) Then
                     dgvLim.CurrentRow.Cells("_Tip").Value = cbUnitL.Text
