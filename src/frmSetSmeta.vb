@@ -427,8 +427,7 @@ Public Class frmSetSmeta
         If Flag Then
             If cbUnitL.Text <> dgvLim.CurrentRow.Cells("_Tip").Value Then
                 Dim str_lim As String = dgvLim.CurrentRow.Cells("ID_Lim").Value
-                Dim u As String = cbUnitL.Text
-                If QueryEdit("UPDATE DefLim SET [_Tip]='" & u & "' WHERE [ID_Def]=" & sDf & " AND [ID_Year]=" & sYr & " AND [ID_Lim]=" & str_lim, True) Then
+                If QueryEdit("UPDATE DefLim SET [_Tip]='" & cbUnitL.Text & "' WHERE [ID_Def]=" & sDf & " AND [ID_Year]=" & sYr & " AND [ID_Lim]=" & str_lim, True) Then
                     dgvLim.CurrentRow.Cells("_Tip").Value = cbUnitL.Text
                     cbUnitL.Visible = False
                 End If
