@@ -324,7 +324,6 @@ Public Class frmSetSmeta
         Dim str_lim As String = dgvLim.CurrentRow.Cells("ID_Lim").Value.ToString
         Dim val As String = dgvLim.CurrentCell.Value
         If dgvLim.CurrentCell.ColumnIndex = 4 Then
-            Dim qnt As Double = dgvLim.CurrentRow.Cells("_Qnt").Value
             QueryEdit("UPDATE DefLim SET [_Qnt]=" & Str(val) & " WHERE [ID_Def]=" & sDf & " AND [ID_Year]=" & sYr & " AND [ID_Lim]=" & str_lim, True)
         End If
     End Sub
