@@ -27,11 +27,11 @@ Public Class frmSetSmeta
         SplitContainer1.SplitterDistance = Math.Max(SplitContainer1.SplitterDistance, SplitContainer1.Panel1.Controls.Cast(Of Control)().Max(Function(c) c.Right) + 12)
     End Sub
 
-    Private Sub frmKit_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
+    Private Sub frmSetSmeta_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
 
     End Sub
 
-    Private Sub frmKit_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles MyBase.FormClosed
+    Private Sub frmSetSmeta_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles MyBase.FormClosed
         Flag = False
         flgNewRow = False
         DT_DefLim = Nothing
@@ -242,7 +242,7 @@ Public Class frmSetSmeta
     End Sub
 
     'Лимиты
-    Private Sub dgvLimit_EditingControlShowing(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewEditingControlShowingEventArgs) Handles dgvLim.EditingControlShowing
+    Private Sub dgvLim_EditingControlShowing(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewEditingControlShowingEventArgs) Handles dgvLim.EditingControlShowing
         Dim tbx As DataGridViewTextBoxEditingControl = CType(e.Control, DataGridViewTextBoxEditingControl)
         RemoveHandler tbx.KeyPress, AddressOf TextCell_KeyPress
         AddHandler tbx.KeyPress, AddressOf TextCell_KeyPress
@@ -265,12 +265,12 @@ Public Class frmSetSmeta
             End Select
         End If
     End Sub
-    Private Sub dgvLimit_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles dgvLim.KeyDown
+    Private Sub dgvLim_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles dgvLim.KeyDown
         If e.KeyCode = Keys.Enter Then
             e.Handled = True
         End If
     End Sub
-    Private Sub dgvLimit_CellEnter(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles dgvLim.CellEnter
+    Private Sub dgvLim_CellEnter(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles dgvLim.CellEnter
         If Not sender.CurrentRow.IsNewRow AndAlso Not IsDBNull(sender.CurrentCell.Value) Then
             oldVar = sender.CurrentCell.Value
         Else : oldVar = ""
@@ -288,21 +288,21 @@ Public Class frmSetSmeta
                 End If
                 Flag = True
 
-                Dim p1, p2 As UInteger
+                Dim yTop, xLeft As UInteger
                 If dgvLim.CurrentCell.ColumnIndex = 3 Or flgNewRow Then
                     cbNameL.Width = dgvLim.Columns("_Lim").Width - 1
-                    p2 = dgvLim.Left + dgvLim.RowHeadersWidth + 1
-                    p1 = (dgvLim.CurrentCellAddress.Y - dgvLim.FirstDisplayedScrollingRowIndex) * dgvLim.CurrentRow.Height + dgvLim.ColumnHeadersHeight + dgvLim.Top + 1
-                    cbNameL.Top = p1
-                    cbNameL.Left = p2
+                    xLeft = dgvLim.Left + dgvLim.RowHeadersWidth + 1
+                    yTop = (dgvLim.CurrentCellAddress.Y - dgvLim.FirstDisplayedScrollingRowIndex) * dgvLim.CurrentRow.Height + dgvLim.ColumnHeadersHeight + dgvLim.Top + 1
+                    cbNameL.Top = yTop
+                    cbNameL.Left = xLeft
                     cbNameL.Visible = True
                     cbUnitL.Visible = False
                 ElseIf dgvLim.CurrentCell.ColumnIndex = 5 And Not flgNewRow Then
                     cbUnitL.Width = dgvLim.Columns("_Tip").Width - 1
-                    p2 = dgvLim.Left + dgvLim.Columns(3).Width + dgvLim.Columns(4).Width + dgvLim.RowHeadersWidth + 1
-                    p1 = (dgvLim.CurrentCellAddress.Y - dgvLim.FirstDisplayedScrollingRowIndex) * dgvLim.CurrentRow.Height + dgvLim.ColumnHeadersHeight + dgvLim.Top + 1
-                    cbUnitL.Top = p1
-                    cbUnitL.Left = p2
+                    xLeft = dgvLim.Left + dgvLim.Columns(3).Width + dgvLim.Columns(4).Width + dgvLim.RowHeadersWidth + 1
+                    yTop = (dgvLim.CurrentCellAddress.Y - dgvLim.FirstDisplayedScrollingRowIndex) * dgvLim.CurrentRow.Height + dgvLim.ColumnHeadersHeight + dgvLim.Top + 1
+                    cbUnitL.Top = yTop
+                    cbUnitL.Left = xLeft
                     cbNameL.Visible = False
                     cbUnitL.Visible = True
                     cbUnitL.Text = dgvLim.CurrentRow.Cells("_Tip").Value
@@ -317,22 +317,21 @@ Public Class frmSetSmeta
             End If
         End If
     End Sub
-    Private Sub dgvLimit_CellEndEdit(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles dgvLim.CellEndEdit
+    Private Sub dgvLim_CellEndEdit(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles dgvLim.CellEndEdit
         If dgvLim.CurrentCell.ColumnIndex = 3 Or dgvLim.CurrentCell.ColumnIndex = 5 Then Exit Sub
         If dgvLim.CurrentCell.Value = oldVar Then Exit Sub
 
         Dim str_lim As String = dgvLim.CurrentRow.Cells("ID_Lim").Value.ToString
         Dim val As String = dgvLim.CurrentCell.Value
         If dgvLim.CurrentCell.ColumnIndex = 4 Then
-            Dim qnt As Double = dgvLim.CurrentRow.Cells("_Qnt").Value
             QueryEdit("UPDATE DefLim SET [_Qnt]=" & Str(val) & " WHERE [ID_Def]=" & sDf & " AND [ID_Year]=" & sYr & " AND [ID_Lim]=" & str_lim, True)
         End If
     End Sub
-    Private Sub dgvLimit_MouseWheel(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles dgvLim.MouseWheel
+    Private Sub dgvLim_MouseWheel(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles dgvLim.MouseWheel
         cbNameL.Visible = False
         cbUnitL.Visible = False
     End Sub
-    Private Sub dgvLimit_KeyUp(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles dgvLim.KeyUp
+    Private Sub dgvLim_KeyUp(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles dgvLim.KeyUp
         If IsNothing(dgvLim.CurrentRow) Then Exit Sub
 
         If e.KeyCode = Keys.Delete Then
@@ -408,8 +407,8 @@ Public Class frmSetSmeta
                     dgvLim.CurrentCell.Selected = True
                 End If
             ElseIf cbNameL.Text <> dgvLim.CurrentRow.Cells("_Lim").Value.ToString Then
-                Dim id_l As String = CType(cbNameL.SelectedValue, String)
-                Dim str_lim As String = CType(dgvLim.CurrentRow.Cells("ID_Lim").Value, String)
+                Dim id_l As String = cbNameL.SelectedValue
+                Dim str_lim As String = dgvLim.CurrentRow.Cells("ID_Lim").Value
                 Dim lim As String = cbNameL.Text
                 If QueryEdit("UPDATE DefLim SET [ID_Lim]=" & id_l & ", [_Name]='" & lim.Replace("'", "''") & "', [_Qnt]=0, [_Tip]='' WHERE [ID_Def]=" & sDf & " AND [ID_Year]=" & sYr & " AND [ID_Lim]=" & str_lim, True) Then
                     dgvLim.CurrentRow.Cells("ID_Lim").Value = id_l
@@ -426,9 +425,8 @@ Public Class frmSetSmeta
     Private Sub cbUnitL_SelectedValueChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles cbUnitL.SelectedValueChanged
         If Flag Then
             If cbUnitL.Text <> dgvLim.CurrentRow.Cells("_Tip").Value Then
-                Dim str_lim As String = CType(dgvLim.CurrentRow.Cells("ID_Lim").Value, String)
-                Dim u As String = cbUnitL.Text
-                If QueryEdit("UPDATE DefLim SET [_Tip]='" & u & "' WHERE [ID_Def]=" & sDf & " AND [ID_Year]=" & sYr & " AND [ID_Lim]=" & str_lim, True) Then
+                Dim str_lim As String = dgvLim.CurrentRow.Cells("ID_Lim").Value
+                If QueryEdit("UPDATE DefLim SET [_Tip]='" & cbUnitL.Text & "' WHERE [ID_Def]=" & sDf & " AND [ID_Year]=" & sYr & " AND [ID_Lim]=" & str_lim, True) Then
                     dgvLim.CurrentRow.Cells("_Tip").Value = cbUnitL.Text
                     cbUnitL.Visible = False
                 End If
