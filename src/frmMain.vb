@@ -26,11 +26,8 @@ Public Class frmMain
 
     Private Sub frmMain_Load(ByVal sender As Object, ByVal e As EventArgs) Handles Me.Load
         Dim sver As String
-        Dim tab_ver() As String
-        Dim i As Integer
 
         sver = My.Application.Info.Version.ToString
-        ReDim tab_ver(3)
 
         StatusLabelVersion.Text = sver
 
